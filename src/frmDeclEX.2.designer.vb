@@ -1,0 +1,50 @@
+Partial Class frmDeclEX
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents btList As System.Windows.Forms.Button
+    Private WithEvents Label53 As System.Windows.Forms.Label
+    Private WithEvents dtpEDate As System.Windows.Forms.DateTimePicker
+    Private WithEvents dtpSDate As System.Windows.Forms.DateTimePicker
+    Private WithEvents Label52 As System.Windows.Forms.Label
+    Friend WithEvents btDelete As System.Windows.Forms.Button
+    Private WithEvents TabCDetail As System.Windows.Forms.TabControl
+    Private WithEvents tabPage2 As System.Windows.Forms.TabPage
+    Private WithEvents btAdd As System.Windows.Forms.Button
+    Private WithEvents label40 As System.Windows.Forms.Label
+    Private WithEvents label71 As System.Windows.Forms.Label
+    Private WithEvents txLoading As System.Windows.Forms.TextBox
+    Private WithEvents label110 As System.Windows.Forms.Label
+    Private WithEvents cbLoading As System.Windows.Forms.ComboBox
+    Private WithEvents txDischarge As System.Windows.Forms.TextBox
+    Private WithEvents label111 As System.Windows.Forms.Label
+    Private WithEvents cbDischarge As System.Windows.Forms.ComboBox
+    Private WithEvents btClose As System.Windows.Forms.Button
+    Private WithEvents txLicenseType As System.Windows.Forms.TextBox
+    Private WithEvents dtpInvoiceDate As System.Windows.Forms.DateTimePicker
+    Private WithEvents btSave As System.Windows.Forms.Button
+    Private WithEvents groupBox3 As System.Windows.Forms.GroupBox
+    Private WithEvents txRefNo As System.Windows.Forms.TextBox
+    Private WithEvents label69 As System.Windows.Forms.Label
+    Private WithEvents label29 As System.Windows.Forms.Label
+    Private WithEvents label28 As System.Windows.Forms.Label
+    Private WithEvents cbLicenseType As System.Windows.Forms.ComboBox
+    Private WithEvents txDestinationCountry As System.Windows.Forms.TextBox
+    Private WithEvents label27 As System.Windows.Forms.Label
+    Private WithEvents cbDestinationCountry As System.Windows.Forms.ComboBox
+    Private WithEvents txPurchaseCountry As System.Windows.Forms.TextBox
+    Private WithEvents label26 As System.Windows.Forms.Label
+    Private WithEvents cbPurchaseCountry As System.Windows.Forms.ComboBox
+    Private WithEvents label23 As System.Windows.Forms.Label
+    Private WithEvents txCtrlOfficeCode As System.Windows.Forms.TextBox
+    Private WithEvents label22 As System.Windows.Forms.Label
+    Private WithEvents txInvoiceNo As System.Windows.Forms.TextBox
+    Private WithEvents label21 As System.Windows.Forms.Label
+    Private WithEvents tabPage3 As System.Windows.Forms.TabPage
+    Private WithEvents txtItemNo_Inv_old As System.Windows.Forms.TextBox
+    Private WithEvents btDeleteD As System.Windows.Forms.Button
+    Private WithEvents btSaveD As System.Windows.Forms.Button
+    Private WithEvents lvInvDet As System.Windows.Forms.ListView
+    Private WithEvents columnHeader9 As System.Windows.Forms.ColumnHeader
+    Private WithEvents columnHeader10 As System.Windows.Forms.ColumnHeader
+    Private WithEvents columnHeader28 As System.Windows.Forms.ColumnHeader
+End Class

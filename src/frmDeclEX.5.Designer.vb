@@ -1,0 +1,57 @@
+Partial Class frmDeclEX
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents txbase_Inv As System.Windows.Forms.TextBox
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents txRate_Inv As System.Windows.Forms.TextBox
+    Friend WithEvents cbCurr_Inv As System.Windows.Forms.ComboBox
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents Label34 As System.Windows.Forms.Label
+    Friend WithEvents txFOBBath_Inv As System.Windows.Forms.TextBox
+    Friend WithEvents txFOBForeign_Inv As System.Windows.Forms.TextBox
+    Private WithEvents txTariff_Inv As System.Windows.Forms.TextBox
+    Friend WithEvents bttariff As System.Windows.Forms.Button
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Private WithEvents txLocattionCode_Inv As System.Windows.Forms.TextBox
+    Friend WithEvents btLocation As System.Windows.Forms.Button
+    Private WithEvents Label35 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents btSource As System.Windows.Forms.Button
+    Friend WithEvents btFDA As System.Windows.Forms.Button
+    Private WithEvents Label47 As System.Windows.Forms.Label
+    Friend WithEvents Label36 As System.Windows.Forms.Label
+    Private WithEvents txLocationName_Inv As System.Windows.Forms.TextBox
+    Friend WithEvents Label37 As System.Windows.Forms.Label
+    Friend WithEvents txt_Fax As System.Windows.Forms.TextBox
+    Friend WithEvents txt_Tel As System.Windows.Forms.TextBox
+    Friend WithEvents Label38 As System.Windows.Forms.Label
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents Label41 As System.Windows.Forms.Label
+    Friend WithEvents Label42 As System.Windows.Forms.Label
+    Friend WithEvents Label43 As System.Windows.Forms.Label
+    Friend WithEvents txt_postcode As System.Windows.Forms.TextBox
+    Friend WithEvents txt_province As System.Windows.Forms.TextBox
+    Friend WithEvents txt_subprovince As System.Windows.Forms.TextBox
+    Friend WithEvents txt_district As System.Windows.Forms.TextBox
+    Friend WithEvents txt_address As System.Windows.Forms.TextBox
+    Friend WithEvents Label49 As System.Windows.Forms.Label
+    Friend WithEvents txStatus_Inv As System.Windows.Forms.TextBox
+    Friend WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents Label50 As System.Windows.Forms.Label
+    Friend WithEvents txStatus As System.Windows.Forms.TextBox
+    Private WithEvents txResGoods_Inv As System.Windows.Forms.TextBox
+    Friend WithEvents Label51 As System.Windows.Forms.Label
+    Friend WithEvents txManufacture_Inv As System.Windows.Forms.TextBox
+    Private WithEvents txCertificateAnalysis_Inv As System.Windows.Forms.TextBox
+    Private WithEvents Label54 As System.Windows.Forms.Label
+    Private WithEvents btAddD As System.Windows.Forms.Button
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents btn_addH As System.Windows.Forms.Button
+    Friend WithEvents txLicenseNo As System.Windows.Forms.TextBox
+    Friend WithEvents Label55 As System.Windows.Forms.Label
+    Friend WithEvents btn_saveDetail As System.Windows.Forms.Button
+    Friend WithEvents lst_detail As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader2 As System.Windows.Forms.ColumnHeader
+End Class
