@@ -443,7 +443,7 @@ Public Class Frm_ImportReport
 
             ' Releasing the COM object and forcing a collection lets the Excel process end after
             ' Quit.
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(app)
+            If System.Runtime.InteropServices.Marshal.IsComObject(app) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(app)
 
             GC.SuppressFinalize(app)
             GC.Collect()

@@ -486,7 +486,7 @@ Public Class Frm_RestrictedReport
 
             objAppExcel.Quit()
 
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(objAppExcel)
+            If System.Runtime.InteropServices.Marshal.IsComObject(objAppExcel) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(objAppExcel)
             GC.SuppressFinalize(objAppExcel)
             GC.Collect()
             objBookExcel = Nothing

@@ -453,7 +453,7 @@ Public Class Frm_TransReport
             excelapp.Quit()
             ' Releasing the COM object and forcing a collection lets the Excel process end instead
             ' of lingering hidden.
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(excelapp)
+            If System.Runtime.InteropServices.Marshal.IsComObject(excelapp) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(excelapp)
             System.GC.SuppressFinalize(excelapp)
             System.GC.Collect()
             'Release all resources

@@ -498,7 +498,7 @@ Public Class Frm_TransStatusReport
             xlApp.Quit()
             ' Releasing the COM reference and forcing a collection lets the Excel process exit
             ' once Quit has run.
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(xlApp)
+            If System.Runtime.InteropServices.Marshal.IsComObject(xlApp) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(xlApp)
             System.GC.SuppressFinalize(xlApp)
             System.GC.Collect()
             xlwb = Nothing

@@ -1,6 +1,5 @@
 Imports System.Data.SqlClient
 Imports System.Data
-Imports System.IO.File
 Imports System.Array
 Imports System.Net
 Imports System.IO

@@ -5,7 +5,7 @@ Imports System.Net.Dns
 Imports System.Data.Sql
 Public Class Master_Statistic
     Dim Conn As New Cls_connection(StrConn)
-    Dim ElnetoConn As New Cls_connection(StrElnetoConn)
+    Dim ElnetoConn As New Cls_connection(StrEzyConn)
     Dim sSQLrec, cSQLrec, coSQLrec As New DataSet
     Dim sSQLda As New SqlClient.SqlDataAdapter
     Dim changes As DataSet
@@ -217,7 +217,7 @@ Public Class Master_Statistic
         ' REFTRS.TXT becomes the import file.
         If Trim(txt_filename.Text) = "" Then
             Dim surl, seecpath, spath, datafile As String
-            surl = sURL & "REFTRS.ZIP"
+            surl = modGParam.sURL & "REFTRS.ZIP"
             seecpath = My.Application.Info.DirectoryPath & "\download\REFTRS.ZIP"
             datafile = My.Application.Info.DirectoryPath & "\download\REFTRS.TXT"
             ' The old REFTRS.TXT is removed first. The File.Exists check below then only passes if

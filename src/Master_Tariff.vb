@@ -11,7 +11,7 @@ Public Class Master_Tariff
     ''' Conn runs the commands, but the connection it uses is always opened from ElnetoConn.
     ''' </summary>
     Dim Conn As New Cls_connection(StrConn)
-    Dim ElnetoConn As New Cls_connection(StrElnetoConn)
+    Dim ElnetoConn As New Cls_connection(StrEzyConn)
     Public sSQLrec As New DataSet
     Public cSQLrec As New DataSet
     Public coSQLrec As New DataSet

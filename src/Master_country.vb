@@ -267,7 +267,7 @@ Public Class Master_country
                     ' second selects 5. Running past the end throws, which resets intcount to 0
                     ' and so wraps to the top. An empty search text matches every non-null row.
                     If Not IsDBNull(DG_Country.Rows(intcount).Cells(0).Value) Then
-                        If InStr(UCase(DG_Country.Rows(intcount).Cells(0).Value), UCase(txSearch.Text), 1) > 0 Then
+                        If InStr(UCase(DG_Country.Rows(intcount).Cells(0).Value), UCase(txSearch.Text), CompareMethod.Text) > 0 Then
                             DG_Country.CurrentCell = DG_Country.Item(0, intcount)
                             intcount = intcount + 1
                             GoTo PLC
@@ -283,7 +283,7 @@ PLC:
             For Each row As DataGridViewRow In DG_Country.Rows
                 Try
                     If Not IsDBNull(DG_Country.Rows(intcount).Cells(1).Value) Then
-                        If InStr(UCase(DG_Country.Rows(intcount).Cells(1).Value), UCase(txSearch.Text), 1) > 0 Then
+                        If InStr(UCase(DG_Country.Rows(intcount).Cells(1).Value), UCase(txSearch.Text), CompareMethod.Text) > 0 Then
                             DG_Country.CurrentCell = DG_Country.Item(1, intcount)
                             intcount = intcount + 1
                             GoTo PLC2

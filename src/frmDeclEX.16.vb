@@ -138,9 +138,9 @@ Partial Public Class frmDeclEX
 
         Dim sSQL As String
         sSQL = " Select VES_NAME from RFVSL order by VES_NAME"
-        ' Vessels come from a separate connection, StrElnetoConn, and are re-queried every time
+        ' Vessels come from a separate connection, StrEzyConn, and are re-queried every time
         ' the list opens.
-        Set_Dropdown_c(sSQL, "tblFac", txVesselName, "VES_NAME", "VES_NAME", StrElnetoConn)
+        Set_Dropdown_c(sSQL, "tblFac", txVesselName, "VES_NAME", "VES_NAME", StrEzyConn)
     End Sub
     Private Sub txVesselName_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txVesselName.KeyDown
         DDLshowlist(txVesselName, e)

@@ -304,7 +304,6 @@ Public Class frmImpDecl
                                         Dim vINI_ATH As String = ""
                                         Dim vATH_NO As String = ""
 
-                                        Dim vINVNO As String = ""
                                         Dim vINVDATE As String = ""
                                         Dim vLicenseIssue As String = ""
                                         Dim vLicenseNo As String = ""
@@ -610,7 +609,6 @@ Public Class frmImpDecl
                                         Dim vINI_ATH As String = ""
                                         Dim vATH_NO As String = ""
 
-                                        Dim vINVNO As String = ""
                                         Dim vINVDATE As String = ""
                                         Dim vLicenseIssue As String = ""
                                         Dim vLicenseNo As String = ""

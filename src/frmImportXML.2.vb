@@ -163,6 +163,35 @@ Partial Public Class frmImportXML
         Return str
     End Function
     ''' <summary>
+    ''' Rewrites strfile through Test.xml in pathFile, replacing the TEMS_Exchange opening tag with a
+    ''' bare tag so its namespace is dropped and "/TEMS_Exchange" matches.
+    ''' </summary>
+    Private Sub checkFileSpace(ByVal strfile As String, ByVal pathFile As String)
+        Dim objWrite As New Cls_WriteFile
+        Dim sPath As String = pathFile & "Test.xml"
+        Dim nFileNum As Short = FreeFile()
+        Dim str As String
+        Dim nStart As Integer
+
+        FileOpen(nFileNum, strfile, OpenMode.Input, OpenAccess.Read)
+        While Not EOF(nFileNum)
+            str = LineInput(nFileNum)
+            nStart = InStr(str, "<TEMS_Exchange", CompareMethod.Text)
+            If nStart > 0 Then
+                str = Mid(str, 1, nStart - 1) & "<TEMS_Exchange>" & Mid(str, InStr(nStart, str, ">", CompareMethod.Text) + 1)
+            End If
+            If System.IO.File.Exists(sPath) = True Then
+                objWrite.AppendLog(sPath, str)
+            Else
+                objWrite.WriteLog(sPath, str)
+            End If
+        End While
+        FileClose(nFileNum)
+
+        Kill(strfile)
+        Rename(sPath, strfile)
+    End Sub
+    ''' <summary>
     ''' Rewrites strfile through Test.xml in pathFile, replacing each root opening tag with a bare
     ''' tag so its attributes are dropped. The file is kept only when a declaration type was
     ''' recognised.

@@ -6,7 +6,7 @@ Module modGParam
     ''' </summary>
     Public SqlConn As New SqlConnection '-- Connection SQL Server Database --
     Public SqlPaperConn As New SqlConnection
-    Public OleConn As New OleDb.OleDbConnection '-- Connection OLE DB --
+    Public OleConn As OleDb.OleDbConnection '-- Connection OLE DB --
     ''' <summary>
     ''' PopupInsert passes this to Cls_connection when the form is constructed, so it must be set
     ''' before the dialog is created.

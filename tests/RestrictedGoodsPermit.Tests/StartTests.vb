@@ -1,0 +1,19 @@
+Public Class StartTests
+
+    <Fact>
+    Public Sub MainMenuOpensWithMainscreenListingTheReferences()
+        Dim refNo = "T" & DateTime.Now.ToString("HHmmssfff")
+        Ui.Start()
+        Ui.Db("insert into tblResGoodsControl(RefNo, INVNO, CompanyTaxNo, CompanyName, Status) values('" & refNo & "', 'INV-START', '0105555000123', 'Start Co', 'N')")
+        Dim main = Ui.Start()
+        Dim screen = Ui.Run(Function()
+                                main.CloseAllChildForm()
+                                main.mnuMainscreen.PerformClick()
+                                Return main.MdiChildren.Single()
+                            End Function)
+        Assert.IsType(Of RestrictedGoodsPermit.mainscreen)(screen)
+        Dim refs = Ui.Run(Function() Ui.Ctl(Of ListView)(screen, "lsIMHeader").Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(2).Text).ToList())
+        Assert.Contains(refNo, refs)
+    End Sub
+
+End Class
