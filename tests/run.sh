@@ -8,7 +8,7 @@ dotnet build tests/RestrictedGoodsPermit.Tests -nologo -v q || exit 1
 bin=tests/RestrictedGoodsPermit.Tests/bin/Debug/net48
 # The runner is copied beside the program so that My.Application.Info.DirectoryPath is the program's folder.
 cp -n ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/* "$bin/"
-mono "$bin/xunit.console.exe" "$bin/RestrictedGoodsPermit.Tests.dll" -parallel none -noshadow "$@" | tee "$bin/xunit.log"
+mono "$bin/xunit.console.exe" "$bin/RestrictedGoodsPermit.Tests.dll" -parallel none -noshadow -noappdomain "$@" | tee "$bin/xunit.log"
 code=${PIPESTATUS[0]}
 sed -n 's/.*Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\), Skipped: \([0-9]*\).*/\1 \2 \3 \4/p' "$bin/xunit.log" | tail -1 | {
   read -r total errors failed skipped || { echo "0 passed, 1 failed"; exit 1; }

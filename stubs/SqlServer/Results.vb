@@ -62,7 +62,8 @@ Public Class ResultColumn
 
     Public Sub WriteMeta(w As TdsWriter, browse As Boolean)
         w.I32(0)
-        Dim flags As Integer = If(Nullable, 1, 0) Or If(Base IsNot Nothing, 8, 0)   ' updatable: SqlClient reads (flags And &HB) >> 2
+        ' updatable (SqlClient reads (flags And &HB) >> 2); identity
+        Dim flags As Integer = If(Nullable, 1, 0) Or If(Base Is Nothing, 0, If(Base.IsIdentity, &H10, 8))
         If browse AndAlso Base IsNot Nothing AndAlso Base.IsKey Then flags = flags Or &H4000
         w.U16(flags)
         If Fixed Then

@@ -12,6 +12,7 @@ Public Class ColumnDef
     Public Scale As Integer
     Public Nullable As Boolean = True
     Public IsKey As Boolean
+    Public IsIdentity As Boolean
     Public ReadOnly Property IsText As Boolean
         Get
             Return Type.EndsWith("char")
@@ -56,16 +57,22 @@ Public Class Db
             Dim ddl As List(Of String) = db.ReadScript(File.ReadAllText(script))
             If Not File.Exists(db.FilePath) Then
                 Directory.CreateDirectory(DataDir)
-                Using c = db.Connect(), tr = c.BeginTransaction()
-                    For Each s In ddl
-                        Using cmd = c.CreateCommand()
-                            cmd.Transaction = tr
-                            cmd.CommandText = s
-                            cmd.ExecuteNonQuery()
-                        End Using
-                    Next
-                    tr.Commit()
-                End Using
+                Try
+                    Using c = db.Connect(), tr = c.BeginTransaction()
+                        For Each s In ddl
+                            Using cmd = c.CreateCommand()
+                                cmd.Transaction = tr
+                                cmd.CommandText = s
+                                cmd.ExecuteNonQuery()
+                            End Using
+                        Next
+                        tr.Commit()
+                    End Using
+                Catch
+                    SqliteConnection.ClearAllPools()
+                    File.Delete(db.FilePath)
+                    Throw
+                End Try
                 Console.WriteLine("created " & db.FilePath & " from " & script)
             End If
             Opened(name) = db
@@ -147,6 +154,8 @@ Public Class Db
                 ElseIf it(k).Is_("PRIMARY") Then
                     If cname IsNot Nothing Then td.PkName = cname
                     pk.Add(c.Name) : k += 2
+                ElseIf it(k).Is_("IDENTITY") Then
+                    c.IsIdentity = True : k += 1
                 ElseIf it(k).Is_("CONSTRAINT") Then
                     cname = it(k + 1).Text : k += 2
                 ElseIf it(k).Is_("DEFAULT") Then
@@ -171,7 +180,7 @@ Public Class Db
             Dim sb As New StringBuilder()
             sb.Append(Quote(c.Name)).Append(" "c)
             Select Case c.Type
-                Case "int", "bigint", "bit", "smallint", "tinyint" : sb.Append("INT")
+                Case "int", "bigint", "bit", "smallint", "tinyint" : sb.Append(If(c.IsIdentity, "INTEGER", "INT"))
                 Case "decimal", "numeric", "money" : sb.Append("NUMERIC")
                 Case "float", "real" : sb.Append("REAL")
                 Case "datetime", "date", "smalldatetime" : sb.Append("TEXT COLLATE SQLDT")
@@ -181,12 +190,21 @@ Public Class Db
             If c.IsText Then sb.Append(" CONSTRAINT ").Append(Quote("len_" & c.Name)).Append(" CHECK (length(rtrim(").Append(Quote(c.Name)).Append(", ' ')) <= ").Append(c.Length).Append(")"c)
             cols.Add(sb.ToString())
         Next
+        ' an IDENTITY column numbers itself as SQLite's INTEGER PRIMARY KEY
+        Dim ident As ColumnDef = td.Columns.Find(Function(x) x.IsIdentity)
+        If ident IsNot Nothing AndAlso (pk.Count = 0 OrElse (pk.Count = 1 AndAlso td.Column(pk(0)) Is ident)) Then
+            pk.Clear()
+            ident.IsKey = True : ident.Nullable = False
+            cols(td.Columns.IndexOf(ident)) &= " PRIMARY KEY AUTOINCREMENT"
+        ElseIf ident IsNot Nothing Then
+            ident.IsIdentity = False
+        End If
         For Each k In pk
             Dim c As ColumnDef = td.Column(k)
             c.IsKey = True : c.Nullable = False
         Next
         For i As Integer = 0 To td.Columns.Count - 1
-            If Not td.Columns(i).Nullable Then cols(i) &= " NOT NULL"
+            If Not td.Columns(i).Nullable AndAlso Not td.Columns(i).IsIdentity Then cols(i) &= " NOT NULL"
         Next
         If pk.Count > 0 Then cols.Add("CONSTRAINT " & Quote(td.PkName) & " PRIMARY KEY (" & String.Join(", ", pk.Select(Function(x) Quote(td.Column(x).Name))) & ")")
         Tables(td.Name) = td
@@ -256,7 +274,8 @@ Public Class Db
             If d.Year = 1 Then d = New DateTime(1900, 1, 1).Add(d.TimeOfDay)
             Return True
         End If
-        Return False
+        ' us_english: month/day/year
+        Return s.Contains("/") AndAlso DateTime.TryParse(s, CultureInfo.InvariantCulture, DateTimeStyles.None, d)
     End Function
 
     Public Shared Function FormatDate(d As DateTime) As String

@@ -131,9 +131,11 @@ Public Class Session
         w.Done(&HFE, If(failed, TdsWriter.DONE_ERROR, 0), 0, 0)
     End Sub
 
-    ' Runs the statements of a batch; writes their results; True when one failed (the rest are skipped).
+    ' Runs the statements of a batch and writes their results; True when one failed. A key, NULL or length
+    ' violation ends only its statement, as in SQL Server; any other error ends the batch.
     Private Function Execute(sql As String, ps As Dictionary(Of String, Param), w As TdsWriter, doneToken As Integer) As Boolean
         Dim statements As List(Of Statement) = Split(Tokenize(sql))
+        Dim failed As Boolean = False
         SyncLock db.Lock
             For Each st In statements
                 Dim verb As String = st.Verb
@@ -155,41 +157,47 @@ Public Class Session
                     For Each t In st.Tokens
                         If t.IsIdent AndAlso db.Tables.ContainsKey(t.Text) Then named.Add(t.Text)
                     Next
-                    Dim isText As Func(Of String, Boolean) =
+                    Dim kindOf As Func(Of String, Char) =
                         Function(n)
                             If n.StartsWith("@") Then
                                 Dim p As Param = Nothing
-                                Return ps.TryGetValue(n.ToLowerInvariant(), p) AndAlso p.IsText
+                                If Not ps.TryGetValue(n.ToLowerInvariant(), p) OrElse p.Value Is Nothing Then Return "?"c
+                                Return If(p.IsText, "T"c, "N"c)
                             End If
                             Dim c As ColumnDef = db.FindColumn(n, named)
-                            Return c IsNot Nothing AndAlso c.IsText
+                            Return If(c Is Nothing, "?"c, If(c.IsText, "T"c, "N"c))
                         End Function
                     If verb = "SELECT" Then
-                        Using cmd As SqliteCommand = Command(ToSqlite(st, isText), ps)
-                            RunSelect(cmd, w, doneToken)
+                        Using cmd As SqliteCommand = Command(ToSqlite(st, kindOf), ps)
+                            RunSelect(cmd, st, w, doneToken)
                         End Using
                     Else
                         Dim n As Integer
                         Try
-                            n = NonQuery(ToSqlite(st, isText), ps)
+                            n = NonQuery(ToSqlite(st, kindOf), ps)
                         Catch ex As SqliteException When verb = "UPDATE" AndAlso ex.Message.Contains("UNIQUE constraint failed")
-                            n = UpdateByMove(st, ps, isText)
+                            n = UpdateByMove(st, ps, kindOf)
                         End Try
                         Dim curCmd As Integer = If(verb = "INSERT", &HC3, If(verb = "DELETE", &HC4, If(verb = "UPDATE", &HC5, 0)))
                         w.Done(doneToken, TdsWriter.DONE_MORE Or If(curCmd <> 0, TdsWriter.DONE_COUNT, 0), curCmd, Math.Max(n, 0))
                     End If
                 Catch ex As Exception
+                    Dim terminated As Boolean = False
                     If TypeOf ex Is SqliteException Then
-                        WriteError(CType(ex, SqliteException), verb, w)
+                        terminated = WriteError(CType(ex, SqliteException), verb, w)
+                    ElseIf ex.Message.StartsWith("Must add values for the following parameters") Then
+                        Dim missing As Token = st.Tokens.Find(Function(t) t.Kind = TokKind.Param AndAlso Not ps.ContainsKey(t.Text.ToLowerInvariant()))
+                        w.Message(&HAA, 137, 2, 15, "Must declare the scalar variable """ & If(missing Is Nothing, "", missing.Text) & """.")
                     Else
                         w.Message(&HAA, 50000, 1, 16, ex.Message)
                     End If
                     w.Done(doneToken, TdsWriter.DONE_MORE Or TdsWriter.DONE_ERROR, 0, 0)
-                    Return True
+                    failed = True
+                    If Not terminated Then Exit For
                 End Try
             Next
         End SyncLock
-        Return False
+        Return failed
     End Function
 
     Private Function Command(text As String, ps As Dictionary(Of String, Param)) As SqliteCommand
@@ -209,7 +217,7 @@ Public Class Session
 
     ' SQL Server checks keys once the whole UPDATE is done (ItemNo = ItemNo + 1 over a range of items),
     ' SQLite row by row. So the rows are taken out, updated in a copy and put back.
-    Private Function UpdateByMove(st As Statement, ps As Dictionary(Of String, Param), isText As Func(Of String, Boolean)) As Integer
+    Private Function UpdateByMove(st As Statement, ps As Dictionary(Of String, Param), kindOf As Func(Of String, Char)) As Integer
         Dim tk As List(Of Token) = st.Tokens
         Dim setAt As Integer = -1, whereAt As Integer = tk.Count, depth As Integer = 0
         For i As Integer = 0 To tk.Count - 1
@@ -224,10 +232,10 @@ Public Class Session
         NonQuery("DROP TABLE IF EXISTS temp._moved", ps)
         NonQuery("SAVEPOINT moving", ps)
         Try
-            NonQuery(Compose(isText, "CREATE TEMP TABLE", moved, "AS SELECT * FROM", table, where), ps)
-            Dim n As Integer = NonQuery(Compose(isText, "DELETE FROM", table, where), ps)
-            NonQuery(Compose(isText, "UPDATE", moved, tk.GetRange(setAt, whereAt - setAt)), ps)
-            NonQuery(Compose(isText, "INSERT INTO", table, "SELECT * FROM", moved), ps)
+            NonQuery(Compose(kindOf, "CREATE TEMP TABLE", moved, "AS SELECT * FROM", table, where), ps)
+            Dim n As Integer = NonQuery(Compose(kindOf, "DELETE FROM", table, where), ps)
+            NonQuery(Compose(kindOf, "UPDATE", moved, tk.GetRange(setAt, whereAt - setAt)), ps)
+            NonQuery(Compose(kindOf, "INSERT INTO", table, "SELECT * FROM", moved), ps)
             NonQuery("RELEASE moving", ps)
             Return n
         Catch
@@ -240,7 +248,7 @@ Public Class Session
     End Function
 
     ' SQLite text from pieces: SQL text, tokens and token lists.
-    Private Shared Function Compose(isText As Func(Of String, Boolean), ParamArray parts As Object()) As String
+    Private Shared Function Compose(kindOf As Func(Of String, Char), ParamArray parts As Object()) As String
         Dim s As New Statement()
         For Each p In parts
             If TypeOf p Is String Then
@@ -251,11 +259,11 @@ Public Class Session
                 s.Tokens.AddRange(CType(p, List(Of Token)))
             End If
         Next
-        Return ToSqlite(s, isText)
+        Return ToSqlite(s, kindOf)
     End Function
 
     ' Writes the result set only once it is whole, so a failure leaves no half-written tokens.
-    Private Sub RunSelect(cmd As SqliteCommand, target As TdsWriter, doneToken As Integer)
+    Private Sub RunSelect(cmd As SqliteCommand, st As Statement, target As TdsWriter, doneToken As Integer)
         Dim w As New TdsWriter()
         Dim cols As New List(Of ResultColumn)
         Dim rows As New List(Of Object())
@@ -286,7 +294,8 @@ Public Class Session
                     cols.Add(c)
                 Else
                     ' SQL Server gives an expression without an alias no name
-                    If name.IndexOfAny("('|*+-/".ToCharArray()) >= 0 Then name = ""
+                    Dim given As String = name
+                    If Not st.Tokens.Exists(Function(t) t.IsIdent AndAlso Not t.Is_("NULL") AndAlso String.Equals(t.Text, given, StringComparison.OrdinalIgnoreCase)) Then name = ""
                     cols.Add(ResultColumn.FromValues(name, rows, i))
                 End If
             Next
@@ -330,7 +339,7 @@ Public Class Session
     End Sub
 
     ' SQLite's refusal as the SQL Server error the program looks for.
-    Private Sub WriteError(ex As SqliteException, verb As String, w As TdsWriter)
+    Private Function WriteError(ex As SqliteException, verb As String, w As TdsWriter) As Boolean
         Dim m As String = ex.Message
         Dim inner As String = m
         Dim q As Integer = m.IndexOf("'"c)
@@ -363,7 +372,8 @@ Public Class Session
             terminated = False
         End If
         If terminated Then w.Message(&HAB, 3621, 0, 0, "The statement has been terminated.")
-    End Sub
+        Return terminated
+    End Function
 
     ' One RPC parameter value (TYPE_INFO then the value), as the value SQLite binds.
     Private Function ReadValue(r As TdsReader, ByRef isText As Boolean) As Object

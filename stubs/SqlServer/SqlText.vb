@@ -151,8 +151,8 @@ Public Module SqlText
 
     Private ReadOnly TextFunctions As String() = {"ISNULL", "IFNULL", "COALESCE", "SUBSTRING", "SUBSTR", "UPPER", "LOWER", "LTRIM", "RTRIM", "REPLACE", "LEFT", "RIGHT", "TRIM"}
 
-    ' Rewrites one statement for SQLite. isText tells whether a column or @parameter name holds text.
-    Public Function ToSqlite(st As Statement, isText As Func(Of String, Boolean)) As String
+    ' Rewrites one statement for SQLite. kindOf tells what a column or @parameter holds (see LeftKind).
+    Public Function ToSqlite(st As Statement, kindOf As Func(Of String, Char)) As String
         Dim t As New List(Of Token)
         Dim src As List(Of Token) = st.Tokens
         Dim limit As String = Nothing
@@ -182,11 +182,13 @@ Public Module SqlText
             t.Add(tk)
             i += 1
         End While
+        t = NameColumns(t)
         RewriteCasts(t)
-        ' + between strings joins them
+        ' + joins strings when an operand is text and neither is a number (a number wins, as in SQL Server)
         For k As Integer = 1 To t.Count - 2
-            If t(k).Kind = TokKind.Op AndAlso t(k).Text = "+" AndAlso (LeftIsText(t, k - 1, isText) OrElse RightIsText(t, k + 1, isText)) Then
-                t(k) = New Token(TokKind.Op, "||")
+            If t(k).Kind = TokKind.Op AndAlso t(k).Text = "+" Then
+                Dim l As Char = LeftKind(t, k - 1, kindOf), r As Char = RightKind(t, k + 1, kindOf)
+                If (l = "T"c OrElse r = "T"c) AndAlso l <> "N"c AndAlso r <> "N"c Then t(k) = New Token(TokKind.Op, "||")
             End If
         Next
         Dim sb As New StringBuilder()
@@ -201,6 +203,37 @@ Public Module SqlText
         Next
         If limit IsNot Nothing Then sb.Append(" LIMIT ").Append(limit)
         Return sb.ToString()
+    End Function
+
+    ' A plain column in the outer select list is named as it is spelled there (SQL Server does; SQLite
+    ' would give the table's spelling): refno, d.INVDATE -> AS "refno", AS "INVDATE".
+    Private Function NameColumns(t As List(Of Token)) As List(Of Token)
+        If t.Count < 2 OrElse Not t(0).Is_("SELECT") Then Return t
+        Dim r As New List(Of Token) From {t(0)}
+        Dim start As Integer = 1, depth As Integer = 0
+        If t(1).Is_("DISTINCT") OrElse t(1).Is_("ALL") Then r.Add(t(1)) : start = 2
+        For j As Integer = start To t.Count
+            Dim ends As Boolean = j = t.Count OrElse (depth = 0 AndAlso ((t(j).Kind = TokKind.Op AndAlso t(j).Text = ",") OrElse t(j).Is_("FROM")))
+            If Not ends Then
+                If t(j).Kind = TokKind.Op AndAlso t(j).Text = "(" Then depth += 1
+                If t(j).Kind = TokKind.Op AndAlso t(j).Text = ")" Then depth -= 1
+                Continue For
+            End If
+            Dim item As List(Of Token) = t.GetRange(start, j - start)
+            r.AddRange(item)
+            Dim last As Token = If(item.Count > 0, item(item.Count - 1), Nothing)
+            If (item.Count = 1 OrElse (item.Count = 3 AndAlso item(0).IsIdent AndAlso item(1).Text = ".")) AndAlso last.IsIdent AndAlso Not last.Is_("NULL") Then
+                r.Add(New Token(TokKind.Word, "AS"))
+                r.Add(New Token(TokKind.Name, last.Text))
+            End If
+            If j = t.Count OrElse t(j).Is_("FROM") Then
+                r.AddRange(t.GetRange(j, t.Count - j))
+                Exit For
+            End If
+            r.Add(t(j))
+            start = j + 1
+        Next
+        Return r
     End Function
 
     Private Function Depth(t As List(Of Token)) As Integer
@@ -239,41 +272,45 @@ Public Module SqlText
             End Select
             t.RemoveRange(asAt, close - asAt)
             If fn IsNot Nothing Then
-                t.RemoveAt(i)
-                t(i) = New Token(TokKind.Word, fn & "(")
+                t(i) = New Token(TokKind.Word, fn)
             Else
                 t.Insert(asAt, New Token(TokKind.Word, "AS " & sqliteType))
             End If
         End While
     End Sub
 
-    Private Function LeftIsText(t As List(Of Token), k As Integer, isText As Func(Of String, Boolean)) As Boolean
+    ' What an operand of + holds: "T"c text, "N"c a number, "?"c not known.
+    Private Function LeftKind(t As List(Of Token), k As Integer, kindOf As Func(Of String, Char)) As Char
         Dim tk As Token = t(k)
-        If tk.Kind = TokKind.Str Then Return True
-        If tk.Kind = TokKind.Param OrElse tk.IsIdent Then Return isText(tk.Text)
+        If tk.Kind = TokKind.Str Then Return "T"c
+        If tk.Kind = TokKind.Num Then Return "N"c
+        If tk.Kind = TokKind.Param OrElse tk.IsIdent Then Return kindOf(tk.Text)
         If tk.Kind = TokKind.Op AndAlso tk.Text = ")" Then
             Dim d As Integer = 0
             For j As Integer = k To 0 Step -1
                 If t(j).Kind = TokKind.Op AndAlso t(j).Text = ")" Then d += 1
                 If t(j).Kind = TokKind.Op AndAlso t(j).Text = "(" Then
                     d -= 1
-                    If d = 0 Then Return j > 0 AndAlso t(j - 1).Kind = TokKind.Word AndAlso Array.IndexOf(TextFunctions, t(j - 1).Text.ToUpperInvariant()) >= 0
+                    If d > 0 Then Continue For
+                    If j > 0 AndAlso t(j - 1).Is_("CAST") Then Return If(t(k - 1).Text = "AS TEXT", "T"c, "N"c)
+                    Return If(j > 0 AndAlso t(j - 1).Kind = TokKind.Word AndAlso Array.IndexOf(TextFunctions, t(j - 1).Text.ToUpperInvariant()) >= 0, "T"c, "?"c)
                 End If
             Next
         End If
-        Return False
+        Return "?"c
     End Function
 
-    Private Function RightIsText(t As List(Of Token), k As Integer, isText As Func(Of String, Boolean)) As Boolean
+    Private Function RightKind(t As List(Of Token), k As Integer, kindOf As Func(Of String, Char)) As Char
         Dim tk As Token = t(k)
-        If tk.Kind = TokKind.Str Then Return True
-        If tk.Kind = TokKind.Param Then Return isText(tk.Text)
+        If tk.Kind = TokKind.Str Then Return "T"c
+        If tk.Kind = TokKind.Num Then Return "N"c
+        If tk.Kind = TokKind.Param Then Return kindOf(tk.Text)
         If tk.IsIdent Then
-            If k + 1 < t.Count AndAlso t(k + 1).Text = "(" Then Return Array.IndexOf(TextFunctions, tk.Text.ToUpperInvariant()) >= 0
-            If k + 2 < t.Count AndAlso t(k + 1).Text = "." AndAlso t(k + 2).IsIdent Then Return isText(t(k + 2).Text)
-            Return isText(tk.Text)
+            If k + 1 < t.Count AndAlso t(k + 1).Text = "(" Then Return If(Array.IndexOf(TextFunctions, tk.Text.ToUpperInvariant()) >= 0, "T"c, "?"c)
+            If k + 2 < t.Count AndAlso t(k + 1).Text = "." AndAlso t(k + 2).IsIdent Then Return kindOf(t(k + 2).Text)
+            Return kindOf(tk.Text)
         End If
-        Return False
+        Return "?"c
     End Function
 
 End Module

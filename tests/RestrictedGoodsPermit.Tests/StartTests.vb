@@ -4,7 +4,7 @@ Public Class StartTests
     Public Sub MainMenuOpensWithMainscreenListingTheReferences()
         Dim refNo = "T" & DateTime.Now.ToString("HHmmssfff")
         Ui.Start()
-        Ui.Db("insert into tblResGoodsControl(RefNo, INVNO, CompanyTaxNo, CompanyName, Status) values('" & refNo & "', 'INV-START', '0105555000123', 'Start Co', 'N')")
+        Ui.Db("insert into tblResGoodsControl(RefNo, INVNO, CompanyTaxNo, CompanyName, Status, ArrivalDate) values('" & refNo & "', 'INV-START', '0105555000123', 'Start Co', 'N', getdate())")
         Dim main = Ui.Start()
         Dim screen = Ui.Run(Function()
                                 main.CloseAllChildForm()
@@ -13,6 +13,7 @@ Public Class StartTests
                             End Function)
         Assert.IsType(Of RestrictedGoodsPermit.mainscreen)(screen)
         Dim refs = Ui.Run(Function() Ui.Ctl(Of ListView)(screen, "lsIMHeader").Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(2).Text).ToList())
+        Assert.Empty(Ui.Messages)
         Assert.Contains(refNo, refs)
     End Sub
 
