@@ -4,7 +4,7 @@
 set -uo pipefail
 cd "$(dirname "$0")/.."
 export MONO_IOMAP=all LANG=en_GB.UTF-8 LC_ALL=en_GB.UTF-8 RGP_DATA="${RGP_DATA:-$PWD/data}"
-dotnet build tests/RestrictedGoodsPermit.Tests -nologo -v q || exit 1
+dotnet build tests/RestrictedGoodsPermit.Tests -nologo -v q -clp:ErrorsOnly || exit 1
 bin=tests/RestrictedGoodsPermit.Tests/bin/Debug/net48
 # The runner is copied beside the program so that My.Application.Info.DirectoryPath is the program's folder.
 cp -n ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/* "$bin/"

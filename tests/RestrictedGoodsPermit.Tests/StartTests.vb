@@ -17,4 +17,21 @@ Public Class StartTests
         Assert.Contains(refNo, refs)
     End Sub
 
+    <Fact>
+    Public Sub EveryMenuItemOpensItsScreen()
+        Dim main = Ui.Start()
+        Dim items = Ui.Run(Function() main.MainMenuStrip.Items.Cast(Of ToolStripMenuItem)().SelectMany(Function(m) m.DropDownItems.Cast(Of ToolStripItem)()).ToList())
+        For Each item In items
+            Ui.ClearMessages()
+            Dim opened = Ui.Run(Function()
+                                    main.CloseAllChildForm()
+                                    item.PerformClick()
+                                    Return main.MdiChildren.Select(Function(f) f.GetType().Name).ToList()
+                                End Function)
+            Assert.Contains(CStr(item.Tag), opened)
+            Assert.Empty(Ui.Messages)
+        Next
+        Ui.Run(Sub() main.CloseAllChildForm())
+    End Sub
+
 End Class
