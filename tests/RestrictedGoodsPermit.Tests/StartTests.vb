@@ -6,6 +6,7 @@ Public Class StartTests
         Ui.Start()
         Ui.Db("insert into tblResGoodsControl(RefNo, INVNO, CompanyTaxNo, CompanyName, Status, ArrivalDate) values('" & refNo & "', 'INV-START', '0105555000123', 'Start Co', 'N', getdate())")
         Dim main = Ui.Start()
+        Ui.ClearMessages()
         Dim screen = Ui.Run(Function()
                                 main.CloseAllChildForm()
                                 main.mnuMainscreen.PerformClick()
