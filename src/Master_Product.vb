@@ -1272,7 +1272,7 @@ Public Class Master_Product
             ' FindItemWithText returns Nothing when no item matches. The .Index access then throws
             ' and the empty Catch leaves the selection unchanged.
             Dim idx As Integer = lst_Customer.FindItemWithText(bl).Index
-            If idx > 0 Then
+            If idx >= 0 Then
                 If Trim(bl) <> "" Then
                     Dim idxOld As Integer = lst_Customer.FindItemWithText(Trim(bl)).Index
                     lst_Customer.Items(idxOld).Selected = False
