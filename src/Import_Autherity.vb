@@ -191,6 +191,7 @@ Public Class Import_Autherity
                         str_namewebonline = "0" & str_namewebonline
                     End If
 
+                    strvalue = ""
                     Dim strChkTax As String = "select * from tblGOVTax where TaxID = '" & Replace(Trim(str_namewebonline), "'", "''") & "' "
                     SqlConn = Conn.OpenConnection("")
                     ds = Conn.SelectDataset(strChkTax, "tblGOVTax", SqlConn)

@@ -1198,7 +1198,9 @@ Public Class Import_Detail
             slstUpd = "Insert Into tblActivityLog(REFNO, INDICATOR, ITEM, DESCRIPT, USERNAME, LSTUpdate) "
             slstUpd &= "values('" & sReferenceNo & "','IMP','Muti','" & slog & "','" & sUserName & "',getdate())"
             Try
+                SqlConn = Conn.OpenConnection("")
                 Conn.Update_Insert_Delete_Data(slstUpd, SqlConn)
+                Conn.CloseConnection(SqlConn)
             Catch ex As Exception
 
             End Try

@@ -2,6 +2,12 @@ Imports RestrictedGoodsPermit.modGParam
 
 ''' <summary>Master_Product, Master_Customer and Master_GoodsLocation, opened from MainMenu.</summary>
 Public Class ProductCustomerTests
+    Implements IDisposable
+
+    ''' <summary>Leaves no message of these tests for the next test to see.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Ui.ClearMessages()
+    End Sub
 
     Private Shared Function Key(ByVal prefix As String) As String
         Return prefix & DateTime.Now.ToString("HHmmssfff")
@@ -40,9 +46,11 @@ Public Class ProductCustomerTests
                End Sub)
     End Sub
 
-    ''' <summary>A declaration header put in the table, opened from mainscreen's list as a user does (double-click).</summary>
-    Friend Shared Function OpenDeclaration(ByVal refNo As String, ByVal invNo As String, ByVal invDate As String, Optional ByVal taxNo As String = "0105555000123") As Form
-        Ui.Db("insert into tblResGoodsControl(RefNo, INVNO, INVDate, CompanyTaxNo, CompanyName, GOVCode, LicenseType, Status, ArrivalDate) values('" & refNo & "', '" & invNo & "', '" & invDate & "', '" & taxNo & "', 'Decl Co', 'FDA', '1', 'N', '" & invDate & "')")
+    ''' <summary>A declaration header put in the table, opened from mainscreen's list as a user does (double-click); itemSql puts its items in first; the agency must be in tblGOVTax for the form to load it.</summary>
+    Friend Shared Function OpenDeclaration(ByVal refNo As String, ByVal invNo As String, ByVal invDate As String, Optional ByVal taxNo As String = "0105555000123", Optional ByVal itemSql As String = Nothing, Optional ByVal gov As String = "FDA") As Form
+        If itemSql IsNot Nothing Then Ui.Db(itemSql)
+        If Ui.Db("select * from tblGOVTax where SName = '" & gov & "'").Rows.Count = 0 Then Ui.Db("insert into tblGOVTax(TaxID, SName, FNameTH) values('0994000158378', '" & gov & "', 'Agency " & gov & "')")
+        Ui.Db("insert into tblResGoodsControl(RefNo, INVNO, INVDate, CompanyTaxNo, CompanyName, GOVCode, LicenseType, Status, ArrivalDate) values('" & refNo & "', '" & invNo & "', '" & invDate & "', '" & taxNo & "', 'Decl Co', '" & gov & "', '1', 'N', '" & invDate & "')")
         Dim main = Ui.Start()
         Return Ui.Run(Function()
                           main.CloseAllChildForm()
@@ -211,7 +219,7 @@ Public Class ProductCustomerTests
     Public Sub GoodsLocationSearchShowAndPickForADeclaration()
         Dim code = Key("GP").Substring(0, 11)
         Ui.Db("insert into tblLocationGoods(LocationCode, LocationName, Adress, PostCode, Fax) values('" & code & "', 'Picked " & code & "', '5 Soi', '10110', '029999999')")
-        Dim decl = OpenDeclaration(code, "INV-" & code, "2026-03-05")
+        Dim decl = OpenDeclaration(code, "INV-" & code, "2026-03-05", gov:="OAEP")
         Ui.OnDialog("Master_GoodsLocation", Sub(f)
                                                 Ui.Ctl(Of TextBox)(f, "txt_carCode").Text = code
                                                 Ui.Ctl(Of Button)(f, "btn_list").PerformClick()
