@@ -46,7 +46,11 @@ Public Class ProductCustomerTests
                End Sub)
     End Sub
 
-    ''' <summary>A declaration header put in the table, opened from mainscreen's list as a user does (double-click); itemSql puts its items in first; the agency must be in tblGOVTax for the form to load it.</summary>
+    ''' <summary>
+    ''' A declaration header put in the table and opened from mainscreen's list as a user does
+    ''' (double-click). itemSql puts its items in first. The agency must be in tblGOVTax, or the form
+    ''' stops loading the declaration at that lookup.
+    ''' </summary>
     Friend Shared Function OpenDeclaration(ByVal refNo As String, ByVal invNo As String, ByVal invDate As String, Optional ByVal taxNo As String = "0105555000123", Optional ByVal itemSql As String = Nothing, Optional ByVal gov As String = "FDA") As Form
         If itemSql IsNot Nothing Then Ui.Db(itemSql)
         If Ui.Db("select * from tblGOVTax where SName = '" & gov & "'").Rows.Count = 0 Then Ui.Db("insert into tblGOVTax(TaxID, SName, FNameTH) values('0994000158378', '" & gov & "', 'Agency " & gov & "')")
