@@ -209,7 +209,7 @@ Public Class Master_Autherity
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
         If Me.DG_Transpot.SelectedRows.Count > 0 Then
             For i As Integer = Me.DG_Transpot.SelectedRows.Count - 1 To 0 Step -1
-                Me.DG_Transpot.Rows.Remove(Me.DG_Transpot.SelectedRows(i))
+                CType(Me.DG_Transpot.SelectedRows(i).DataBoundItem, DataRowView).Delete() ' Mono's Rows.Remove drops only the grid row, not the bound one
 
             Next
         End If
@@ -382,7 +382,8 @@ Public Class Master_Autherity
             ds = Conn.SelectDataset(strSshowTF, "tblGOVTax", SqlConn)
             dt = ds.Tables("tblGOVTax")
             For Each dr In dt.Rows
-                DG_Transpot.Rows(e.RowIndex).Cells(1).Value = dr("TaxID").ToString()
+                ' Mono raises CellValueChanged again for this write, so an unchanged value is not written again.
+                If DG_Transpot.Rows(e.RowIndex).Cells(1).Value.ToString() <> dr("TaxID").ToString() Then DG_Transpot.Rows(e.RowIndex).Cells(1).Value = dr("TaxID").ToString()
             Next
         End If
 

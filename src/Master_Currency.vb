@@ -203,7 +203,7 @@ Public Class Master_Currency
 
         ' On a bound grid, removing a row marks its DataRow as deleted, so the next save issues a
         ' DELETE for it.
-        DG_Currency.Rows.Remove(DG_Currency.CurrentRow)
+        CType(DG_Currency.CurrentRow.DataBoundItem, DataRowView).Delete() ' Mono's Rows.Remove drops only the grid row, not the bound one
 
 
     End Sub

@@ -206,7 +206,7 @@ Public Class Master_Currency_IM
 
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
         ' Removing a bound row marks it deleted, so the next save issues a DELETE for it.
-        DG_Currency.Rows.Remove(DG_Currency.CurrentRow)
+        CType(DG_Currency.CurrentRow.DataBoundItem, DataRowView).Delete() ' Mono's Rows.Remove drops only the grid row, not the bound one
     End Sub
 
     Private Sub btn_Csave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Csave.Click

@@ -64,7 +64,7 @@ Public Class Master_Govtax
 
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
         ' Only marks the bound row. The database changes when Save is pressed.
-        DG_Transpot.Rows.Remove(DG_Transpot.CurrentRow)
+        CType(DG_Transpot.CurrentRow.DataBoundItem, DataRowView).Delete() ' Mono's Rows.Remove drops only the grid row, not the bound one
     End Sub
 
     Private Sub btn_Csave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Csave.Click

@@ -72,7 +72,7 @@ Public Class Master_Manager
 
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
         ' Removing a bound row only marks it deleted in sSQLrec. The database row goes on Save.
-        Me.DG_Transpot.Rows.Remove(Me.DG_Transpot.CurrentRow)
+        CType(Me.DG_Transpot.CurrentRow.DataBoundItem, DataRowView).Delete() ' Mono's Rows.Remove drops only the grid row, not the bound one
     End Sub
 
     Private Sub btn_Csave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Csave.Click

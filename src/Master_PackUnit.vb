@@ -139,7 +139,7 @@ Public Class Master_PackUnit
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
 
         ' The bound row is only removed from the DataSet. The database changes on Save.
-        DG_Unit.Rows.Remove(DG_Unit.CurrentRow)
+        CType(DG_Unit.CurrentRow.DataBoundItem, DataRowView).Delete() ' Mono's Rows.Remove drops only the grid row, not the bound one
     End Sub
 
     Private Sub btn_Csave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Csave.Click

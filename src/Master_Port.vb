@@ -254,7 +254,7 @@ Public Class Master_Port
 
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
         ' On a bound grid this marks the row deleted, so Save sends a DELETE for it.
-        DG_RTCPort.Rows.Remove(DG_RTCPort.CurrentRow)
+        CType(DG_RTCPort.CurrentRow.DataBoundItem, DataRowView).Delete() ' Mono's Rows.Remove drops only the grid row, not the bound one
     End Sub
 
     Private Sub btn_Csave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Csave.Click

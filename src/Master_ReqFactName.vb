@@ -57,7 +57,7 @@ Public Class Master_ReqFactName
 
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
         ' Removing a bound row only marks it deleted. The database row goes on Save.
-        DG_Transpot.Rows.Remove(DG_Transpot.CurrentRow)
+        CType(DG_Transpot.CurrentRow.DataBoundItem, DataRowView).Delete() ' Mono's Rows.Remove drops only the grid row, not the bound one
     End Sub
 
     Private Sub btn_Csave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Csave.Click

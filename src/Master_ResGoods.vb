@@ -237,7 +237,7 @@ Public Class Master_ResGoods
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
         ' On a bound grid this changes only the DataSet; the database row is removed when Save is
         ' clicked.
-        DG_RTCPort.Rows.Remove(DG_RTCPort.CurrentRow)
+        CType(DG_RTCPort.CurrentRow.DataBoundItem, DataRowView).Delete() ' Mono's Rows.Remove drops only the grid row, not the bound one
     End Sub
 
     Private Sub btn_Csave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Csave.Click

@@ -102,7 +102,7 @@ Public Class Master_Shedno
     End Sub
 
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
-        DG_RTCShed.Rows.Remove(DG_RTCShed.CurrentRow)
+        CType(DG_RTCShed.CurrentRow.DataBoundItem, DataRowView).Delete() ' Mono's Rows.Remove drops only the grid row, not the bound one
     End Sub
 
     Private Sub btn_Csave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Csave.Click

@@ -419,7 +419,7 @@ Public Class Master_Statistic
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
         ' This removes the row from the bound table only. The database changes when Save is
         ' pressed.
-        Me.DG_Country.Rows.Remove(Me.DG_Country.CurrentRow)
+        CType(Me.DG_Country.CurrentRow.DataBoundItem, DataRowView).Delete() ' Mono's Rows.Remove drops only the grid row, not the bound one
     End Sub
 
     Private Sub btn_Csave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Csave.Click

@@ -304,7 +304,7 @@ Public Class Master_Tariff
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
         ' On the bound grid this marks the row deleted in sSQLrec. The database changes only when
         ' Save is pressed.
-        DG_Country.Rows.Remove(DG_Country.CurrentRow)
+        CType(DG_Country.CurrentRow.DataBoundItem, DataRowView).Delete() ' Mono's Rows.Remove drops only the grid row, not the bound one
     End Sub
 
     Private Sub btn_Csave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Csave.Click

@@ -141,7 +141,7 @@ Public Class Master_country
 
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
         ' On a bound row this marks the DataRow deleted, so the next save removes it.
-        DG_Country.Rows.Remove(DG_Country.CurrentRow)
+        CType(DG_Country.CurrentRow.DataBoundItem, DataRowView).Delete() ' Mono's Rows.Remove drops only the grid row, not the bound one
     End Sub
 
  

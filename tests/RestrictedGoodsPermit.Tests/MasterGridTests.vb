@@ -1,0 +1,136 @@
+Imports RestrictedGoodsPermit
+
+''' <summary>
+''' The master grid screens (issue 11): list a table in a DataGridView, add, change and delete rows,
+''' Save through SqlCommandBuilder, Close back to mainscreen.
+''' </summary>
+Public Class MasterGridTests
+
+    Private Shared ReadOnly Rnd As New Random()
+
+    ''' <summary>A code of n characters unique enough for one test run (letters only).</summary>
+    Private Shared Function Code(ByVal n As Integer) As String
+        SyncLock Rnd
+            Return "Z" & New String(Enumerable.Range(1, n - 1).Select(Function(i) ChrW(AscW("A"c) + Rnd.Next(26))).ToArray())
+        End SyncLock
+    End Function
+
+    Private Shared Function Grid(ByVal frm As Control) As DataGridView
+        Dim g = frm.Controls.OfType(Of DataGridView)().FirstOrDefault()
+        If g IsNot Nothing Then Return g
+        Return frm.Controls.Cast(Of Control)().Select(Function(c) Grid(c)).FirstOrDefault(Function(c) c IsNot Nothing)
+    End Function
+
+    ''' <summary>The grid row whose cell bound to col holds value, or Nothing.</summary>
+    Private Shared Function FindRow(ByVal g As DataGridView, ByVal col As String, ByVal value As String) As DataGridViewRow
+        Dim c = g.Columns.Cast(Of DataGridViewColumn)().First(Function(x) x.DataPropertyName = col OrElse x.Name = col)
+        Return g.Rows.Cast(Of DataGridViewRow)().FirstOrDefault(Function(r) Not r.IsNewRow AndAlso Trim(CStr(If(IsDBNull(r.Cells(c.Index).Value), "", r.Cells(c.Index).Value))) = value)
+    End Function
+
+    ''' <summary>Types a value into a cell of the grid and leaves the row, as a user would.</summary>
+    Private Shared Sub SetCell(ByVal g As DataGridView, ByVal row As DataGridViewRow, ByVal col As String, ByVal value As Object)
+        Dim c = g.Columns.Cast(Of DataGridViewColumn)().First(Function(x) x.DataPropertyName = col AndAlso x.Visible)
+        g.CurrentCell = row.Cells(c.Index)
+        row.Cells(c.Index).Value = value
+        g.EndEdit()
+        g.BindingContext(g.DataSource).EndCurrentEdit()
+    End Sub
+
+    ''' <summary>Adds a row to the grid's table, as the grid's new-row line does once a user leaves it.</summary>
+    Private Shared Sub AddRow(ByVal g As DataGridView, ByVal values As Object())
+        Dim dt As DataTable = If(TypeOf g.DataSource Is DataTable, g.DataSource, CType(g.DataSource, DataView).Table)
+        dt.Rows.Add(values)
+    End Sub
+
+    Private Shared Sub SelectRow(ByVal g As DataGridView, ByVal row As DataGridViewRow)
+        g.ClearSelection()
+        g.CurrentCell = row.Cells(g.Columns.Cast(Of DataGridViewColumn)().First(Function(c) c.Visible).Index)
+        row.Selected = True
+    End Sub
+
+    Private Shared Function Sql(ByVal v As Object) As String
+        If TypeOf v Is Date Then Return "'" & CDate(v).ToString("yyyy-MM-dd HH:mm:ss") & "'"
+        If TypeOf v Is Decimal Then Return CDec(v).ToString(Globalization.CultureInfo.InvariantCulture)
+        Return "'" & CStr(v) & "'"
+    End Function
+
+    ' screen, reference database?, table, columns in table order, key column count,
+    ' function giving a fresh row from the agency code, the column to change and its new value
+    Public Shared ReadOnly Property Screens As IEnumerable(Of Object())
+        Get
+            Dim d1 = New Date(2024, 1, 1), d2 = New Date(2024, 6, 30)
+            Return {
+                New Object() {"Master_Unit", False, "tblUnit", "UnitCode,UnitName", 1, New Func(Of String, Object())(Function(g) {Code(3), "Unit " & g}), "UnitName", "Changed"},
+                New Object() {"Master_Autherity", False, "tblAuthority", "GOVCode,LicenseIssue,LicenseNo,TaxNo,GroupName", 0, New Func(Of String, Object())(Function(g) {g, "T" & g, "L" & Code(8), "C" & g, "Group " & g}), "GroupName", "Changed"},
+                New Object() {"Master_Broker", False, "tblBroker", "Broker_tax_no,Broker_branch,BrokerName", 0, New Func(Of String, Object())(Function(g) {Code(13), "00000", "Broker " & g}), "BrokerName", "Changed"},
+                New Object() {"Master_country", False, "tblCountry", "CountryCode,CountryName", 1, New Func(Of String, Object())(Function(g) {Code(2), "Land " & g}), "CountryName", "Changed"},
+                New Object() {"Master_Currency", False, "tblCurrency", "CurrencyCountryCode,BaseCurrency,BathCurrency,StartDate,EndDate", 0, New Func(Of String, Object())(Function(g) {Code(3), 1D, 35.5D, d1, d2}), "BathCurrency", 36.25D},
+                New Object() {"Master_Currency_IM", False, "tblCurrencyIM", "CurrencyCountryCode,BaseCurrency,BathCurrency,StartDate,EndDate", 0, New Func(Of String, Object())(Function(g) {Code(3), 1D, 35.5D, d1, d2}), "BathCurrency", 36.25D},
+                New Object() {"Master_Govtax", False, "tblGOVTax", "TaxID,SName,FNameTH,FNameEN", 0, New Func(Of String, Object())(Function(g) {"T" & g, Code(10), "Gov " & g, "Gov EN " & g}), "FNameEN", "Changed"},
+                New Object() {"Master_Manager", False, "tblPersonal", "PersonalID,PersonalName,FlagInform", 1, New Func(Of String, Object())(Function(g) {Code(13), "Person " & g, "N"}), "PersonalName", "Changed"},
+                New Object() {"Master_Measurement", False, "tblMeasurement", "ProductID,Volumn,VolumnUnit", 1, New Func(Of String, Object())(Function(g) {Code(12), 2.5D, "LTR"}), "VolumnUnit", "KGM"},
+                New Object() {"Master_PackUnit", False, "tblPackUnit", "UnitCode,UnitName", 1, New Func(Of String, Object())(Function(g) {Code(3), "Pack " & g}), "UnitName", "Changed"},
+                New Object() {"Master_Port", False, "tblCtrlAgentPort", "GOVCode,Portcode,FName", 0, New Func(Of String, Object())(Function(g) {g, Code(4), "Port " & g}), "FName", "Changed"},
+                New Object() {"Master_ReqFactName", False, "tblReqFactName", "GOVCode,ReqFactName", 0, New Func(Of String, Object())(Function(g) {g, "Fact " & Code(6)}), Nothing, Nothing},
+                New Object() {"Master_ResGoods", False, "tblRestrictedGoods", "GOVCode,RestrictedGoodsCode,RestrictedGoodsDesc", 0, New Func(Of String, Object())(Function(g) {g, Code(8), "Goods " & g}), "RestrictedGoodsDesc", "Changed"},
+                New Object() {"Master_Shedno", False, "port_lodgement", "lodgement_code,lodgement_name", 1, New Func(Of String, Object())(Function(g) {Code(4), "Shed " & g}), "lodgement_name", "Changed"},
+                New Object() {"Master_Statistic", True, "REFTRS", "TAR_CL,TAR_ST,THAIDESCR,ENGDESCR,G_UNIT", 0, New Func(Of String, Object())(Function(g) {Code(12), "001", "Stat " & g, "Stat EN " & g, "KGM"}), "ENGDESCR", "Changed"},
+                New Object() {"Master_Tariff", True, "REFTRC", "TAR_CL,THAIDESCR,ENGDESCR", 1, New Func(Of String, Object())(Function(g) {Code(12), "Tariff " & g, "Tariff EN " & g}), "ENGDESCR", "Changed"}
+            }
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Every screen lists its table; a row added, a row changed and a row deleted in the grid are so
+    ''' in the table after Save.
+    ''' </summary>
+    <Theory>
+    <MemberData(NameOf(Screens))>
+    Public Sub ScreenListsAndSavesAddChangeDelete(ByVal screen As String, ByVal ref As Boolean, ByVal table As String, ByVal cols As String, ByVal keys As Integer, ByVal newRow As Func(Of String, Object()), ByVal changeCol As String, ByVal changeVal As Object)
+        Ui.Start()
+        Dim cs = If(ref, modGParam.StrEzyConn, Nothing)
+        ' The government agency and company the combo columns of Authority, Port and Restricted goods offer.
+        Dim gov = Code(10)
+        Ui.Db("insert into tblGOVTax(TaxID, SName, FNameTH) values('T" & gov & "', '" & gov & "', 'Agency " & gov & "')")
+        Ui.Db("insert into tblCustomer(CustomerCode, CustomerName, Company_tax_no) values('C" & gov & "', 'Company " & gov & "', 'C" & gov & "')")
+        Dim colList = cols.Split(","c)
+        Dim a = newRow(gov), b = newRow(gov), n = newRow(gov)
+        For Each r In {a, b}
+            Ui.Db("insert into " & table & "(" & cols & ") values(" & String.Join(",", r.Select(Function(v) Sql(v))) & ")", cs)
+        Next
+        ' The key column that tells the rows apart.
+        Dim k = Enumerable.Range(0, colList.Length).First(Function(i) Not Equals(a(i), b(i)))
+        Dim frm = Ui.OpenScreen(screen)
+        Ui.ClearMessages()
+        Ui.Run(Sub()
+                   Dim g = Grid(frm)
+                   Assert.NotNull(FindRow(g, colList(k), CStr(a(k))))
+                   AddRow(g, ToTableRow(g, colList, n))
+                   If changeCol IsNot Nothing Then SetCell(g, FindRow(g, colList(k), CStr(a(k))), changeCol, changeVal)
+                   SelectRow(g, FindRow(g, colList(k), CStr(b(k))))
+               End Sub)
+        Ui.Click(frm, "btn_Cdel")
+        Ui.Click(frm, "btn_Csave")
+        Assert.Equal({"Update Success"}, Ui.Messages)
+        Dim where = Function(r As Object()) " where " & colList(k) & " = " & Sql(r(k))
+        Assert.Equal(1, Ui.Db("select * from " & table & where(n), cs).Rows.Count)
+        Assert.Equal(0, Ui.Db("select * from " & table & where(b), cs).Rows.Count)
+        If changeCol IsNot Nothing Then Assert.Equal(changeVal, (Ui.Db("select " & changeCol & " from " & table & where(a), cs).Rows(0)(0)))
+        ' Close goes back to mainscreen; the screen opened again lists the saved rows.
+        Ui.Click(frm, "btn_close")
+        Assert.True(Ui.Run(Function() frm.IsDisposed))
+        frm = Ui.OpenScreen(screen)
+        Ui.Run(Sub()
+                   Assert.NotNull(FindRow(Grid(frm), colList(k), CStr(n(k))))
+                   Assert.Null(FindRow(Grid(frm), colList(k), CStr(b(k))))
+               End Sub)
+        Ui.Run(Sub() frm.Close())
+    End Sub
+
+    ''' <summary>The new row's values in the order of the grid's table columns.</summary>
+    Private Shared Function ToTableRow(ByVal g As DataGridView, ByVal colList As String(), ByVal values As Object()) As Object()
+        Dim dt As DataTable = g.DataSource
+        Return dt.Columns.Cast(Of DataColumn)().Select(Function(c) If(Array.IndexOf(colList, c.ColumnName) >= 0, values(Array.IndexOf(colList, c.ColumnName)), DBNull.Value)).ToArray()
+    End Function
+
+End Class
