@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.IO.Compression
 Imports RestrictedGoodsPermit
 
 ''' <summary>
@@ -82,6 +81,63 @@ Public Class MasterImportTests
             Next
         Next
         Ui.Run(Sub() frm.Close())
+    End Sub
+
+    ' The zip is made with System.IO.Compression.FileSystem's ZipFile, loaded by name (the test project has no reference to it).
+    Private Shared Sub PutZip(ByVal name As String, ByVal lines As IEnumerable(Of String))
+        Dim dir = Path.Combine(Environment.GetEnvironmentVariable("RGP_DATA"), name)
+        Directory.CreateDirectory(dir)
+        File.WriteAllLines(Path.Combine(dir, name & ".TXT"), lines)
+        Dim zipPath = Path.Combine(Files, name & ".ZIP")
+        If File.Exists(zipPath) Then File.Delete(zipPath)
+        Dim zipFile = Reflection.Assembly.Load("System.IO.Compression.FileSystem, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089").GetType("System.IO.Compression.ZipFile")
+        zipFile.GetMethod("CreateFromDirectory", {GetType(String), GetType(String)}).Invoke(Nothing, {dir, zipPath})
+    End Sub
+
+    Private Shared Sub ImportFromServer(ByVal screen As String)
+        Dim frm = Ui.OpenScreen(screen)
+        Ui.ClearMessages()
+        Ui.Click(frm, "btn_Import")
+        Assert.Equal({"Import Data Sucessful"}, Ui.Messages)
+        Ui.Run(Sub() frm.Close())
+    End Sub
+
+    ''' <summary>REFTRS.ZIP is downloaded, unzipped and loaded into REFTRS; select_tariff then finds the codes.</summary>
+    <Fact>
+    Public Sub StatisticImportLoadsREFTRSFromTheServerZip()
+        StartWithDownloadUrl()
+        Dim tar = Code(12)
+        PutZip("REFTRS", {tar & "001" & ("Thai " & tar).PadRight(256) & ("Stat of " & tar).PadRight(256) & "KGM" & "ANN1".PadRight(10) & "20240101" & "20240101" & "99999999",
+                          tar & "002" & "Thai 2".PadRight(256) & ("Second of " & tar).PadRight(256) & "LTR" & "ANN2".PadRight(10) & "20240102" & "20240102" & "20251231"})
+        ImportFromServer("Master_Statistic")
+        Dim rows = Ui.Db("select TAR_ST, ENGDESCR, G_UNIT, FIN_DATE from REFTRS where TAR_CL = '" & tar & "' order by TAR_ST", modGParam.StrEzyConn)
+        Assert.Equal({"001", "002"}, rows.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("TAR_ST"))))
+        Assert.Equal("Second of " & tar, CStr(rows.Rows(1)("ENGDESCR")))
+        Assert.Equal(New Date(2025, 12, 31), CDate(rows.Rows(1)("FIN_DATE")))
+        ' Master_Product's tariff button opens select_tariff, which lists REFTRS.
+        Dim found As New List(Of String)
+        Ui.OnDialog("select_tariff", Sub(dlg)
+                                         Ui.Ctl(Of TextBox)(dlg, "txtTarrCode").Text = tar
+                                         Ui.Ctl(Of Button)(dlg, "btnSearch").PerformClick()
+                                         found.AddRange(Ui.Ctl(Of ListView)(dlg, "lst_tariff").Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text & "/" & i.SubItems(2).Text))
+                                         Ui.Ctl(Of Button)(dlg, "btn_cancel").PerformClick()
+                                     End Sub)
+        Dim product = Ui.OpenScreen("Master_Product")
+        Ui.Click(product, "bttariff")
+        Ui.Run(Sub() product.Close())
+        Assert.Equal({tar & "/001", tar & "/002"}, found)
+    End Sub
+
+    ''' <summary>REFTRC.ZIP is downloaded, unzipped and loaded into REFTRC.</summary>
+    <Fact>
+    Public Sub TariffImportLoadsREFTRCFromTheServerZip()
+        StartWithDownloadUrl()
+        Dim tar = Code(12)
+        PutZip("REFTRC", {tar & ("Thai " & tar).PadRight(3000) & ("Tariff of " & tar).PadRight(3000) & "20240101" & "99999999"})
+        ImportFromServer("Master_Tariff")
+        Dim rows = Ui.Db("select ENGDESCR, STR_DATE, FIN_DATE from REFTRC where TAR_CL = '" & tar & "'", modGParam.StrEzyConn)
+        Assert.Equal("Tariff of " & tar, CStr(rows.Rows.Cast(Of DataRow)().Single()("ENGDESCR")))
+        Assert.Equal(New Date(2999, 12, 31), CDate(rows.Rows(0)("FIN_DATE")))
     End Sub
 
 End Class
