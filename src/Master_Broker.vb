@@ -130,7 +130,7 @@ Public Class Master_Broker
         Call Set_DataGrid()
     End Sub
 
-    Private Sub btSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btSearch.Click
         gbSearch.Visible = True
     End Sub
 

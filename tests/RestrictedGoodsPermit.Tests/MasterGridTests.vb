@@ -133,4 +133,49 @@ Public Class MasterGridTests
         Return dt.Columns.Cast(Of DataColumn)().Select(Function(c) If(Array.IndexOf(colList, c.ColumnName) >= 0, values(Array.IndexOf(colList, c.ColumnName)), DBNull.Value)).ToArray()
     End Function
 
+    ''' <summary>
+    ''' Master_Unit: a row added and saved is there when the screen is opened again; the same code
+    ''' again, a missing code and a name too long each give their message and save nothing.
+    ''' </summary>
+    <Fact>
+    Public Sub UnitSaveErrorsGiveTheirMessages()
+        Ui.Start()
+        Dim unit = Code(3)
+        Dim frm = Ui.OpenScreen("Master_Unit")
+        Ui.ClearMessages()
+        Ui.Run(Sub() AddRow(Grid(frm), {unit, "Unit " & unit}))
+        Ui.Click(frm, "btn_Csave")
+        Ui.Click(frm, "btn_close")
+        frm = Ui.OpenScreen("Master_Unit")
+        Ui.Run(Sub() Assert.NotNull(FindRow(Grid(frm), "UnitCode", unit)))
+        For Each bad In {New Object() {unit, "Again"}, New Object() {DBNull.Value, "No code"}, New Object() {Code(3), New String("X"c, 36)}}
+            Ui.Run(Sub() AddRow(Grid(frm), bad))
+            Ui.Click(frm, "btn_Csave")
+        Next
+        Assert.Equal({"Update Success", "มีข้อมูล Duplicate ไม่สามารถบันทึกได้", "ป้อนข้อมูลไม่ครบ ไม่สามารถบันทึกได้", "Field ข้อมูลที่่ป้อน มีขนาดเกินกว่า ฐานข้อมูลกำหนด ไม่สามารถบันทึกได้"}, Ui.Messages)
+        Assert.Equal("Unit " & unit, CStr(Ui.Db("select UnitName from tblUnit where UnitCode = '" & unit & "'").Rows(0)(0)))
+        Ui.Run(Sub() frm.Close())
+    End Sub
+
+    ''' <summary>Master_Broker's Search button opens the search box, which finds a broker by name.</summary>
+    <Fact>
+    Public Sub BrokerSearchFindsByName()
+        Ui.Start()
+        Dim tax = Code(13)
+        Ui.Db("insert into tblBroker(Broker_tax_no, Broker_branch, BrokerName) values('" & tax & "', '00000', 'Searched " & tax & "')")
+        Dim frm = Ui.OpenScreen("Master_Broker")
+        Ui.Click(frm, "btSearch")
+        Ui.Run(Sub()
+                   Assert.True(Ui.Ctl(Of GroupBox)(frm, "gbSearch").Visible)
+                   Ui.Ctl(Of ComboBox)(frm, "cbSearch").Text = "BrokerName"
+                   Ui.Ctl(Of TextBox)(frm, "txSearch").Text = "searched " & tax
+               End Sub)
+        Ui.Click(frm, "btSearchGB")
+        Ui.Run(Sub()
+                   Dim g = Grid(frm)
+                   Assert.Equal(tax, CStr(g.Rows(g.CurrentCell.RowIndex).DataBoundItem("Broker_tax_no")))
+                   frm.Close()
+               End Sub)
+    End Sub
+
 End Class
