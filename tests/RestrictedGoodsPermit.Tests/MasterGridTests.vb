@@ -125,6 +125,7 @@ Public Class MasterGridTests
                    Assert.Null(FindRow(Grid(frm), colList(k), CStr(b(k))))
                End Sub)
         Ui.Run(Sub() frm.Close())
+        Ui.ClearMessages()
     End Sub
 
     ''' <summary>The new row's values in the order of the grid's table columns.</summary>
@@ -155,6 +156,7 @@ Public Class MasterGridTests
         Assert.Equal({"Update Success", "มีข้อมูล Duplicate ไม่สามารถบันทึกได้", "ป้อนข้อมูลไม่ครบ ไม่สามารถบันทึกได้", "Field ข้อมูลที่่ป้อน มีขนาดเกินกว่า ฐานข้อมูลกำหนด ไม่สามารถบันทึกได้"}, Ui.Messages)
         Assert.Equal("Unit " & unit, CStr(Ui.Db("select UnitName from tblUnit where UnitCode = '" & unit & "'").Rows(0)(0)))
         Ui.Run(Sub() frm.Close())
+        Ui.ClearMessages()
     End Sub
 
     ''' <summary>Master_Broker's Search button opens the search box, which finds a broker by name.</summary>
@@ -176,6 +178,7 @@ Public Class MasterGridTests
                    Assert.Equal(tax, CStr(g.Rows(g.CurrentCell.RowIndex).DataBoundItem("Broker_tax_no")))
                    frm.Close()
                End Sub)
+        Ui.ClearMessages()
     End Sub
 
 End Class

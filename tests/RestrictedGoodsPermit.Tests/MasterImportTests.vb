@@ -81,6 +81,7 @@ Public Class MasterImportTests
             Next
         Next
         Ui.Run(Sub() frm.Close())
+        Ui.ClearMessages()
     End Sub
 
     ' The zip is made with System.IO.Compression.FileSystem's ZipFile, loaded by name (the test project has no reference to it).
@@ -100,6 +101,7 @@ Public Class MasterImportTests
         Ui.Click(frm, "btn_Import")
         Assert.Equal({"Import Data Sucessful"}, Ui.Messages)
         Ui.Run(Sub() frm.Close())
+        Ui.ClearMessages()
     End Sub
 
     ''' <summary>REFTRS.ZIP is downloaded, unzipped and loaded into REFTRS; select_tariff then finds the codes.</summary>
@@ -125,6 +127,7 @@ Public Class MasterImportTests
         Dim product = Ui.OpenScreen("Master_Product")
         Ui.Click(product, "bttariff")
         Ui.Run(Sub() product.Close())
+        Ui.ClearMessages()
         Assert.Equal({tar & "/001", tar & "/002"}, found)
     End Sub
 
