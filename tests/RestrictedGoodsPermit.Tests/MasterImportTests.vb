@@ -1,0 +1,146 @@
+Imports System.IO
+Imports RestrictedGoodsPermit
+
+''' <summary>
+''' The master-data imports from the reference files (issue 6): from a chosen file, or downloaded
+''' from sURL (the file server stand-in serving $RGP_DATA/files) when none is chosen.
+''' </summary>
+Public Class MasterImportTests
+
+    Private Shared ReadOnly Rnd As New Random()
+
+    Private Shared Function Code(ByVal n As Integer) As String
+        SyncLock Rnd
+            Return "Y" & New String(Enumerable.Range(1, n - 1).Select(Function(i) ChrW(AscW("A"c) + Rnd.Next(26))).ToArray())
+        End SyncLock
+    End Function
+
+    Private Shared ReadOnly Property Files As String
+        Get
+            Return Path.Combine(Environment.GetEnvironmentVariable("RGP_DATA"), "files")
+        End Get
+    End Property
+
+    ' screen, table, file name on the server, width of the code field, the line for a code
+    Public Shared ReadOnly Property TextImports As IEnumerable(Of Object())
+        Get
+            Return {
+                New Object() {"Master_country", "tblCountry", "CountryCode", "RFICC.TXT", 2, New Func(Of String, String)(Function(c) c & "Land of " & c)},
+                New Object() {"Master_Unit", "tblUnit", "UnitCode", "RFUNT.txt", 3, New Func(Of String, String)(Function(c) c & "Unit " & c)},
+                New Object() {"Master_PackUnit", "tblPackUnit", "UnitCode", "REFPKG.txt", 2, New Func(Of String, String)(Function(c) c & "Pack " & c)},
+                New Object() {"Master_Currency", "tblCurrency", "CurrencyCountryCode", "RFECU.TXT", 3, New Func(Of String, String)(Function(c) c & "01012567" & "30062567" & "35.1234".PadLeft(11))},
+                New Object() {"Master_Currency_IM", "tblCurrencyIM", "CurrencyCountryCode", "RFICU.TXT", 3, New Func(Of String, String)(Function(c) c & "01012567" & "30062567" & "35.1234".PadLeft(11))}
+            }
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Under the xunit runner My.Settings reads xunit.console.exe.config, so MainMenu finds no DownloadURL:
+    ''' sURL is taken from the program's own config file beside it, as the program itself reads it.
+    ''' </summary>
+    Private Shared Sub StartWithDownloadUrl()
+        Ui.Start()
+        If modGParam.sURL = "" Then
+            Dim cfg = Xml.Linq.XDocument.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "RestrictedGoodsPermit.exe.config"))
+            modGParam.sURL = cfg.Descendants("setting").First(Function(x) x.Attribute("name").Value = "DownloadURL").Element("value").Value
+        End If
+    End Sub
+
+    Private Shared Function GridCodes(ByVal frm As Form) As List(Of String)
+        Return Ui.Run(Function()
+                          Dim g = frm.Controls.Cast(Of Control)().SelectMany(Function(c) c.Controls.Cast(Of Control)().Concat({c})).OfType(Of DataGridView)().First()
+                          Return g.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value)).ToList()
+                      End Function)
+    End Function
+
+    ''' <summary>
+    ''' Import from a chosen file and then with none chosen (downloaded): each time the grid shows the
+    ''' file's rows and Save leaves them in the table.
+    ''' </summary>
+    <Theory>
+    <MemberData(NameOf(TextImports))>
+    Public Sub TextFileImportListsAndSavesTheRows(ByVal screen As String, ByVal table As String, ByVal key As String, ByVal fileName As String, ByVal width As Integer, ByVal line As Func(Of String, String))
+        StartWithDownloadUrl()
+        Dim codes = Enumerable.Range(0, 50).Select(Function(i) Code(width)).Distinct().Take(4).ToArray()
+        Dim chosen = codes.Take(2).ToArray(), served = codes.Skip(2).ToArray()
+        Dim local = Path.Combine(Environment.GetEnvironmentVariable("RGP_DATA"), screen & ".txt")
+        File.WriteAllLines(local, chosen.Select(line))
+        File.WriteAllLines(Path.Combine(Files, fileName), served.Select(line))
+        Dim frm = Ui.OpenScreen(screen)
+        For Each pass In {New With {.Path = local, .Codes = chosen}, New With {.Path = "", .Codes = served}}
+            Ui.ClearMessages()
+            Ui.Run(Sub() Ui.Ctl(Of TextBox)(frm, "txt_filename").Text = pass.Path)
+            Ui.Click(frm, "btn_Import")
+            Assert.Empty(Ui.Messages)
+            Dim shown = GridCodes(frm)
+            Assert.Subset(shown.ToHashSet(), pass.Codes.ToHashSet())
+            Ui.Click(frm, "btn_Csave")
+            Assert.Equal({"Update Success"}, Ui.Messages)
+            For Each c In pass.Codes
+                Assert.Equal(1, Ui.Db("select * from " & table & " where " & key & " = '" & c & "'").Rows.Count)
+            Next
+        Next
+        Ui.Run(Sub() frm.Close())
+        Ui.ClearMessages()
+    End Sub
+
+    ' The zip is made with System.IO.Compression.FileSystem's ZipFile, loaded by name (the test project has no reference to it).
+    Private Shared Sub PutZip(ByVal name As String, ByVal lines As IEnumerable(Of String))
+        Dim dir = Path.Combine(Environment.GetEnvironmentVariable("RGP_DATA"), name)
+        Directory.CreateDirectory(dir)
+        File.WriteAllLines(Path.Combine(dir, name & ".TXT"), lines)
+        Dim zipPath = Path.Combine(Files, name & ".ZIP")
+        If File.Exists(zipPath) Then File.Delete(zipPath)
+        Dim zipFile = Reflection.Assembly.Load("System.IO.Compression.FileSystem, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089").GetType("System.IO.Compression.ZipFile")
+        zipFile.GetMethod("CreateFromDirectory", {GetType(String), GetType(String)}).Invoke(Nothing, {dir, zipPath})
+    End Sub
+
+    Private Shared Sub ImportFromServer(ByVal screen As String)
+        Dim frm = Ui.OpenScreen(screen)
+        Ui.ClearMessages()
+        Ui.Click(frm, "btn_Import")
+        Assert.Equal({"Import Data Sucessful"}, Ui.Messages)
+        Ui.Run(Sub() frm.Close())
+        Ui.ClearMessages()
+    End Sub
+
+    ''' <summary>REFTRS.ZIP is downloaded, unzipped and loaded into REFTRS; select_tariff then finds the codes.</summary>
+    <Fact>
+    Public Sub StatisticImportLoadsREFTRSFromTheServerZip()
+        StartWithDownloadUrl()
+        Dim tar = Code(12)
+        PutZip("REFTRS", {tar & "001" & ("Thai " & tar).PadRight(256) & ("Stat of " & tar).PadRight(256) & "KGM" & "ANN1".PadRight(10) & "20240101" & "20240101" & "99999999",
+                          tar & "002" & "Thai 2".PadRight(256) & ("Second of " & tar).PadRight(256) & "LTR" & "ANN2".PadRight(10) & "20240102" & "20240102" & "20251231"})
+        ImportFromServer("Master_Statistic")
+        Dim rows = Ui.Db("select TAR_ST, ENGDESCR, G_UNIT, FIN_DATE from REFTRS where TAR_CL = '" & tar & "' order by TAR_ST", modGParam.StrEzyConn)
+        Assert.Equal({"001", "002"}, rows.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("TAR_ST"))))
+        Assert.Equal("Second of " & tar, CStr(rows.Rows(1)("ENGDESCR")))
+        Assert.Equal(New Date(2025, 12, 31), CDate(rows.Rows(1)("FIN_DATE")))
+        ' Master_Product's tariff button opens select_tariff, which lists REFTRS.
+        Dim found As New List(Of String)
+        Ui.OnDialog("select_tariff", Sub(dlg)
+                                         Ui.Ctl(Of TextBox)(dlg, "txtTarrCode").Text = tar
+                                         Ui.Ctl(Of Button)(dlg, "btnSearch").PerformClick()
+                                         found.AddRange(Ui.Ctl(Of ListView)(dlg, "lst_tariff").Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text & "/" & i.SubItems(2).Text))
+                                         Ui.Ctl(Of Button)(dlg, "btn_cancel").PerformClick()
+                                     End Sub)
+        Dim product = Ui.OpenScreen("Master_Product")
+        Ui.Click(product, "bttariff")
+        Ui.Run(Sub() product.Close())
+        Ui.ClearMessages()
+        Assert.Equal({tar & "/001", tar & "/002"}, found)
+    End Sub
+
+    ''' <summary>REFTRC.ZIP is downloaded, unzipped and loaded into REFTRC.</summary>
+    <Fact>
+    Public Sub TariffImportLoadsREFTRCFromTheServerZip()
+        StartWithDownloadUrl()
+        Dim tar = Code(12)
+        PutZip("REFTRC", {tar & ("Thai " & tar).PadRight(3000) & ("Tariff of " & tar).PadRight(3000) & "20240101" & "99999999"})
+        ImportFromServer("Master_Tariff")
+        Dim rows = Ui.Db("select ENGDESCR, STR_DATE, FIN_DATE from REFTRC where TAR_CL = '" & tar & "'", modGParam.StrEzyConn)
+        Assert.Equal("Tariff of " & tar, CStr(rows.Rows.Cast(Of DataRow)().Single()("ENGDESCR")))
+        Assert.Equal(New Date(2999, 12, 31), CDate(rows.Rows(0)("FIN_DATE")))
+    End Sub
+
+End Class
