@@ -10,7 +10,7 @@ bin=tests/RestrictedGoodsPermit.Tests/bin/Debug/net48
 # and that the runner's process reads the program's settings (app.config), as the program's own does.
 cp -n ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/* "$bin/"
 cp "$bin/RestrictedGoodsPermit.Tests.dll.config" "$bin/xunit.console.exe.config"
-mono "$bin/xunit.console.exe" "$bin/RestrictedGoodsPermit.Tests.dll" -parallel none -noshadow -noappdomain "$@" | tee "$bin/xunit.log"
+timeout 2400 mono "$bin/xunit.console.exe" "$bin/RestrictedGoodsPermit.Tests.dll" -parallel none -noshadow -noappdomain "$@" | tee "$bin/xunit.log"
 code=${PIPESTATUS[0]}
 sed -n 's/.*Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\), Skipped: \([0-9]*\).*/\1 \2 \3 \4/p' "$bin/xunit.log" | tail -1 | {
   read -r total errors failed skipped || { echo "0 passed, 1 failed"; exit 1; }

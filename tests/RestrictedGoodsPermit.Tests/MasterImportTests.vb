@@ -34,18 +34,6 @@ Public Class MasterImportTests
         End Get
     End Property
 
-    ''' <summary>
-    ''' Under the xunit runner My.Settings reads xunit.console.exe.config, so MainMenu finds no DownloadURL:
-    ''' sURL is taken from the program's own config file beside it, as the program itself reads it.
-    ''' </summary>
-    Private Shared Sub StartWithDownloadUrl()
-        Ui.Start()
-        If modGParam.sURL = "" Then
-            Dim cfg = Xml.Linq.XDocument.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "RestrictedGoodsPermit.exe.config"))
-            modGParam.sURL = cfg.Descendants("setting").First(Function(x) x.Attribute("name").Value = "DownloadURL").Element("value").Value
-        End If
-    End Sub
-
     Private Shared Function GridCodes(ByVal frm As Form) As List(Of String)
         Return Ui.Run(Function()
                           Dim g = frm.Controls.Cast(Of Control)().SelectMany(Function(c) c.Controls.Cast(Of Control)().Concat({c})).OfType(Of DataGridView)().First()
@@ -60,7 +48,7 @@ Public Class MasterImportTests
     <Theory>
     <MemberData(NameOf(TextImports))>
     Public Sub TextFileImportListsAndSavesTheRows(ByVal screen As String, ByVal table As String, ByVal key As String, ByVal fileName As String, ByVal width As Integer, ByVal line As Func(Of String, String))
-        StartWithDownloadUrl()
+        Ui.Start()
         Dim codes = Enumerable.Range(0, 50).Select(Function(i) Code(width)).Distinct().Take(4).ToArray()
         Dim chosen = codes.Take(2).ToArray(), served = codes.Skip(2).ToArray()
         Dim local = Path.Combine(Environment.GetEnvironmentVariable("RGP_DATA"), screen & ".txt")
@@ -84,15 +72,13 @@ Public Class MasterImportTests
         Ui.ClearMessages()
     End Sub
 
-    ' The zip is made with System.IO.Compression.FileSystem's ZipFile, loaded by name (the test project has no reference to it).
     Private Shared Sub PutZip(ByVal name As String, ByVal lines As IEnumerable(Of String))
         Dim dir = Path.Combine(Environment.GetEnvironmentVariable("RGP_DATA"), name)
         Directory.CreateDirectory(dir)
         File.WriteAllLines(Path.Combine(dir, name & ".TXT"), lines)
         Dim zipPath = Path.Combine(Files, name & ".ZIP")
         If File.Exists(zipPath) Then File.Delete(zipPath)
-        Dim zipFile = Reflection.Assembly.Load("System.IO.Compression.FileSystem, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089").GetType("System.IO.Compression.ZipFile")
-        zipFile.GetMethod("CreateFromDirectory", {GetType(String), GetType(String)}).Invoke(Nothing, {dir, zipPath})
+        IO.Compression.ZipFile.CreateFromDirectory(dir, zipPath)
     End Sub
 
     Private Shared Sub ImportFromServer(ByVal screen As String)
@@ -107,7 +93,7 @@ Public Class MasterImportTests
     ''' <summary>REFTRS.ZIP is downloaded, unzipped and loaded into REFTRS; select_tariff then finds the codes.</summary>
     <Fact>
     Public Sub StatisticImportLoadsREFTRSFromTheServerZip()
-        StartWithDownloadUrl()
+        Ui.Start()
         Dim tar = Code(12)
         PutZip("REFTRS", {tar & "001" & ("Thai " & tar).PadRight(256) & ("Stat of " & tar).PadRight(256) & "KGM" & "ANN1".PadRight(10) & "20240101" & "20240101" & "99999999",
                           tar & "002" & "Thai 2".PadRight(256) & ("Second of " & tar).PadRight(256) & "LTR" & "ANN2".PadRight(10) & "20240102" & "20240102" & "20251231"})
@@ -120,6 +106,7 @@ Public Class MasterImportTests
         Dim found As New List(Of String)
         Ui.OnDialog("select_tariff", Sub(dlg)
                                          Ui.Ctl(Of TextBox)(dlg, "txtTarrCode").Text = tar
+                                         Ui.Ctl(Of TextBox)(dlg, "txtDESCR").Text = ""
                                          Ui.Ctl(Of Button)(dlg, "btnSearch").PerformClick()
                                          found.AddRange(Ui.Ctl(Of ListView)(dlg, "lst_tariff").Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text & "/" & i.SubItems(2).Text))
                                          Ui.Ctl(Of Button)(dlg, "btn_cancel").PerformClick()
@@ -134,7 +121,7 @@ Public Class MasterImportTests
     ''' <summary>REFTRC.ZIP is downloaded, unzipped and loaded into REFTRC.</summary>
     <Fact>
     Public Sub TariffImportLoadsREFTRCFromTheServerZip()
-        StartWithDownloadUrl()
+        Ui.Start()
         Dim tar = Code(12)
         PutZip("REFTRC", {tar & ("Thai " & tar).PadRight(3000) & ("Tariff of " & tar).PadRight(3000) & "20240101" & "99999999"})
         ImportFromServer("Master_Tariff")

@@ -60,22 +60,33 @@ Public Module Ui
         End SyncLock
     End Sub
 
+    Private ReadOnly answered As New HashSet(Of Form)
+
     Private Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
         For Each frm As Form In Application.OpenForms.Cast(Of Form)().ToList()
-            If Not frm.Visible OrElse frm.Tag Is "answered" Then Continue For
+            If Not frm.Visible OrElse answered.Contains(frm) Then Continue For
             Dim action As Action(Of Form) = Nothing
             SyncLock handlers
                 If handlers.TryGetValue(frm.GetType().Name, action) Then handlers.Remove(frm.GetType().Name)
             End SyncLock
+            If action Is Nothing AndAlso frm.GetType().Name <> "MessageBoxForm" Then Continue For
+            ' A form shown again (a default instance, say) is answered again.
+            answered.Add(frm)
+            AddHandler frm.VisibleChanged, Sub() If Not frm.Visible Then answered.Remove(frm)
             If action IsNot Nothing Then
-                frm.Tag = "answered"
-                action(frm)
-            ElseIf frm.GetType().Name = "MessageBoxForm" Then
+                Try
+                    action(frm)
+                Catch ex As Exception
+                    SyncLock Messages
+                        Messages.Add("dialog handler failed: " & ex.Message)
+                    End SyncLock
+                    frm.Close()
+                End Try
+            Else
                 Dim field = frm.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
                 SyncLock Messages
                     Messages.Add(If(field Is Nothing, frm.Text, CStr(field.GetValue(frm))))
                 End SyncLock
-                frm.Tag = "answered"
                 frm.Close()
             End If
         Next
