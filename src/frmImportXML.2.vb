@@ -69,9 +69,8 @@ Partial Public Class frmImportXML
             fileName = fName
 
             Dim str_type As String = ""
-            ' Dropping the folder prefix leaves the bare file name, so this takes its first three
-            ' characters.
-            str_type = Mid(fileName.Replace(strPath, ""), 1, 3)
+            ' The first three characters of the bare file name.
+            str_type = Mid(System.IO.Path.GetFileName(fileName), 1, 3)
 
             If UCase(str_type) = "TEM" Then
                 '------------------- Check Size ------------------------
@@ -307,6 +306,7 @@ Partial Public Class frmImportXML
         Dim xType As String
 
         path = txPathSource.Text
+        If Trim(path) = "" Then Exit Sub
         sPath = ""
         Dim declarCode As String = ""
         cntStr = 0
@@ -350,9 +350,9 @@ Partial Public Class frmImportXML
                 MkDir(BackPath)
             End If
 
-            ' The extraction folder is the zip path without ".ZIP", e.g. "C:\In\A.zip" gives
-            ' "C:\IN\A".
-            xExten = Replace(UCase(txPathSource.Text), ".ZIP", "")
+            ' The extraction folder is the zip path without ".zip" (any case), e.g. "C:\In\A.zip"
+            ' gives "C:\In\A".
+            xExten = Replace(txPathSource.Text, ".ZIP", "", , , CompareMethod.Text)
 
             FileNameNew = BackPath & str_fname
             ' The backup must come before UnZip, which deletes the zip.
@@ -365,7 +365,11 @@ Partial Public Class frmImportXML
 
             declarCode = readTEM(xExten)
 
-            ReadXMLTemp(declarCode, xExten)
+            ' The package's declarations fill the lists in their columns as a single .xml file does.
+            For Each sFile As String In Directory.GetFiles(xExten, "*.xml")
+                ReadXMLS(declarCode, sFile, xExten & "\")
+            Next
+            My.Computer.FileSystem.DeleteDirectory(xExten, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
 
         ElseIf UCase(Trim(xType)) = "XML" Then
             If Not Directory.Exists(BackPath) Then
@@ -392,5 +396,94 @@ Partial Public Class frmImportXML
         End If
 
     End Sub
+
+    Private Sub btClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btClose.Click
+        Me.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Picks a folder with OPPath into the path box, as Browse (Button1) picks a file with OPFile.
+    ''' </summary>
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        If OPPath.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+            txPathSource.Text = OPPath.SelectedPath
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Stores the previewed declaration as one new permit reference: the first invoice row becomes
+    ''' the tblResGoodsControl header and every item row a tblResGoodsDetail line, numbered from 1.
+    ''' The number is tblRunning's CR_Code and next running number (Setdata_new), shown in lbRefno.
+    ''' </summary>
+    Private Sub btSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btSave.Click
+        Dim REF As String = ""
+        Dim Sq As Integer = 0
+        If lsDeclControl.Items.Count = 0 Then
+            MsgBox("Please Import File Before Save !!!")
+            Exit Sub
+        End If
+        Pre_carrier = ""
+        Setdata_new()
+        If Trim(Pre_carrier) = "" Then
+            MsgBox("ไม่พบ Running Reference (tblRunning : CGOODSRPT) กรุณาตรวจสอบ")
+            Exit Sub
+        End If
+        Pre_Running = Pre_Running + 1
+        REF = Pre_carrier & FullZeroRunning(Pre_Running.ToString)
+        Dim hdr As ListViewItem = lsDeclControl.Items(0)
+        SqlConn = Conn.OpenConnection("")
+        Try
+            ' Columns of lsDeclControl: 1 invoice, 2 date, 3 tax, 4 branch, 5 name, 6 arrival or
+            ' departure, 7 vessel, 8 purchase/consignment country, 9 destination, 10 and 11 ports.
+            InsertRow("tblResGoodsControl", "RefNo,INVNO,INVDate,CompanyTaxNo,CompanyBranch,CompanyName,ArrivalDate,DepartureDate,VesselName,ConsignmentCN,DestinationCN,LoadPort,DischargePort,Status,LastUser,LastUpdate", _
+                      REF, hdr.SubItems(1).Text, DbDate(hdr.SubItems(2).Text), hdr.SubItems(3).Text, hdr.SubItems(4).Text, hdr.SubItems(5).Text, DbDate(hdr.SubItems(6).Text), DbDate(hdr.SubItems(6).Text), _
+                      hdr.SubItems(7).Text, hdr.SubItems(8).Text, hdr.SubItems(9).Text, hdr.SubItems(10).Text, hdr.SubItems(11).Text, "N", Trim(sLoginUser), Now)
+            For Each it As ListViewItem In lsDeclDetail.Items
+                Sq = Sq + 1
+                InsertRow("tblResGoodsDetail", "RefNo,ItemNo,InvNo,InvDate,InvItem,ProductID,DescEN,DescTH,TariffCode,StatisticalCode,BrandName,Origin,Purchase,Qty,QtyUnit,NetWt,NetWtUnit,PackNo,PackUnit,InvAmtBaht,InvAmtForeign,Currency,ExchangeRate,Status,LastUser,LastUpdate", _
+                          REF, Sq, it.SubItems(1).Text, DbDate(it.SubItems(2).Text), DbNumber(it.SubItems(3).Text), it.SubItems(4).Text, it.SubItems(5).Text, it.SubItems(6).Text, it.SubItems(7).Text, it.SubItems(8).Text, _
+                          it.SubItems(9).Text, it.SubItems(10).Text, it.SubItems(11).Text, DbNumber(it.SubItems(12).Text), it.SubItems(13).Text, DbNumber(it.SubItems(14).Text), it.SubItems(15).Text, _
+                          DbNumber(it.SubItems(16).Text), it.SubItems(17).Text, DbNumber(it.SubItems(18).Text), DbNumber(it.SubItems(19).Text), it.SubItems(20).Text, DbNumber(it.SubItems(21).Text), "N", Trim(sLoginUser), Now)
+            Next
+            RunSql("Update tblRunning Set running = @p0 Where flag = '1' and MessageName = 'CGOODSRPT' and active = '1'", Pre_Running)
+            lbRefno.Text = REF
+        Catch ex As Exception
+            RunSql("Delete From tblResGoodsDetail Where RefNo = @p0", REF)
+            RunSql("Delete From tblResGoodsControl Where RefNo = @p0", REF)
+            MsgBox(ex.Message)
+        End Try
+        Conn.CloseConnection(SqlConn)
+    End Sub
+
+    ''' <summary>Runs one statement on SqlConn with the values as parameters @p0, @p1, ...</summary>
+    Private Sub RunSql(ByVal sql As String, ByVal ParamArray values() As Object)
+        Using cmd As New SqlCommand(sql, SqlConn)
+            For i As Integer = 0 To values.Length - 1
+                cmd.Parameters.AddWithValue("@p" & i, values(i))
+            Next
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Private Sub InsertRow(ByVal table As String, ByVal columns As String, ByVal ParamArray values() As Object)
+        Dim names(values.Length - 1) As String
+        For i As Integer = 0 To values.Length - 1
+            names(i) = "@p" & i
+        Next
+        RunSql("Insert INTO " & table & "(" & columns & ") Values(" & Join(names, ",") & ")", values)
+    End Sub
+
+    ''' <summary>A declaration date (yyyy-MM-dd) as a DateTime, or NULL when blank.</summary>
+    Private Function DbDate(ByVal value As String) As Object
+        If IsDate(value) Then Return CDate(value)
+        Return DBNull.Value
+    End Function
+
+    ''' <summary>A declaration number ('.' decimals) as a Decimal, or NULL when blank.</summary>
+    Private Function DbNumber(ByVal value As String) As Object
+        Dim number As Decimal
+        If Decimal.TryParse(value, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, number) Then Return number
+        Return DBNull.Value
+    End Function
 
 End Class

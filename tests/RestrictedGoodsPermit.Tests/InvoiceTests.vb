@@ -43,6 +43,16 @@ Public Class InvoiceTests
         Next
     End Sub
 
+    ''' <summary>Double-clicks the reference in mainscreen's permit list, which opens it in frmDeclEX.</summary>
+    Friend Shared Function OpenInDeclEX(ByVal screen As Form, ByVal ref As String) As Form
+        Return Ui.Run(Function()
+                          Dim lv = Ui.Ctl(Of ListView)(screen, "lsIMHeader")
+                          lv.Items.Cast(Of ListViewItem)().First(Function(i) i.SubItems(2).Text = ref).Selected = True
+                          GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lv, {EventArgs.Empty})
+                          Return Ui.Start().MdiChildren.Single(Function(f) f.GetType().Name = "frmDeclEX")
+                      End Function)
+    End Function
+
     <Fact>
     Public Sub ImpDeclListsTheUnprocessedDeclarationsOfTheChosenDatabase()
         Dim k = DateTime.Now.ToString("HHmmssfff")
@@ -95,6 +105,7 @@ Public Class InvoiceTests
         Assert.Equal("0994000000002", Ui.Db("select LicenseIssue from tblProduct where TaxNo = '" & tax & "' and ProductID = 'PLI" & k & "1'").Rows(0)(0))
         Assert.Equal(0, Ui.Db("select * from tblINV_HDR where INVNO = 'IN" & k & "'").Rows.Count)
         Ui.Run(Sub() frm.Close())
+        Ui.ClearMessages()
     End Sub
 
     <Fact>
@@ -145,7 +156,6 @@ Public Class InvoiceTests
         Assert.Equal(2, Ui.Db("select * from tblResGoodsProductDetail where RefNo = '" & ref & "' and NoLot = 'Y' and LotNo = 'N/A'").Rows.Count)
         Assert.Equal(42, Ui.Db("select PreArrivalRunning from tblConfig where TaxNo = '" & tax & "'").Rows(0)(0))
         Assert.Equal(agency, Ui.Db("select Act_TO from tblINV_HDR where INVNO = '" & inv & "'").Rows(0)(0))
-        Assert.Contains(ref, Ui.Run(Function() Ui.Ctl(Of ListView)(screen, "lsIMHeader").Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(2).Text).ToList()))
 
         ' Process again, with the second item unticked: after the confirmation the items are rebuilt.
         Ui.OnDialog("MessageBoxForm", Sub(f) f.DialogResult = DialogResult.Yes)
@@ -159,7 +169,12 @@ Public Class InvoiceTests
         process(False)
         Assert.Contains("Accept หรือ Send", Assert.Single(Ui.Messages))
         Assert.Equal(1, Ui.Db("select * from tblResGoodsDetail where RefNo = '" & ref & "'").Rows.Count)
-        Ui.Run(Sub() screen.Close())
+
+        ' The permit tab lists the reference, and frmDeclEX opens it with its item.
+        Dim decl = OpenInDeclEX(screen, ref)
+        Assert.Equal({"Solvent grade 1"}, Ui.Run(Function() Ui.Ctl(Of ListView)(decl, "lvInvDet").Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(6).Text).ToArray()))
+        Ui.Run(Sub() decl.Close())
+        Ui.ClearMessages()
     End Sub
 
 End Class
