@@ -75,10 +75,8 @@ Public Class frmImpDecl
         strsql = strsql & " and hin.EXIMDATE between '" & sDate & "' and '" & eDate & "' "
         ds = Conn.SelectDataset(strsql, "HDEC", SqlPaperConn)
         dt = ds.Tables("HDEC")
-        ' The list is cleared only when the query returns rows. An empty result leaves the
-        ' previous list on screen.
+        lsImDecl.Items.Clear()
         If dt.Rows.Count > 0 Then
-            lsImDecl.Items.Clear()
             For Each dr In dt.Rows
                 cntDet = 0
                 ' The SelectData result is treated as a row count. Invoices with no INV_DET rows
@@ -113,8 +111,8 @@ Public Class frmImpDecl
         strsql = strsql & " and hin.EXIMDATE between '" & sDate & "' and '" & eDate & "' "
         ds = Conn.SelectDataset(strsql, "HDEC", SqlPaperConn)
         dt = ds.Tables("HDEC")
+        lsImDecl.Items.Clear()
         If dt.Rows.Count > 0 Then
-            lsImDecl.Items.Clear()
             For Each dr In dt.Rows
                 cntDet = 0
                 cntDet = Conn.SelectData("Select * From INV_DET Where REFNO = '" & SqlText(dr("REFNO").ToString) & "' ", "cntDDEC", SqlPaperConn)

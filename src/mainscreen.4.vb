@@ -33,6 +33,7 @@ Partial Public Class mainscreen
             XMLUserID = ""
             carrier = ""
             InformName = ""
+            Pre_carrier = ""
             GetImport(xval)
             SqlConn = Conn.OpenConnection("")
 

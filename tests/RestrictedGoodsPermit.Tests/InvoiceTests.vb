@@ -74,6 +74,11 @@ Public Class InvoiceTests
         Dim exports = Listed(frm)
         Assert.Contains("IX" & k, exports)
         Assert.DoesNotContain("IA" & k, exports)
+
+        ' A range with no declarations empties the list.
+        Ui.Run(Sub() Ui.Ctl(Of DateTimePicker)(frm, "dtp_sDate").Value = #1/1/2099#)
+        Ui.Click(frm, "btImport")
+        Assert.Empty(Listed(frm))
         Ui.Run(Sub() frm.Close())
     End Sub
 
@@ -104,6 +109,24 @@ Public Class InvoiceTests
         Assert.Equal("LIC-LI" & k, Ui.Db("select LicenseNo from tblINV_ATH where INVOICE = 'II" & k & "' and PRODUCT_ID = 'PLI" & k & "1'").Rows(0)(0))
         Assert.Equal("0994000000002", Ui.Db("select LicenseIssue from tblProduct where TaxNo = '" & tax & "' and ProductID = 'PLI" & k & "1'").Rows(0)(0))
         Assert.Equal(0, Ui.Db("select * from tblINV_HDR where INVNO = 'IN" & k & "'").Rows.Count)
+
+        ' An export declaration whose header names two invoices.
+        Ui.Db("insert into HDEC(Refno, DEPAR_DATE) values('LE" & k & "', '" & Day & "')", ConStrEX)
+        Ui.Db("insert into INV_HDR(REFNO, INVNO, DATET, EXIMDATE, DOCTYPE, CMCODE, VESNAME1, PURCTRY, DESCTRY, LOAD_PORT) values('LE" & k & "', 'EA" & k & ", EB" & k & "', '" & Day & "', '" & Day & "', 'D', 'CE" & k & "', 'SEA QUEEN', 'TH', 'JP', 'THLCH')", ConStrEX)
+        For Each inv In {"EA", "EB"}
+            Ui.Db("insert into INV_DET(REFNO, INVNO, INVDATE, ITEM, PRODUCT_ID, DES1, QTY, INVEXCH) values('LE" & k & "', '" & inv & k & "', '2031-03-12', 1, 'PE" & k & "', 'Resin', 7, 1)", ConStrEX)
+        Next
+        Ui.Db("insert into COMPANY(CMCODE, TAX_ID, BRANCH_NO, PREFIX_TH, THAIDESCR) values('CE" & k & "', '" & tax & "', '2', '', 'Export Co')", ConStrEX)
+        Ui.Run(Sub() Ui.Ctl(Of RadioButton)(frm, "rbExport").Checked = True)
+        Ui.Click(frm, "btImport")
+        Ui.Run(Sub() Tick(Ui.Ctl(Of ListView)(frm, "lsImDecl"), "LE" & k, 5))
+        Ui.ClearMessages()
+        Ui.Click(frm, "btSave")
+        Assert.Equal({"Import Data From EzyPlus Completed"}, Ui.Messages)
+        Dim exp = Ui.Db("select * from tblINV_HDR where INVNO in ('EA" & k & "', 'EB" & k & "') order by INVNO")
+        Assert.Equal(2, exp.Rows.Count)
+        Assert.Equal({"000002", "JP", "THLCH"}, {exp.Rows(1)("COMP_BRANC"), exp.Rows(1)("DES_CO"), exp.Rows(1)("LOAD_PORT")})
+        Assert.Equal("Resin", Ui.Db("select ENDESC from tblINV_DET where INVNO = 'EB" & k & "' and INVITEM = 1").Rows(0)(0))
         Ui.Run(Sub() frm.Close())
         Ui.ClearMessages()
     End Sub
@@ -169,6 +192,22 @@ Public Class InvoiceTests
         process(False)
         Assert.Contains("Accept หรือ Send", Assert.Single(Ui.Messages))
         Assert.Equal(1, Ui.Db("select * from tblResGoodsDetail where RefNo = '" & ref & "'").Rows.Count)
+
+        ' An invoice of a company with no configuration gets the mailbox message, not the mailbox
+        ' of the invoice processed before.
+        PutImportDeclaration("LQ" & k, "IQ" & k, "01058" & k.Substring(0, 8), "0994000000003")
+        imp = OpenImpDecl(False)
+        Ui.Run(Sub() Tick(Ui.Ctl(Of ListView)(imp, "lsImDecl"), "IQ" & k, 1))
+        Ui.Click(imp, "btSave")
+        Ui.Run(Sub()
+                   imp.Close()
+                   Ui.Ctl(Of TextBox)(screen, "txInvoiceSR").Text = "IQ" & k
+                   Ui.Ctl(Of Button)(screen, "bt_list2").PerformClick()
+               End Sub)
+        inv = "IQ" & k
+        process(False)
+        Assert.StartsWith("ไม่พบ Mailbox", Assert.Single(Ui.Messages))
+        Assert.Equal(0, Ui.Db("select * from tblResGoodsControl where INVNO = '" & inv & "'").Rows.Count)
 
         ' The permit tab lists the reference, and frmDeclEX opens it with its item.
         Dim decl = OpenInDeclEX(screen, ref)
