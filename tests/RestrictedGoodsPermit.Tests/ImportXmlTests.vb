@@ -11,7 +11,6 @@ Public Class ImportXmlTests
         Dim items = ""
         For item = 1 To 2
             items &= "    <Detail>" & vbCrLf &
-                     "      <ItemNumber>" & item & "</ItemNumber>" & vbCrLf &
                      "      <ProductCode>PX" & item & "</ProductCode>" & vbCrLf &
                      "      <Invoice><Number>" & inv & "</Number><Item>" & item & "</Item></Invoice>" & vbCrLf &
                      "      <TariffInfo><Code>29011000</Code><Statistical>000</Statistical></TariffInfo>" & vbCrLf &
@@ -19,7 +18,6 @@ Public Class ImportXmlTests
                      "      <ProductInfo><CurrencyCode>USD</CurrencyCode><ExchangeRate>35.5</ExchangeRate><BrandName>ACME</BrandName><OriginCountryCode>CN</OriginCountryCode>" &
                      "<NetWeight><Weight>12.5</Weight><UnitCode>KGM</UnitCode></NetWeight><Quantity><Quantity>" & (item * 10) & "</Quantity><UnitCode>C62</UnitCode></Quantity></ProductInfo>" & vbCrLf &
                      "      <InvoiceAmount><Baht>3550</Baht><Foreign>100</Foreign></InvoiceAmount>" & vbCrLf &
-                     "      <Duty><Type>0100</Type></Duty>" & vbCrLf &
                      "    </Detail>" & vbCrLf
         Next
         Return "<?xml version=""1.0"" encoding=""UTF-8""?>" & vbCrLf &
