@@ -104,6 +104,7 @@ Public Class ImportXmlTests
         Assert.Empty(Rows(frm, "lsDeclControl"))
         Ui.Click(frm, "btClose")
         Assert.True(Ui.Run(Function() frm.IsDisposed))
+        Directory.Delete(dir, True)
     End Sub
 
     <Fact>
@@ -125,6 +126,7 @@ Public Class ImportXmlTests
         Assert.True(File.Exists(Path.Combine(dir, "Back", "T" & k & ".zip")))
         Assert.Equal({pkg}, Directory.GetDirectories(dir).Where(Function(d) Not d.EndsWith("Back")).ToArray())
         Ui.Run(Sub() frm.Close())
+        Directory.Delete(dir, True)
     End Sub
 
     <Fact>
@@ -160,6 +162,7 @@ Public Class ImportXmlTests
         Dim decl = InvoiceTests.OpenInDeclEX(screen, ref)
         Assert.Equal(ref, Ui.Run(Function() Ui.Ctl(Of TextBox)(decl, "txRefNo").Text))
         Ui.Run(Sub() decl.Close())
+        Directory.Delete(dir, True)
     End Sub
 
 End Class
