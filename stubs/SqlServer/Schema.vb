@@ -190,14 +190,15 @@ Public Class Db
             If c.IsText Then sb.Append(" CONSTRAINT ").Append(Quote("len_" & c.Name)).Append(" CHECK (length(rtrim(").Append(Quote(c.Name)).Append(", ' ')) <= ").Append(c.Length).Append(")"c)
             cols.Add(sb.ToString())
         Next
-        ' an IDENTITY column numbers itself as SQLite's INTEGER PRIMARY KEY
+        ' an IDENTITY column numbers itself as SQLite's INTEGER PRIMARY KEY; a primary key on other
+        ' columns is then kept as a UNIQUE constraint
         Dim ident As ColumnDef = td.Columns.Find(Function(x) x.IsIdentity)
-        If ident IsNot Nothing AndAlso (pk.Count = 0 OrElse (pk.Count = 1 AndAlso td.Column(pk(0)) Is ident)) Then
-            pk.Clear()
-            ident.IsKey = True : ident.Nullable = False
+        Dim pkKind As String = "PRIMARY KEY"
+        If ident IsNot Nothing Then
+            If pk.Count = 1 AndAlso td.Column(pk(0)) Is ident Then pk.Clear()
+            If pk.Count = 0 Then ident.IsKey = True Else pkKind = "UNIQUE"
+            ident.Nullable = False
             cols(td.Columns.IndexOf(ident)) &= " PRIMARY KEY AUTOINCREMENT"
-        ElseIf ident IsNot Nothing Then
-            ident.IsIdentity = False
         End If
         For Each k In pk
             Dim c As ColumnDef = td.Column(k)
@@ -206,7 +207,7 @@ Public Class Db
         For i As Integer = 0 To td.Columns.Count - 1
             If Not td.Columns(i).Nullable AndAlso Not td.Columns(i).IsIdentity Then cols(i) &= " NOT NULL"
         Next
-        If pk.Count > 0 Then cols.Add("CONSTRAINT " & Quote(td.PkName) & " PRIMARY KEY (" & String.Join(", ", pk.Select(Function(x) Quote(td.Column(x).Name))) & ")")
+        If pk.Count > 0 Then cols.Add("CONSTRAINT " & Quote(td.PkName) & " " & pkKind & " (" & String.Join(", ", pk.Select(Function(x) Quote(td.Column(x).Name))) & ")")
         Tables(td.Name) = td
         Dim result As New List(Of String) From {"CREATE TABLE " & Quote(td.Name) & " (" & String.Join(", ", cols) & ")"}
         ' datetime values are kept as 'yyyy-MM-dd HH:mm:ss', decimals rounded to their scale
