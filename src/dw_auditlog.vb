@@ -43,8 +43,8 @@ Public Class dw_auditlog
                         Dim strrunning As String = "Select * from tblConfig where active = '1' "
                         ds = Conn.SelectDataset(strrunning, "tblRunning", SqlConn)
                         dt = ds.Tables("tblRunning")
-                        ' Each active config row overwrites referenNo and actionName, so only the
-                        ' last row's carrier code decides the entry.
+                        ' The first active config row whose carrier code is in the message
+                        ' decides the entry.
                         For Each dr In dt.Rows
                             botCode = dr("CarrierCode").ToString
                             ' The time itself holds colons, so fields 0-2 rebuild it, field 3 is
@@ -82,6 +82,7 @@ Public Class dw_auditlog
                             Else
                                 actionName = "Receive File"
                             End If
+                            If referenNo <> "" Then Exit For
                         Next
                         If referenNo <> "" Then
                             ' The empty first value fills the zero-width first column.
@@ -145,9 +146,7 @@ Public Class dw_auditlog
 
                                     Dim strsq As String = ""
 
-                                    ' This has no RefNo filter, so every tblTrans_Cnt row is
-                                    ' marked sent.
-                                    strsq = "Update tblTrans_Cnt Set SendFlg = '1' "
+                                    strsq = "Update tblTrans_Cnt Set SendFlg = '1' Where RefNo = '" & sqlRefNo & "'"
                                     Conn.Update_Insert_Delete_Data(strsq, SqlConn)
                                     Conn.CloseConnection(SqlConn)
                                 End If
