@@ -1,0 +1,221 @@
+Imports System.IO
+Imports System.Reflection
+
+Public Class ConfigTests
+
+    Private Shared Function Stamp() As String
+        Return DateTime.Now.ToString("HHmmssfff")
+    End Function
+
+    ''' <summary>Raises a control's protected On... event method, as the user's mouse would.</summary>
+    Private Shared Sub Raise(ByVal ctl As Control, ByVal method As String)
+        ctl.GetType().GetMethod(method, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ctl, New Object() {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Clicks the row of a list whose column holds the text.</summary>
+    Private Shared Sub PickRow(ByVal list As ListView, ByVal column As Integer, ByVal text As String)
+        list.SelectedItems.Clear()
+        list.Items.Cast(Of ListViewItem)().First(Function(i) i.SubItems(column).Text = text).Selected = True
+        Raise(list, "OnClick")
+    End Sub
+
+    Private Shared Function Column(ByVal list As ListView, ByVal index As Integer) As List(Of String)
+        Return Ui.Run(Function() list.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(index).Text).ToList())
+    End Function
+
+    Private Shared Sub SetText(ByVal frm As Form, ByVal values As Dictionary(Of String, String))
+        Ui.Run(Sub()
+                   For Each kv In values
+                       Ui.Ctl(Of Control)(frm, kv.Key).Text = kv.Value
+                   Next
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ConfigAddsPicksUpdatesAndDeletesAProfile()
+        Dim s = Stamp()
+        Dim tax = "0105" & s, mailbox = "C" & s.Substring(6)
+        Dim folder = Path.Combine(Environment.GetEnvironmentVariable("RGP_DATA"), "cfg" & s)
+        Directory.CreateDirectory(folder)
+        Ui.Db("insert into tblCustomer(CustomerCode, CustomerNameEng, Company_tax_no, Company_branch) values('CU" & s & "', 'Config Co " & s & "', '" & tax & "', '000002')")
+        Ui.Db("insert into tblPersonal(PersonalID, PersonalName) values('P" & s & "', 'Attorney " & s & "')")
+        Dim frm = Ui.OpenScreen("Config")
+        Dim list = Ui.Ctl(Of ListView)(frm, "lst_Customer")
+        Ui.Click(frm, "btAdd")
+        SetText(frm, New Dictionary(Of String, String) From {{"txt_userid", "XU" & s}, {"txMailbox", mailbox}, {"txRunning", "5"}})
+        ' The company and the attorney are picked from their lists; the box is cleared first, as the
+        ' list comes up with its first row already chosen.
+        Ui.Run(Sub()
+                   Dim cb = Ui.Ctl(Of ComboBox)(frm, "cbTaxNo")
+                   Raise(cb, "OnDropDown")
+                   cb.SelectedIndex = -1
+                   cb.SelectedIndex = cb.FindStringExact("CU" & s)
+                   Dim att = Ui.Ctl(Of ComboBox)(frm, "txInformName")
+                   Raise(att, "OnDropDown")
+                   att.SelectedIndex = -1
+                   att.SelectedIndex = att.FindStringExact("Attorney " & s)
+               End Sub)
+        Assert.Equal({tax, "Config Co " & s, "000002", "P" & s}, Ui.Run(Function() {"cbTaxNo", "txt_company", "txBranch", "txAttorneyIDCard"}.Select(Function(n) Ui.Ctl(Of Control)(frm, n).Text).ToArray()))
+        ' Each "..." button's folder dialog is answered with OK on the chosen folder.
+        Dim fbd = DirectCast(frm, RestrictedGoodsPermit.Config).FBDFile
+        For Each bt In {"btSend", "btRecv", "btAudit", "btProgram", "btSchema"}
+            Ui.Run(Sub() fbd.SelectedPath = folder)
+            ' The dialog's form is reused by the next dialog, so the harness's mark on it is cleared.
+            Ui.OnDialog("DialogForm", Sub(d)
+                                          d.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+                                          d.Tag = Nothing
+                                      End Sub)
+            Ui.Click(frm, bt)
+        Next
+        Assert.Equal({folder & "\*.xml", folder & "\*.xml", folder & "\", folder & "\", folder & "\*.txt"}, Ui.Run(Function() {"txt_pathsend", "txt_pathrecv", "txt_audilog", "txt_pathprogram", "txt_pathErrschema"}.Select(Function(n) Ui.Ctl(Of TextBox)(frm, n).Text).ToArray()))
+
+        Ui.ClearMessages()
+        Ui.Click(frm, "btn_save")
+        Assert.Equal({"Update Success"}, Ui.Messages)
+        Dim row = Ui.Db("select * from tblConfig where TaxNo = '" & tax & "'").Rows.Cast(Of DataRow).Single()
+        Assert.Equal({"XU" & s, mailbox, "5", "Config Co " & s, "000002", "P" & s, folder & "\", "1"}, {"XMLUserID", "CarrierCode", "PreArrivalRunning", "Name", "Branch", "AttorIDCard", "PathAuditLogFile", "active"}.Select(Function(c) row(c).ToString()))
+        Assert.Contains(tax, Column(list, 1))
+
+        ' Picked from the list and saved again, the profile is updated in place.
+        Ui.Run(Sub() PickRow(list, 1, tax))
+        Assert.Equal(mailbox, Ui.Run(Function() Ui.Ctl(Of TextBox)(frm, "txMailbox").Text))
+        SetText(frm, New Dictionary(Of String, String) From {{"txRunning", "9"}})
+        Ui.Click(frm, "btn_save")
+        Assert.Equal("9", Ui.Db("select PreArrivalRunning from tblConfig where TaxNo = '" & tax & "'").Rows.Cast(Of DataRow).Single()(0).ToString())
+
+        Ui.ClearMessages()
+        Ui.Run(Sub() PickRow(list, 1, tax))
+        Ui.OnDialog("MessageBoxForm", Sub(d) d.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Yes").PerformClick())
+        Ui.Click(frm, "btn_del")
+        Assert.Equal({"Delete Record Complete!!"}, Ui.Messages)
+        Assert.Empty(Ui.Db("select * from tblConfig where TaxNo = '" & tax & "'").Rows)
+        Assert.DoesNotContain(tax, Column(list, 1))
+        Ui.Run(Sub() frm.Close())
+    End Sub
+
+    <Fact>
+    Public Sub CompanyconfigSavesTheOwnerProfileAndRejectsARateThatIsNoNumber()
+        Dim s = Stamp()
+        Dim frm = Ui.OpenScreen("Companyconfig")
+        SetText(frm, New Dictionary(Of String, String) From {{"txt_taxno", "0999" & s}, {"txt_branch", "000000"}, {"txt_comname", "Owner " & s}, {"txt_userid", "OU" & s}, {"txRate", "abc"}})
+        Ui.ClearMessages()
+        Ui.Click(frm, "btn_save")
+        Assert.Equal({"Update Data Company Failed"}, Ui.Messages)
+        Assert.Empty(Ui.Db("select * from tblOwnerFreeZone where Com_Tax_No = '0999" & s & "'").Rows)
+
+        SetText(frm, New Dictionary(Of String, String) From {{"txRate", "12.50"}})
+        Ui.ClearMessages()
+        Ui.Click(frm, "btn_save")
+        Assert.Equal({"Update Data Company Successful"}, Ui.Messages)
+        Dim row = Ui.Db("select * from tblOwnerFreeZone").Rows.Cast(Of DataRow).Single()
+        Assert.Equal({"0999" & s, "Owner " & s, "OU" & s, "12.5"}, {row("Com_Tax_No").ToString(), row("Com_name").ToString(), row("User_Id").ToString(), CDec(row("RATE")).ToString("0.0#", Globalization.CultureInfo.InvariantCulture)})
+        Ui.Run(Sub() frm.Close())
+
+        ' Opened again, the screen shows the saved profile.
+        frm = Ui.OpenScreen("Companyconfig")
+        Assert.Equal({"0999" & s, "Owner " & s, "12.50"}, Ui.Run(Function() {"txt_taxno", "txt_comname", "txRate"}.Select(Function(n) Ui.Ctl(Of TextBox)(frm, n).Text).ToArray()))
+        Ui.Run(Sub() frm.Close())
+    End Sub
+
+    <Fact>
+    Public Sub FrmUserAddsUpdatesAndDeletesAUser()
+        Dim user = "U" & Stamp()
+        Dim frm = Ui.OpenScreen("FrmUser")
+        Dim list = Ui.Ctl(Of ListView)(frm, "lst_user")
+        Ui.Click(frm, "btn_add")
+        SetText(frm, New Dictionary(Of String, String) From {{"txt_user", user}, {"txt_password", "pw1"}, {"txt_name", "Name One"}, {"cb_role", "user Authority"}})
+        Ui.ClearMessages()
+        Ui.Click(frm, "btn_save")
+        Assert.Equal({"Update Success"}, Ui.Messages)
+        Dim row = Ui.Db("select * from tblUser where UserName = '" & user & "'").Rows.Cast(Of DataRow).Single()
+        Assert.Equal({"pw1", "Name One", "U"}, {row("Password").ToString(), row("Name").ToString(), row("role").ToString()})
+        Assert.Contains(user, Column(list, 1))
+
+        Ui.Run(Sub() PickRow(list, 1, user))
+        SetText(frm, New Dictionary(Of String, String) From {{"txt_name", "Name Two"}, {"cb_role", "admin"}})
+        Ui.Click(frm, "btn_save")
+        row = Ui.Db("select * from tblUser where UserName = '" & user & "'").Rows.Cast(Of DataRow).Single()
+        Assert.Equal({"pw1", "Name Two", "A"}, {row("Password").ToString(), row("Name").ToString(), row("role").ToString()})
+
+        Ui.ClearMessages()
+        Ui.Run(Sub() PickRow(list, 1, user))
+        Ui.Click(frm, "btn_del")
+        Assert.Equal({"Update Success"}, Ui.Messages)
+        Assert.Empty(Ui.Db("select * from tblUser where UserName = '" & user & "'").Rows)
+        Assert.DoesNotContain(user, Column(list, 1))
+        Ui.Run(Sub() frm.Close())
+    End Sub
+
+    <Fact>
+    Public Sub FrmFactoryAddsUpdatesAndDeletesAFactoryUnderTheOwner()
+        Dim tax = "0777" & Stamp()
+        If Ui.Db("select * from tblOwnerFreeZone").Rows.Count = 0 Then Ui.Db("insert into tblOwnerFreeZone(Com_Tax_No, Com_name) values('0105550000001', 'Owner')")
+        Dim owner = Ui.Db("select Com_Tax_No from tblOwnerFreeZone").Rows.Cast(Of DataRow).Last()(0).ToString()
+        Dim frm = Ui.OpenScreen("FrmFactory")
+        Dim list = Ui.Ctl(Of ListView)(frm, "lst_user")
+        Ui.Click(frm, "btn_add")
+        SetText(frm, New Dictionary(Of String, String) From {{"txt_ComTax", tax}, {"txt_Branch", "000001"}, {"txt_name", "Factory One"}, {"txt_TaxIncentive", "BOI-1"}})
+        Ui.ClearMessages()
+        Ui.Click(frm, "btn_save")
+        Assert.Equal({"Update Success"}, Ui.Messages)
+        Dim row = Ui.Db("select * from tblFactoryFreeZone where Com_Tax_No = '" & tax & "'").Rows.Cast(Of DataRow).Single()
+        Assert.Equal({"000001", "Factory One", "BOI-1", owner}, {"Com_Branch", "Com_name", "Tax_Incentive_Id", "OwerFreeZone_Com_Tax"}.Select(Function(c) row(c).ToString()))
+        Assert.Contains(tax, Column(list, 1))
+
+        Ui.Run(Sub() PickRow(list, 1, tax))
+        SetText(frm, New Dictionary(Of String, String) From {{"txt_name", "Factory Two"}})
+        Ui.Click(frm, "btn_save")
+        Assert.Equal("Factory Two", Ui.Db("select Com_name from tblFactoryFreeZone where Com_Tax_No = '" & tax & "'").Rows.Cast(Of DataRow).Single()(0).ToString())
+
+        Ui.ClearMessages()
+        Ui.Run(Sub() PickRow(list, 1, tax))
+        Ui.Click(frm, "btn_del")
+        Assert.Equal({"Update Success"}, Ui.Messages)
+        Assert.Empty(Ui.Db("select * from tblFactoryFreeZone where Com_Tax_No = '" & tax & "'").Rows)
+        Assert.DoesNotContain(tax, Column(list, 1))
+        Ui.Run(Sub() frm.Close())
+    End Sub
+
+    <Fact>
+    Public Sub AuditLogResetsFailedReferencesAndMarksSentOnes()
+        Dim s = Stamp()
+        Dim mailbox = "L" & s.Substring(6)
+        Dim failed = mailbox & "25" & s.Substring(2), sent = mailbox & "26" & s.Substring(2), other = mailbox & "27" & s.Substring(2)
+        Dim folder = Path.Combine(Environment.GetEnvironmentVariable("RGP_DATA"), "audit" & s)
+        Ui.Db("insert into tblConfig(TaxNo, Branch, AttorIDCard, CarrierCode, PreArrivalRunning, active, PathAuditLogFile) values('0106" & s & "', '000000', '', '" & mailbox & "', 1, '1', '" & folder & "\')")
+        ' A second profile listed after it must not hide its references.
+        Ui.Db("insert into tblConfig(TaxNo, Branch, AttorIDCard, CarrierCode, active) values('0107" & s & "', '000000', '', 'M" & s.Substring(6) & "', '1')")
+        Ui.Db("insert into tblResGoodsControl(RefNo, Status, SendDate) values('" & failed & "', 'S', getdate())")
+        Ui.Db("insert into tblResGoodsDetail(RefNo, ItemNo, status) values('" & failed & "', 1, 'S')")
+        Ui.Db("insert into tblResponse(RefNo, Status) values('" & failed & "', 'S')")
+        For Each ref In {failed, sent, other}
+            Ui.Db("insert into tblTrans_Cnt(RefNo, SendFlg) values('" & ref & "', '0')")
+        Next
+        ' The program is started again, so that MainMenu takes the audit-log folder from the profiles.
+        Dim main = Ui.Start()
+        Ui.Run(Sub() main.Close())
+        Ui.Start()
+        ' The log goes where the program looks: the folder of the first active profile.
+        Dim logFile = Path.GetFullPath((RestrictedGoodsPermit.modGParam.pathaudilog & DateTime.Today.ToString("yyyyMMdd") & ".log").Replace("\", "/"))
+        Directory.CreateDirectory(Path.GetDirectoryName(logFile))
+        File.WriteAllLines(logFile, {
+            "09:00:01:Sign file " & failed & ".xml:Success",
+            "09:00:02:SendFile " & failed & ".xml:Failed",
+            "09:00:03:SendFile " & sent & ".xml:Success"})
+
+        Ui.ClearMessages()
+        Dim frm = Ui.OpenScreen("dw_auditlog")
+        Assert.Empty(Ui.Messages)
+        Dim rows = Ui.Run(Function() Ui.Ctl(Of ListView)(frm, "ls_transaction").Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text & " " & i.SubItems(2).Text & " " & i.SubItems(4).Text).ToList())
+        Assert.Equal({"Sign file " & failed & " Success", "Send File " & failed & " Failed", "Send File " & sent & " Success"}, rows)
+        Dim ctrl = Ui.Db("select Status, SendDate from tblResGoodsControl where RefNo = '" & failed & "'").Rows(0)
+        Assert.Equal({"N", ""}, {ctrl(0).ToString(), ctrl(1).ToString()})
+        Assert.Equal("N", Ui.Db("select status from tblResGoodsDetail where RefNo = '" & failed & "'").Rows(0)(0).ToString())
+        Assert.Empty(Ui.Db("select * from tblResponse where RefNo = '" & failed & "'").Rows)
+        Assert.Equal({sent & "=1", other & "=0"}, Ui.Db("select RefNo, SendFlg from tblTrans_Cnt where RefNo in ('" & failed & "', '" & sent & "', '" & other & "') order by RefNo").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString() & "=" & r(1).ToString()))
+
+        Ui.Click(frm, "btn_ok")
+        Assert.IsType(Of RestrictedGoodsPermit.mainscreen)(Ui.Run(Function() Ui.Start().MdiChildren.Single()))
+    End Sub
+
+End Class
