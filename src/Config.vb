@@ -312,7 +312,7 @@ Public Class Config
             running = dt2.Rows(0)("runmax").ToString
             If running = "" Then
                 running = txRunning.Text
-            ElseIf CInt(running) < CInt(txRunning.Text) Then
+            ElseIf Val(running) < Val(txRunning.Text) Then
                 running = txRunning.Text
             End If
         Else

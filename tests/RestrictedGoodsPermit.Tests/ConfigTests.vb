@@ -94,6 +94,21 @@ Public Class ConfigTests
     End Sub
 
     <Fact>
+    Public Sub ConfigSavesANewProfileWithItsMailboxRunningNumberWhenRunningIsLeftBlank()
+        Dim s = Stamp()
+        Dim mailbox = "R" & s.Substring(6)
+        Ui.Db("insert into tblConfig(TaxNo, Branch, AttorIDCard, CarrierCode, PreArrivalRunning, active) values('0108" & s & "', '000000', '', '" & mailbox & "', 7, '1')")
+        Dim frm = Ui.OpenScreen("Config")
+        Ui.Click(frm, "btAdd")
+        SetText(frm, New Dictionary(Of String, String) From {{"cbTaxNo", "0109" & s}, {"txBranch", "000000"}, {"txMailbox", mailbox}})
+        Ui.ClearMessages()
+        Ui.Click(frm, "btn_save")
+        Assert.Equal({"Update Success"}, Ui.Messages)
+        Assert.Equal("7", Ui.Db("select PreArrivalRunning from tblConfig where TaxNo = '0109" & s & "'").Rows(0)(0).ToString())
+        Ui.Run(Sub() frm.Close())
+    End Sub
+
+    <Fact>
     Public Sub CompanyconfigSavesTheOwnerProfileAndRejectsARateThatIsNoNumber()
         Dim s = Stamp()
         Dim frm = Ui.OpenScreen("Companyconfig")
