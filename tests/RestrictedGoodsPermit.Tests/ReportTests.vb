@@ -1,0 +1,62 @@
+Imports System.IO
+Imports System.Reflection
+
+Public Class ReportTests
+
+    ''' <summary>A declaration as frmDeclEX writes it: control row, one item with its licence and one lot.</summary>
+    Private Shared Function NewDeclaration(ByVal prefix As String) As String
+        Dim refNo = prefix & DateTime.Now.ToString("HHmmssfff")
+        Ui.Db("insert into tblCountry(CountryCode, CountryName) select 'ZQ', 'Zqland' where not exists (select 1 from tblCountry where CountryCode = 'ZQ')")
+        Ui.Db("insert into tblResGoodsControl(RefNo, INVNO, INVDate, CompanyTaxNo, CompanyBranch, CompanyName, Status, ArrivalDate, VesselName, ConsignmentCN, DestinationCN, DischargePort, LoadPort, GOVCode, RestrictedgoodspermitNo, RestrictedgoodspermitDate, RestrictedgoodsExpiredDate) " &
+              "values('" & refNo & "', 'INV-" & refNo & "', '2024-03-05', '0105555000123', '000000', 'Report Co', 'A', '2024-03-06', 'Vessel', 'JP', 'TH', 'JPTYO', 'THBKK', 'FDA', 'P-" & refNo & "', '2024-03-07', '2025-03-07')")
+        Ui.Db("insert into tblResGoodsDetail(RefNo, ItemNo, InvNo, InvDate, InvItem, DescTH, DescEN, BrandName, TariffCode, StatisticalCode, Qty, QtyUnit, NetWt, NetWtUnit, Origin, Manufacture, ProductID, Characteristic, PackNo, PackUnit, InvAmtForeign, Currency, Status) " &
+              "values('" & refNo & "', 1, 'INV-" & refNo & "', '2024-03-05', 1, 'Thai desc', 'Eng desc', 'Brandy', '29362100', '000', 12.5, 'KGM', 10.25, 'KGM', 'ZQ', 'Maker Ltd', 'PRD1', 'Powder', 2, 'BX', 100.5, 'USD', 'N')")
+        Ui.Db("insert into tblResGoodsAuthority(RefNo, ItemNo, LicenseIssue, LicenseNo) values('" & refNo & "', 1, 'FDA', 'LIC-" & refNo & "')")
+        Ui.Db("insert into tblResGoodsProductDetail(RefNo, ItemNo, LotNo, ManufactureDate, ExpiryDate, Measurement, MeasurementUnit, Qty, QtyUnit, seqSort, NoLot) " &
+              "values('" & refNo & "', 1, 'LOT-A', '20240101', '20260101', 5, 'KGM', 3, 'BX', 1, 'N')")
+        Return refNo
+    End Function
+
+    ''' <summary>Opens the declaration from mainscreen's list with a double click, as a user does.</summary>
+    Private Shared Function OpenDeclaration(ByVal refNo As String) As Form
+        Dim main = Ui.Start()
+        Return Ui.Run(Function()
+                          main.CloseAllChildForm()
+                          main.mnuMainscreen.PerformClick()
+                          Dim list = Ui.Ctl(Of ListView)(main.MdiChildren.Single(), "lsIMHeader")
+                          Dim item = list.Items.Cast(Of ListViewItem)().First(Function(i) i.SubItems(2).Text = refNo)
+                          item.Selected = True
+                          GetType(Control).GetMethod("OnDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(list, New Object() {EventArgs.Empty})
+                          Return main.MdiChildren.Single(Function(f) f.GetType().Name = "frmDeclEX")
+                      End Function)
+    End Function
+
+    Private Shared Function ViewerText(ByVal frm As Form) As String
+        Return Ui.Run(Function() Ui.Ctl(Of Control)(frm, "crvDisplay").Controls(0).Text)
+    End Function
+
+    <Fact>
+    Public Sub PrintShowsTheDeclarationsPermitRows()
+        Dim refNo = NewDeclaration("P")
+        Dim decl = OpenDeclaration(refNo)
+        Ui.ClearMessages()
+        Ui.Click(decl, "btPrint")
+        Dim report = Ui.Run(Function() Application.OpenForms.Cast(Of Form)().Single(Function(f) f.GetType().Name = "Frm_Report"))
+        Dim text = ViewerText(report)
+        Ui.Run(Sub()
+                   report.Close()
+                   Ui.Start().CloseAllChildForm()
+               End Sub)
+        Assert.Empty(Ui.Messages)
+        Assert.Contains("Permit_no: P-" & refNo, text)
+        Assert.Contains("Permit_date: 07/03/2024", text)
+        Assert.Contains("InvoiceDate: 05/03/2024", text)
+        Assert.Contains("License_no: LIC-" & refNo, text)
+        Assert.Contains("Originname: Zqland", text)
+        Assert.Contains("Qty: 12.500", text)
+        Assert.Contains("Item_no_sub: 1.1", text)
+        Assert.Contains("PManuDate: 01/01/2024", text)
+        Assert.Contains("PQty: 3.000", text)
+    End Sub
+
+End Class
