@@ -59,4 +59,37 @@ Public Class ReportTests
         Assert.Contains("PQty: 3.000", text)
     End Sub
 
+    <Fact>
+    Public Sub CancelReportShowsTheTickedReferencesWithTodayAsCancelDate()
+        Dim refs = {NewDeclaration("C"), NewDeclaration("C"), NewDeclaration("C")}
+        Dim frm = Ui.OpenScreen("Frm_CanReport")
+        Ui.Run(Sub()
+                   Ui.Ctl(Of TextBox)(frm, "txReason").Text = "Wrong goods"
+                   Ui.Ctl(Of ComboBox)(frm, "cbRefFrom").Text = refs(0)
+                   Ui.Ctl(Of ComboBox)(frm, "cbRefTo").Text = refs(2)
+               End Sub)
+        Dim listed As New List(Of String)
+        Ui.OnDialog("PopupRef", Sub(f)
+                                    For Each item As ListViewItem In Ui.Ctl(Of ListView)(f, "lsRef").Items
+                                        listed.Add(item.SubItems(1).Text)
+                                        item.Checked = item.SubItems(1).Text <> refs(1)
+                                    Next
+                                    Ui.Ctl(Of Button)(f, "Button1").PerformClick()
+                                End Sub)
+        Ui.ClearMessages()
+        Ui.Click(frm, "btPre")
+        Dim pages = ViewerText(frm)
+        Ui.Click(frm, "cmdMoveNext")
+        pages &= ViewerText(frm)
+        Ui.Run(Sub() frm.Close())
+        Assert.Empty(Ui.Messages)
+        Assert.Equal(refs, listed.OrderBy(Function(r) r).ToArray())
+        Assert.Contains("Page 2 of 2", pages)
+        Assert.Contains("reference_no: " & refs(0), pages)
+        Assert.Contains("Permit_no: P-" & refs(2), pages)
+        Assert.DoesNotContain(refs(1), pages)
+        Assert.Contains("CanDate: " & DateTime.Today.ToString("dd/MM/yyyy"), pages)
+        Assert.Contains("Reason: Wrong goods", pages)
+    End Sub
+
 End Class
