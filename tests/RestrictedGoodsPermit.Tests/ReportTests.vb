@@ -1,5 +1,7 @@
 Imports System.IO
 Imports System.Reflection
+Imports NPOI.HSSF.UserModel
+Imports NPOI.SS.UserModel
 
 Public Class ReportTests
 
@@ -31,6 +33,27 @@ Public Class ReportTests
                       End Function)
     End Function
 
+    ''' <summary>An empty folder of its own for one export.</summary>
+    Private Shared Function NewFolder() As String
+        Dim folder = Path.Combine(Path.GetTempPath(), "rgp-report-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        Return folder
+    End Function
+
+    ''' <summary>The cells of the one .xls in the folder, row by row, as NPOI reads the file.</summary>
+    Private Shared Function XlsRows(ByVal folder As String) As List(Of String())
+        Dim rows As New List(Of String())
+        Using fs As New FileStream(Directory.GetFiles(folder, "*.xls").Single(), FileMode.Open, FileAccess.Read)
+            Dim sheet = New HSSFWorkbook(fs).GetSheetAt(0)
+            Dim fmt As New DataFormatter(Globalization.CultureInfo.InvariantCulture)
+            For r = 0 To sheet.LastRowNum
+                Dim row = sheet.GetRow(r)
+                rows.Add(If(row Is Nothing, New String() {}, Enumerable.Range(0, Math.Max(0, CInt(row.LastCellNum))).Select(Function(c) fmt.FormatCellValue(row.GetCell(c))).ToArray()))
+            Next
+        End Using
+        Return rows
+    End Function
+
     Private Shared Function ViewerText(ByVal frm As Form) As String
         Return Ui.Run(Function() Ui.Ctl(Of Control)(frm, "crvDisplay").Controls(0).Text)
     End Function
@@ -57,6 +80,27 @@ Public Class ReportTests
         Assert.Contains("Item_no_sub: 1.1", text)
         Assert.Contains("PManuDate: 01/01/2024", text)
         Assert.Contains("PQty: 3.000", text)
+    End Sub
+
+    <Fact>
+    Public Sub ImportReportExportLeavesAnXlsWithTheDeclarationsRows()
+        Dim refNo = NewDeclaration("I")
+        Dim folder = NewFolder()
+        Dim decl = OpenDeclaration(refNo)
+        Ui.OnDialog("Frm_ImportReport", Sub(f) f.BeginInvoke(New MethodInvoker(Sub()
+                                                                                  Ui.Ctl(Of TextBox)(f, "txPath").Text = folder
+                                                                                  Ui.Ctl(Of Button)(f, "Button1").PerformClick()
+                                                                                  f.Close()
+                                                                              End Sub)))
+        Ui.ClearMessages()
+        Ui.Click(decl, "btExport")
+        Ui.Run(Sub() Ui.Start().CloseAllChildForm())
+        Assert.Equal({"Export Excel Report to Path : " & folder & "\ Completed"}, Ui.Messages)
+        Assert.Empty(Directory.GetFiles(folder, "*.csv"))
+        Dim rows = XlsRows(folder)
+        Assert.Equal(2, rows.Count)
+        Assert.Equal("Company Tax", rows(0)(0))
+        Assert.Equal({"'0105555000123", "'000000", "INV-" & refNo, "2024-03-05", "1", "'29362100", "'000", "12.5", "KGM", "10.25", "KGM", "'P-" & refNo, "2024-03-07", "'FDA"}, rows(1))
     End Sub
 
     <Fact>
