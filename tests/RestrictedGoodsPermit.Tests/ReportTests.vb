@@ -19,17 +19,24 @@ Public Class ReportTests
         Return refNo
     End Function
 
-    ''' <summary>Opens the declaration from mainscreen's list with a double click, as a user does.</summary>
-    Private Shared Function OpenDeclaration(ByVal refNo As String) As Form
+    ''' <summary>Selects the declaration in mainscreen's list, as a user does; returns the list.</summary>
+    Private Shared Function SelectDeclaration(ByVal refNo As String) As ListView
         Dim main = Ui.Start()
         Return Ui.Run(Function()
                           main.CloseAllChildForm()
                           main.mnuMainscreen.PerformClick()
                           Dim list = Ui.Ctl(Of ListView)(main.MdiChildren.Single(), "lsIMHeader")
-                          Dim item = list.Items.Cast(Of ListViewItem)().First(Function(i) i.SubItems(2).Text = refNo)
-                          item.Selected = True
+                          list.Items.Cast(Of ListViewItem)().First(Function(i) i.SubItems(2).Text = refNo).Selected = True
+                          Return list
+                      End Function)
+    End Function
+
+    ''' <summary>Opens the declaration from mainscreen's list with a double click.</summary>
+    Private Shared Function OpenDeclaration(ByVal refNo As String) As Form
+        Dim list = SelectDeclaration(refNo)
+        Return Ui.Run(Function()
                           GetType(Control).GetMethod("OnDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(list, New Object() {EventArgs.Empty})
-                          Return main.MdiChildren.Single(Function(f) f.GetType().Name = "frmDeclEX")
+                          Return Ui.Start().MdiChildren.Single(Function(f) f.GetType().Name = "frmDeclEX")
                       End Function)
     End Function
 
@@ -101,6 +108,25 @@ Public Class ReportTests
         Assert.Equal(2, rows.Count)
         Assert.Equal("Company Tax", rows(0)(0))
         Assert.Equal({"'0105555000123", "'000000", "INV-" & refNo, "2024-03-05", "1", "'29362100", "'000", "12.5", "KGM", "10.25", "KGM", "'P-" & refNo, "2024-03-07", "'FDA"}, rows(1))
+    End Sub
+
+    <Fact>
+    Public Sub RestrictedReportExportLeavesAnXlsWithTheSelectedDeclarationsSections()
+        Dim refNo = NewDeclaration("R")
+        Dim folder = NewFolder()
+        SelectDeclaration(refNo)
+        Dim frm = Ui.OpenScreen("Frm_RestrictedReport")
+        Ui.Run(Sub() Ui.Ctl(Of TextBox)(frm, "txPath").Text = folder)
+        Ui.ClearMessages()
+        Ui.Click(frm, "Button1")
+        Ui.Run(Sub() Ui.Start().CloseAllChildForm())
+        Assert.Equal({"Export Excel Report to Path : " & folder & "\ Completed"}, Ui.Messages)
+        Assert.Empty(Directory.GetFiles(folder, "*.csv"))
+        Dim rows = XlsRows(folder)
+        Assert.Equal(13, rows.Count)
+        Assert.Equal({refNo, "'0105555000123", "0", "Report Co", "'INV-" & refNo, "'05/03/2024", "Vessel", "JP", "TH", "JPTYO", "THBKK", "FDA", "'P-" & refNo, "'07/03/2024"}, rows(3))
+        Assert.Equal({"1", "'PRD1", "Thai desc", "Eng desc", "'29362100", "'000", "ZQ", "Powder", "12.5", "KGM", "10.25", "KGM", "LIC-" & refNo}, rows(8))
+        Assert.Equal({"LOT-A", "'01/01/2024", "'01/01/2026", "5", "KGM", "3", "BX"}, rows(11))
     End Sub
 
     <Fact>
