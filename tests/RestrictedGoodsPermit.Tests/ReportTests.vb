@@ -130,6 +130,32 @@ Public Class ReportTests
     End Sub
 
     <Fact>
+    Public Sub TransReportExportCountsTheMailboxsSendsOfTheDay()
+        Dim refNo = NewDeclaration("M")
+        Dim mailbox = refNo.Substring(0, 4)
+        Dim folder = NewFolder()
+        For i = 1 To 2
+            Ui.Db("insert into tblTrans_Cnt(RefNo, SendDate, SendTime, INVNO, CompanyTaxNo, RATE, USERNAME, GOVCODE, Mailbox, SendFlg) values('" & refNo & "', '2031-01-15 10:20:30', '10:20:30', 'INV-" & refNo & "', '0105555000123', 12.5, 'tester', 'FDA', 'MBX1', '1')")
+        Next
+        Dim frm = Ui.OpenScreen("Frm_TransReport")
+        Ui.Run(Sub()
+                   Ui.Ctl(Of ComboBox)(frm, "cbMailbox").SelectedItem = mailbox
+                   Ui.Ctl(Of DateTimePicker)(frm, "dtpFrom").Value = New Date(2031, 1, 15)
+                   Ui.Ctl(Of DateTimePicker)(frm, "dtpTo").Value = New Date(2031, 1, 15)
+                   Ui.Ctl(Of TextBox)(frm, "txPath").Text = folder
+               End Sub)
+        Ui.ClearMessages()
+        Ui.Click(frm, "Button1")
+        Ui.Run(Sub() frm.Close())
+        Assert.Equal({"Export Excel Report to Path : " & folder & "\ Completed"}, Ui.Messages)
+        Assert.Empty(Directory.GetFiles(folder, "*.csv"))
+        Assert.EndsWith("TransactionReport_" & mailbox & "_15012031To15012031.xls", Directory.GetFiles(folder).Single())
+        Dim rows = XlsRows(folder)
+        Assert.Equal(2, rows.Count)
+        Assert.Equal({refNo, "'15/01/2031", "10:20:30", "INV-" & refNo, "'0105555000123", "12.5", "2", "25", "'P-" & refNo, "tester", "MBX1", "FDA"}, rows(1))
+    End Sub
+
+    <Fact>
     Public Sub CancelReportShowsTheTickedReferencesWithTodayAsCancelDate()
         Dim refs = {NewDeclaration("C"), NewDeclaration("C"), NewDeclaration("C")}
         Dim frm = Ui.OpenScreen("Frm_CanReport")
