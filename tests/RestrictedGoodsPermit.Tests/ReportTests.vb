@@ -156,6 +156,27 @@ Public Class ReportTests
     End Sub
 
     <Fact>
+    Public Sub TransStatusReportExportListsTheReferencesDetailLines()
+        Dim refNo = NewDeclaration("S")
+        Dim folder = NewFolder()
+        Dim frm = Ui.OpenScreen("Frm_TransStatusReport")
+        Ui.Run(Sub()
+                   Ui.Ctl(Of ComboBox)(frm, "cbStatus").SelectedItem = "ACCEPT"
+                   Ui.Ctl(Of ComboBox)(frm, "cbRefFrom").Text = refNo
+                   Ui.Ctl(Of TextBox)(frm, "txPath").Text = folder
+               End Sub)
+        Ui.ClearMessages()
+        Ui.Click(frm, "btExport")
+        Ui.Run(Sub() frm.Close())
+        Assert.Equal({"Export Excel Report to Path : " & folder & "\ Completed"}, Ui.Messages)
+        Assert.Empty(Directory.GetFiles(folder, "*.csv"))
+        Assert.EndsWith("ACCEPT_" & refNo & "To.xls", Directory.GetFiles(folder).Single())
+        Dim rows = XlsRows(folder)
+        Assert.Equal(2, rows.Count)
+        Assert.Equal({refNo, "INV-" & refNo, "'05/03/2024", "1", "PRD1", "Brandy", "Eng desc", "Thai desc", "'29362100", "'000", "JP", "TH", "2", "BX", "10.25", "KGM", "12.5", "KGM", "100.5", "Powder", "USD", "'FDA", "LIC-" & refNo, "LOT-A", "20240101", "20260101", "5", "KGM", "3", "BX"}, rows(1))
+    End Sub
+
+    <Fact>
     Public Sub CancelReportShowsTheTickedReferencesWithTodayAsCancelDate()
         Dim refs = {NewDeclaration("C"), NewDeclaration("C"), NewDeclaration("C")}
         Dim frm = Ui.OpenScreen("Frm_CanReport")
