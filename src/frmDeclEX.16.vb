@@ -453,6 +453,8 @@ Partial Public Class frmDeclEX
 
         ' The report reference comes from the text box as typed, untrimmed.
         sReferenceNo = txRefNo.Text
+        ' An open report is closed first, so Load builds the report again for this reference.
+        Frm_Report.Close()
         Frm_Report.Show()
     End Sub
 

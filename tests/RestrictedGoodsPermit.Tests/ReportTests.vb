@@ -90,6 +90,22 @@ Public Class ReportTests
     End Sub
 
     <Fact>
+    Public Sub PrintWhileTheReportIsOpenShowsTheNewDeclaration()
+        Dim first = NewDeclaration("P")
+        Dim second = NewDeclaration("P")
+        Ui.Click(OpenDeclaration(first), "btPrint")
+        Ui.Click(OpenDeclaration(second), "btPrint")
+        Dim report = Ui.Run(Function() Application.OpenForms.Cast(Of Form)().Single(Function(f) f.GetType().Name = "Frm_Report"))
+        Dim text = ViewerText(report)
+        Ui.Run(Sub()
+                   report.Close()
+                   Ui.Start().CloseAllChildForm()
+               End Sub)
+        Assert.Contains("Permit_no: P-" & second, text)
+        Assert.DoesNotContain(first, text)
+    End Sub
+
+    <Fact>
     Public Sub ImportReportExportLeavesAnXlsWithTheDeclarationsRows()
         Dim refNo = NewDeclaration("I")
         Dim folder = NewFolder()
