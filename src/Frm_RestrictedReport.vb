@@ -283,7 +283,7 @@ Public Class Frm_RestrictedReport
                 Refno = charcd & dr.Item("RefNo").ToString & charcd
 
                 CompanyTaxNo = charcd & "'" & dr.Item("CompanyTaxNo").ToString & charcd
-                CompanyBranch = charcd & dr.Item("CompanyBranch").ToString & charcd
+                CompanyBranch = charcd & "'" & dr.Item("CompanyBranch").ToString & charcd
                 CompanyName = charcd & dr.Item("CompanyName").ToString & charcd
                 InvoiceNo = charcd & "'" & dr.Item("INVNO").ToString & charcd
 

@@ -61,6 +61,18 @@ Public Class ReportTests
         Return rows
     End Function
 
+    ''' <summary>
+    ''' Ui.OnDialog for the modal default instances (PopupRef, Frm_ImportReport): the action runs once
+    ''' the dialog's own loop is running, and the harness's "answered" mark is cleared afterwards,
+    ''' because the next ShowDialog shows the same form object again.
+    ''' </summary>
+    Private Shared Sub OnDefaultDialog(ByVal formName As String, ByVal action As Action(Of Form))
+        Ui.OnDialog(formName, Sub(f) f.BeginInvoke(New MethodInvoker(Sub()
+                                                                         action(f)
+                                                                         f.Tag = Nothing
+                                                                     End Sub)))
+    End Sub
+
     Private Shared Function ViewerText(ByVal frm As Form) As String
         Return Ui.Run(Function() Ui.Ctl(Of Control)(frm, "crvDisplay").Controls(0).Text)
     End Function
@@ -106,15 +118,43 @@ Public Class ReportTests
     End Sub
 
     <Fact>
+    Public Sub PrintOfANewUnsavedDeclarationShowsAnEmptyReportThatPagesWithoutError()
+        Dim main = Ui.Start()
+        Dim decl = Ui.Run(Function()
+                              main.CloseAllChildForm()
+                              main.mnuMainscreen.PerformClick()
+                              Ui.Ctl(Of Button)(main.MdiChildren.Single(), "btNewRef").PerformClick()
+                              Return main.MdiChildren.Single(Function(f) f.GetType().Name = "frmDeclEX")
+                          End Function)
+        Ui.ClearMessages()
+        Ui.Click(decl, "btPrint")
+        Dim report = Ui.Run(Function() Application.OpenForms.Cast(Of Form)().Single(Function(f) f.GetType().Name = "Frm_Report"))
+        Ui.Click(report, "cmdMoveNext")
+        Ui.Click(report, "cmdMoveLast")
+        Ui.Run(Sub() Ui.Ctl(Of TextBox)(report, "txtPage").Text = "3")
+        Ui.Click(report, "cmdGoTo")
+        Dim text = ViewerText(report)
+        Dim page = Ui.Run(Function() Ui.Ctl(Of Label)(report, "lblPage").Text)
+        Ui.Run(Sub()
+                   report.Close()
+                   main.CloseAllChildForm()
+               End Sub)
+        Assert.Empty(Ui.Messages)
+        Assert.StartsWith("Page 1 of 1", text)
+        Assert.Contains("[RestrictedGoodsPermit_ResGoodsControl_Row] no rows", text)
+        Assert.EndsWith(": 1", page)
+    End Sub
+
+    <Fact>
     Public Sub ImportReportExportLeavesAnXlsWithTheDeclarationsRows()
         Dim refNo = NewDeclaration("I")
         Dim folder = NewFolder()
         Dim decl = OpenDeclaration(refNo)
-        Ui.OnDialog("Frm_ImportReport", Sub(f) f.BeginInvoke(New MethodInvoker(Sub()
-                                                                                  Ui.Ctl(Of TextBox)(f, "txPath").Text = folder
-                                                                                  Ui.Ctl(Of Button)(f, "Button1").PerformClick()
-                                                                                  f.Close()
-                                                                              End Sub)))
+        OnDefaultDialog("Frm_ImportReport", Sub(f)
+                                                Ui.Ctl(Of TextBox)(f, "txPath").Text = folder
+                                                Ui.Ctl(Of Button)(f, "Button1").PerformClick()
+                                                f.Close()
+                                            End Sub)
         Ui.ClearMessages()
         Ui.Click(decl, "btExport")
         Ui.Run(Sub() Ui.Start().CloseAllChildForm())
@@ -140,7 +180,7 @@ Public Class ReportTests
         Assert.Empty(Directory.GetFiles(folder, "*.csv"))
         Dim rows = XlsRows(folder)
         Assert.Equal(13, rows.Count)
-        Assert.Equal({refNo, "'0105555000123", "0", "Report Co", "'INV-" & refNo, "'05/03/2024", "Vessel", "JP", "TH", "JPTYO", "THBKK", "FDA", "'P-" & refNo, "'07/03/2024"}, rows(3))
+        Assert.Equal({refNo, "'0105555000123", "'000000", "Report Co", "'INV-" & refNo, "'05/03/2024", "Vessel", "JP", "TH", "JPTYO", "THBKK", "FDA", "'P-" & refNo, "'07/03/2024"}, rows(3))
         Assert.Equal({"1", "'PRD1", "Thai desc", "Eng desc", "'29362100", "'000", "ZQ", "Powder", "12.5", "KGM", "10.25", "KGM", "LIC-" & refNo}, rows(8))
         Assert.Equal({"LOT-A", "'01/01/2024", "'01/01/2026", "5", "KGM", "3", "BX"}, rows(11))
     End Sub
@@ -169,6 +209,25 @@ Public Class ReportTests
         Dim rows = XlsRows(folder)
         Assert.Equal(2, rows.Count)
         Assert.Equal({refNo, "'15/01/2031", "10:20:30", "INV-" & refNo, "'0105555000123", "12.5", "2", "25", "'P-" & refNo, "tester", "MBX1", "FDA"}, rows(1))
+    End Sub
+
+    <Fact>
+    Public Sub TransReportExportOfADayWithoutSendsLeavesTheHeaderOnly()
+        Dim folder = NewFolder()
+        Dim frm = Ui.OpenScreen("Frm_TransReport")
+        Ui.Run(Sub()
+                   Ui.Ctl(Of DateTimePicker)(frm, "dtpFrom").Value = New Date(2031, 2, 20)
+                   Ui.Ctl(Of DateTimePicker)(frm, "dtpTo").Value = New Date(2031, 2, 20)
+                   Ui.Ctl(Of TextBox)(frm, "txPath").Text = folder
+               End Sub)
+        Ui.ClearMessages()
+        Ui.Click(frm, "Button1")
+        Ui.Run(Sub() frm.Close())
+        Assert.Equal({"Export Excel Report to Path : " & folder & "\ Completed"}, Ui.Messages)
+        Assert.EndsWith("TransactionReport_ALL_20022031To20022031.xls", Directory.GetFiles(folder).Single())
+        Dim rows = XlsRows(folder)
+        Assert.Equal(1, rows.Count)
+        Assert.Equal("RefNo", rows(0)(0))
     End Sub
 
     <Fact>
@@ -202,13 +261,13 @@ Public Class ReportTests
                    Ui.Ctl(Of ComboBox)(frm, "cbRefTo").Text = refs(2)
                End Sub)
         Dim listed As New List(Of String)
-        Ui.OnDialog("PopupRef", Sub(f)
-                                    For Each item As ListViewItem In Ui.Ctl(Of ListView)(f, "lsRef").Items
-                                        listed.Add(item.SubItems(1).Text)
-                                        item.Checked = item.SubItems(1).Text <> refs(1)
-                                    Next
-                                    Ui.Ctl(Of Button)(f, "Button1").PerformClick()
-                                End Sub)
+        OnDefaultDialog("PopupRef", Sub(f)
+                                        For Each item As ListViewItem In Ui.Ctl(Of ListView)(f, "lsRef").Items
+                                            listed.Add(item.SubItems(1).Text)
+                                            item.Checked = item.SubItems(1).Text <> refs(1)
+                                        Next
+                                        Ui.Ctl(Of Button)(f, "Button1").PerformClick()
+                                    End Sub)
         Ui.ClearMessages()
         Ui.Click(frm, "btPre")
         Dim pages = ViewerText(frm)
@@ -223,6 +282,44 @@ Public Class ReportTests
         Assert.DoesNotContain(refs(1), pages)
         Assert.Contains("CanDate: " & DateTime.Today.ToString("dd/MM/yyyy"), pages)
         Assert.Contains("Reason: Wrong goods", pages)
+    End Sub
+
+    <Fact>
+    Public Sub CancelReportWantsAReasonAnOrderedRangeAndATickedReference()
+        Dim refNo = NewDeclaration("C")
+        Dim frm = Ui.OpenScreen("Frm_CanReport")
+        Ui.ClearMessages()
+        Ui.Click(frm, "btPre")
+        Ui.Run(Sub()
+                   Ui.Ctl(Of TextBox)(frm, "txReason").Text = "Wrong goods"
+                   Ui.Ctl(Of ComboBox)(frm, "cbRefFrom").Text = "B"
+                   Ui.Ctl(Of ComboBox)(frm, "cbRefTo").Text = "A"
+               End Sub)
+        Ui.Click(frm, "btPre")
+        Ui.Run(Sub()
+                   Ui.Ctl(Of CheckBox)(frm, "chkUpcase").Checked = True
+                   Ui.Ctl(Of ComboBox)(frm, "cbRefFrom").Text = "A"
+                   Ui.Ctl(Of ComboBox)(frm, "cbRefTo").Text = "B"
+               End Sub)
+        Ui.Click(frm, "btPre")
+        Ui.Run(Sub()
+                   Ui.Ctl(Of CheckBox)(frm, "chkUpcase").Checked = False
+                   Ui.Ctl(Of ComboBox)(frm, "cbRefFrom").Text = refNo
+                   Ui.Ctl(Of ComboBox)(frm, "cbRefTo").Text = ""
+               End Sub)
+        ' Preview with nothing ticked keeps the list open; Cancel then closes it with no report.
+        OnDefaultDialog("PopupRef", Sub(f)
+                                        Ui.Ctl(Of Button)(f, "Button1").PerformClick()
+                                        Ui.Ctl(Of Button)(f, "Button2").PerformClick()
+                                    End Sub)
+        Ui.Click(frm, "btPre")
+        Dim text = ViewerText(frm)
+        Ui.Run(Sub() frm.Close())
+        Assert.Equal({"ยังไม่ได้ป้อน สาเหตุการยกเลิก กรุณาป้อนก่อน  Preview รายงาน",
+                      "ไม่ได้เลือกค้นหาแบบ มากไปน้อย ค่า ตั้งแต่ Refno จะต้องน้อยกว่า ถึง RefNo.",
+                      "เลือกค้นหาแบบ มากไปน้อย ค่าตั้งแต่ Refno จะต้องมากกว่า ถึง RefNo.",
+                      "ยังไม่ได้เลือก Reference ที่ต้องการ ยกเลิกเพื่อออกรายงาน กรุณาเลือกก่อน"}, Ui.Messages)
+        Assert.Equal("", text)
     End Sub
 
 End Class
