@@ -40,9 +40,9 @@ Public Class ReportTests
                       End Function)
     End Function
 
-    ''' <summary>An empty folder of its own for one export.</summary>
+    ''' <summary>An empty folder of its own for one export, in the data folder.</summary>
     Private Shared Function NewFolder() As String
-        Dim folder = Path.Combine(Path.GetTempPath(), "rgp-report-" & Guid.NewGuid().ToString("N"))
+        Dim folder = Path.Combine(If(Environment.GetEnvironmentVariable("RGP_DATA"), Path.GetTempPath()), "reports", Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(folder)
         Return folder
     End Function
