@@ -214,8 +214,6 @@ Public Class Db
         Dim fix As New List(Of String)
         For Each c In td.Columns
             If c.Type = "datetime" OrElse c.Type = "date" OrElse c.Type = "smalldatetime" Then fix.Add(Quote(c.Name) & " = dtnorm(" & Quote(c.Name) & ")")
-            ' any other IDENTITY column (not the lone key) is numbered by the triggers
-            If c.IsIdentity AndAlso Not c.IsKey Then fix.Add(Quote(c.Name) & " = coalesce(" & Quote(c.Name) & ", (SELECT ifnull(max(" & Quote(c.Name) & "), 0) + 1 FROM " & Quote(td.Name) & "))")
             If c.Type = "decimal" OrElse c.Type = "numeric" Then fix.Add(Quote(c.Name) & " = CASE WHEN typeof(" & Quote(c.Name) & ") IN ('integer','real') THEN round(" & Quote(c.Name) & ", " & c.Scale & ") ELSE " & Quote(c.Name) & " END")
         Next
         If fix.Count > 0 Then
