@@ -121,6 +121,7 @@ Public Class ProductCustomerTests
         Ui.Click(frm, "btn_add")
         SetText(frm, New Dictionary(Of String, String) From {{"txt_taxno", tax}})
         Ui.OnDialog("select_tariff", Sub(f)
+                                         Ui.Ctl(Of TextBox)(f, "txtTarrCode").Text = ""
                                          Ui.Ctl(Of TextBox)(f, "txtDESCR").Text = "Medicine " & code
                                          Ui.Ctl(Of Button)(f, "btnSearch").PerformClick()
                                          Ui.Ctl(Of ListView)(f, "lst_tariff").Items(0).Selected = True
