@@ -200,7 +200,7 @@ Public Class ConfigTests
         Ui.Db("insert into tblConfig(TaxNo, Branch, AttorIDCard, CarrierCode, PreArrivalRunning, active, PathAuditLogFile) values('0106" & s & "', '000000', '', '" & mailbox & "', 1, '1', '" & folder & "\')")
         ' A second profile listed after it must not hide its references.
         Ui.Db("insert into tblConfig(TaxNo, Branch, AttorIDCard, CarrierCode, active) values('0107" & s & "', '000000', '', 'M" & s.Substring(6) & "', '1')")
-        Ui.Db("insert into tblResGoodsControl(RefNo, Status, SendDate) values('" & failed & "', 'S', getdate())")
+        Ui.Db("insert into tblResGoodsControl(RefNo, Status, SendDate, ArrivalDate) values('" & failed & "', 'S', getdate(), getdate())")
         Ui.Db("insert into tblResGoodsDetail(RefNo, ItemNo, status) values('" & failed & "', 1, 'S')")
         Ui.Db("insert into tblResponse(RefNo, Status) values('" & failed & "', 'S')")
         For Each ref In {failed, sent, other}
