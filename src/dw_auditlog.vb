@@ -146,8 +146,10 @@ Public Class dw_auditlog
 
                                     Dim strsq As String = ""
 
-                                    strsq = "Update tblTrans_Cnt Set SendFlg = '1' Where RefNo = '" & sqlRefNo & "'"
-                                    Conn.Update_Insert_Delete_Data(strsq, SqlConn)
+                                    strsq = "Update tblTrans_Cnt Set SendFlg = '1' Where RefNo = @RefNo"
+                                    Dim cmdSent As New SqlClient.SqlCommand(strsq, SqlConn)
+                                    cmdSent.Parameters.AddWithValue("@RefNo", referenNo)
+                                    cmdSent.ExecuteNonQuery()
                                     Conn.CloseConnection(SqlConn)
                                 End If
                             End If
