@@ -229,6 +229,7 @@ Public Class Master_Currency
                     Conn.Update_Insert_Delete_Data(strDelete, SqlConn)
                     sSQLda.Update(changes.Tables("Customer"))
                     Conn.CloseConnection(SqlConn)
+                    flagImport = False
                     MessageBox.Show("Update Success", "RestrictedGoodsPermit")
                 Catch ex As Exception
                     Conn.CloseConnection(SqlConn)

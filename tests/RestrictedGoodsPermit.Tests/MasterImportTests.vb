@@ -72,6 +72,25 @@ Public Class MasterImportTests
         Ui.ClearMessages()
     End Sub
 
+    ''' <summary>An ordinary Save after an import saves the grid's change and keeps the imported rates.</summary>
+    <Fact>
+    Public Sub CurrencySaveAfterAnImportKeepsTheTable()
+        Dim cur = Code(3)
+        Dim local = Path.Combine(Environment.GetEnvironmentVariable("RGP_DATA"), "currency-" & cur & ".txt")
+        File.WriteAllLines(local, {cur & "01012567" & "30062567" & "35.1234".PadLeft(11)})
+        Dim frm = Ui.OpenScreen("Master_Currency")
+        Ui.Run(Sub() Ui.Ctl(Of TextBox)(frm, "txt_filename").Text = local)
+        Ui.Click(frm, "btn_Import")
+        Ui.Click(frm, "btn_Csave")
+        Ui.ClearMessages()
+        Ui.Run(Sub() CType(Ui.Ctl(Of DataGridView)(frm, "DG_Currency").DataSource, DataTable).Select("CurrencyCountryCode = '" & cur & "'")(0)("BathCurrency") = 36.5)
+        Ui.Click(frm, "btn_Csave")
+        Assert.Equal({"Update Success"}, Ui.Messages)
+        Assert.Equal(36.5D, CDec(Ui.Db("select BathCurrency from tblCurrency where CurrencyCountryCode = '" & cur & "'").Rows(0)(0)))
+        Ui.Run(Sub() frm.Close())
+        Ui.ClearMessages()
+    End Sub
+
     Private Shared Sub PutZip(ByVal name As String, ByVal lines As IEnumerable(Of String))
         Dim dir = Path.Combine(Environment.GetEnvironmentVariable("RGP_DATA"), name)
         Directory.CreateDirectory(dir)
