@@ -139,6 +139,12 @@ Partial Public Class frmDeclEX
                 If dt.Rows.Count > 0 Then
                     txLoading.Text = dt.Rows(0).Item("lodgement_name").ToString()
                 End If
+                cbDischarge.Text = dr("DischargePort").ToString()
+                ds = Conn.SelectDataset("Select * from port_lodgement Where lodgement_code = '" & Replace(cbDischarge.Text, "'", "''") & "'", "port_lodgement2", SqlConn)
+                dt = ds.Tables("port_lodgement2")
+                If dt.Rows.Count > 0 Then
+                    txDischarge.Text = dt.Rows(0).Item("lodgement_name").ToString()
+                End If
 
                 Try
                     dtpArrival.Value = CDate(dr("ArrivalDate").ToString())

@@ -1,0 +1,185 @@
+Imports System.Reflection
+
+''' <summary>The permit declaration jobs: mainscreen's permit tab, frmDeclEX and its dialogs.</summary>
+Public Class DeclarationTests
+
+    Private Shared counter As Integer = New Random().Next(100, 800)
+
+    ''' <summary>Keys of one test: its company tax number, carrier code and agency.</summary>
+    Private Class Profile
+        Public Tax, Carrier, Gov, Inv As String
+    End Class
+
+    ''' <summary>
+    ''' The rows other areas' screens make: a sending profile (Config, running number 41), its customer
+    ''' (Master_Customer), the agency (Master_Govtax), licence type, country and informant codes.
+    ''' </summary>
+    Private Shared Function NewProfile(Optional ByVal gov As String = Nothing) As Profile
+        counter += 1
+        Dim k = DateTime.Now.ToString("HHmmssfff")
+        Dim p As New Profile With {.Tax = "77" & k & counter, .Carrier = "Z" & counter, .Gov = If(gov, "G" & k), .Inv = "INV" & k}
+        Ui.Db("insert into tblConfig(ID, TaxNo, Branch, AttorIDCard, Name, XMLUserID, CarrierCode, PreArrivalRunning, active) select coalesce(max(ID), 0) + 1, '" & p.Tax & "', '000000', '', 'Decl', 'XU" & k & "', '" & p.Carrier & "', 41, '1' from tblConfig")
+        Ui.Db("insert into tblCustomer(CustomerCode, CustomerName, Company_tax_no, Company_branch, PersonalID) values('C" & k & "', 'Decl Co " & k & "', '" & p.Tax & "', '000000', '')")
+        Ui.Db("insert into tblGOVTax(TaxID, SName, FNameTH) select '099400000" & counter & "', '" & p.Gov & "', 'Agency " & p.Gov & "' where not exists (select 1 from tblGOVTax where SName = '" & p.Gov & "')")
+        Ui.Db("insert into tblLicenseType(LicenseTypeID, LicenseType) select '1', 'Import' where not exists (select 1 from tblLicenseType where LicenseTypeID = '1')")
+        Ui.Db("insert into tblCountry(CountryCode, CountryName) select 'JP', 'Japan' where not exists (select 1 from tblCountry where CountryCode = 'JP')")
+        Ui.Db("insert into port_lodgement(lodgement_code, lodgement_name) select 'THBK', 'Bangkok Port' where not exists (select 1 from port_lodgement where lodgement_code = 'THBK')")
+        Return p
+    End Function
+
+    ''' <summary>Raises a control's protected event method as the user's action would.</summary>
+    Private Shared Sub Raise(ByVal ctl As Control, ByVal method As String, ByVal e As EventArgs)
+        ctl.GetType().GetMethod(method, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ctl, New Object() {e})
+    End Sub
+
+    ''' <summary>MainMenu → mainscreen (permit tab).</summary>
+    Private Shared Function OpenMainscreen() As Form
+        Ui.Run(Sub() Ui.Start().CloseAllChildForm())
+        Return Ui.OpenScreen("mainscreen")
+    End Function
+
+    Private Shared Function DeclForm() As RestrictedGoodsPermit.frmDeclEX
+        Return Ui.Run(Function() Ui.Start().MdiChildren.OfType(Of RestrictedGoodsPermit.frmDeclEX)().Last())
+    End Function
+
+    ''' <summary>mainscreen's New Reference: a blank frmDeclEX.</summary>
+    Private Shared Function NewDeclaration() As RestrictedGoodsPermit.frmDeclEX
+        Ui.Click(OpenMainscreen(), "btNewRef")
+        Return DeclForm()
+    End Function
+
+    ''' <summary>Fills the header as the user types it (company, agency, licence type, invoice, dates, countries, informant).</summary>
+    Private Shared Sub FillHeader(ByVal frm As Form, ByVal p As Profile)
+        Ui.Run(Sub()
+                   Ui.Ctl(Of ComboBox)(frm, "txComTax").Text = p.Tax
+                   Ui.Ctl(Of TextBox)(frm, "txComBranch").Text = "000000"
+                   Ui.Ctl(Of ComboBox)(frm, "cbGov").Text = p.Gov
+                   Ui.Ctl(Of ComboBox)(frm, "cbLicenseType").Text = "1"
+                   Ui.Ctl(Of TextBox)(frm, "txInvoiceNo").Text = p.Inv
+                   Dim inv = Ui.Ctl(Of DateTimePicker)(frm, "dtpInvoiceDate")
+                   Raise(inv, "OnDropDown", EventArgs.Empty)
+                   inv.Value = New Date(2024, 3, 5)
+                   Dim arr = Ui.Ctl(Of DateTimePicker)(frm, "dtpArrival")
+                   Raise(arr, "OnDropDown", EventArgs.Empty)
+                   arr.Value = New Date(2024, 3, 9)
+                   Ui.Ctl(Of ComboBox)(frm, "cbPurchaseCountry").Text = "JP"
+                   Ui.Ctl(Of ComboBox)(frm, "cbDestinationCountry").Text = "JP"
+                   Ui.Ctl(Of ComboBox)(frm, "cbLoading").Text = "THBK"
+                   Ui.Ctl(Of ComboBox)(frm, "cbDischarge").Text = "THBK"
+                   Ui.Ctl(Of TextBox)(frm, "txInformId").Text = "3100000000001"
+                   Ui.Ctl(Of ComboBox)(frm, "txInformName").Text = "Somchai"
+               End Sub)
+    End Sub
+
+    ''' <summary>A saved declaration header of a new profile, left open in frmDeclEX.</summary>
+    Private Shared Function SavedDeclaration(ByVal p As Profile) As RestrictedGoodsPermit.frmDeclEX
+        Dim frm = NewDeclaration()
+        FillHeader(frm, p)
+        Ui.ClearMessages()
+        Ui.Click(frm, "btSave")
+        Assert.Equal({"Save Control Completed"}, Ui.Messages)
+        Return frm
+    End Function
+
+    Private Shared Function Text(ByVal frm As Form, ByVal name As String) As String
+        Return Ui.Run(Function() Ui.Ctl(Of Control)(frm, name).Text)
+    End Function
+
+    ''' <summary>Fills an item (non-FDA agency) and clicks its Save.</summary>
+    Private Shared Sub SaveItem(ByVal frm As Form, ByVal invItem As String, ByVal desc As String)
+        Ui.Run(Sub()
+                   Ui.Ctl(Of TabControl)(frm, "TabCDetail").SelectedIndex = 1
+                   Ui.Ctl(Of Button)(frm, "btAddD").PerformClick()
+                   Ui.Ctl(Of TextBox)(frm, "txInvItem_Inv").Text = invItem
+                   Ui.Ctl(Of TextBox)(frm, "txtGoodsDescriptionThai_Inv").Text = desc & " TH"
+                   Ui.Ctl(Of TextBox)(frm, "txtGoodsDescriptionEnglish_Inv").Text = desc
+                   Ui.Ctl(Of TextBox)(frm, "txInvoiceQuantity_Inv").Text = "10"
+                   Ui.Ctl(Of ComboBox)(frm, "cbInvoiceQuantityUnit_Inv").Text = "PCE"
+                   Ui.Ctl(Of TextBox)(frm, "txTariff_Inv").Text = "29420000"
+                   Ui.Ctl(Of TextBox)(frm, "txStatCode_Inv").Text = "000"
+                   Ui.Ctl(Of TextBox)(frm, "txWeight_Inv").Text = "2.5"
+                   Ui.Ctl(Of ComboBox)(frm, "cbWeightUnit").Text = "KGM"
+                   Ui.Ctl(Of TextBox)(frm, "txPackage_Inv").Text = "1"
+                   Ui.Ctl(Of ComboBox)(frm, "cbPackageUnit_Inv").Text = "CT"
+                   Ui.Ctl(Of TextBox)(frm, "txFOBForeign_Inv").Text = "100"
+                   Ui.Ctl(Of ComboBox)(frm, "cbCurr_Inv").Text = "USD"
+                   Ui.Ctl(Of TextBox)(frm, "txRate_Inv").Text = "35"
+                   Ui.Ctl(Of TextBox)(frm, "txFOBBath_Inv").Text = "3500"
+               End Sub)
+        Ui.Click(frm, "btSaveD")
+    End Sub
+
+    Private Shared Function ItemNos(ByVal frm As Form) As List(Of String)
+        Return Ui.Run(Function() Ui.Ctl(Of ListView)(frm, "lvInvDet").Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(2).Text & ":" & i.SubItems(6).Text).ToList())
+    End Function
+
+    <Fact>
+    Public Sub SaveNewHeaderTakesTheProfilesNextReferenceNumber()
+        Dim p = NewProfile()
+        Dim frm = SavedDeclaration(p)
+        Dim ref = p.Carrier & "000000042"
+        Assert.Equal(ref, Text(frm, "txRefNo"))
+        Dim row = Ui.Db("select * from tblResGoodsControl where RefNo = '" & ref & "'").Rows(0)
+        Assert.Equal(p.Inv, row("INVNO"))
+        Assert.Equal(p.Gov, row("GOVCode"))
+        Assert.Equal("THBK", row("DischargePort"))
+        Assert.Equal(New Date(2024, 3, 5), CDate(row("INVDate")).Date)
+        Assert.Equal(42, CInt(Ui.Db("select PreArrivalRunning from tblConfig where CarrierCode = '" & p.Carrier & "'").Rows(0)(0)))
+        Assert.Equal("Create Header", Ui.Db("select DESCRIPT from tblActivityLog where REFNO = '" & ref & "'").Rows(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub SaveWithoutInvoiceNumberIsRefused()
+        Dim p = NewProfile()
+        Dim frm = NewDeclaration()
+        FillHeader(frm, p)
+        Ui.Run(Sub() Ui.Ctl(Of TextBox)(frm, "txInvoiceNo").Text = "")
+        Ui.ClearMessages()
+        Ui.Click(frm, "btSave")
+        Assert.Equal({"Please Input Invoice No. Before Save !!!!"}, Ui.Messages)
+        Assert.Equal(0, Ui.Db("select * from tblResGoodsControl where CompanyTaxNo = '" & p.Tax & "'").Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub OpenFromMainscreenLoadsAndUpdateKeepsTheHeader()
+        Dim p = NewProfile()
+        Dim ref = Text(SavedDeclaration(p), "txRefNo")
+        Dim screen = OpenMainscreen()
+        Ui.Run(Sub()
+                   Dim lv = Ui.Ctl(Of ListView)(screen, "lsIMHeader")
+                   Dim row = lv.Items.Cast(Of ListViewItem)().First(Function(i) i.SubItems(2).Text = ref)
+                   row.Selected = True
+                   Raise(lv, "OnDoubleClick", EventArgs.Empty)
+               End Sub)
+        Dim frm = DeclForm()
+        Assert.Equal(p.Inv, Text(frm, "txInvoiceNo"))
+        Assert.Equal("JP", Text(frm, "cbPurchaseCountry"))
+        Assert.Equal("Japan", Text(frm, "txPurchaseCountry"))
+        Assert.Equal("Agency " & p.Gov, Text(frm, "txGov"))
+        Assert.Equal("THBK", Text(frm, "cbDischarge"))
+        Ui.Run(Sub() Ui.Ctl(Of ComboBox)(frm, "txVesselName").Text = "SEA STAR")
+        Ui.ClearMessages()
+        Ui.Click(frm, "btSave")
+        Assert.Equal({"Save Control Completed"}, Ui.Messages)
+        Dim hdr = Ui.Db("select * from tblResGoodsControl where RefNo = '" & ref & "'").Rows(0)
+        Assert.Equal("SEA STAR", hdr("VesselName"))
+        Assert.Equal("THBK", hdr("DischargePort"))
+    End Sub
+
+    <Fact>
+    Public Sub SaveItemsListsThemOnTheDetailTab()
+        Dim p = NewProfile()
+        Dim frm = SavedDeclaration(p)
+        Dim ref = Text(frm, "txRefNo")
+        Ui.ClearMessages()
+        SaveItem(frm, "1", "Gloves")
+        SaveItem(frm, "2", "Masks")
+        Assert.Equal({"Save Detail Completed", "Save Detail Completed"}, Ui.Messages)
+        Assert.Equal({"1:Gloves", "2:Masks"}, ItemNos(frm))
+        Dim det = Ui.Db("select * from tblResGoodsDetail where RefNo = '" & ref & "' order by ItemNo")
+        Assert.Equal(2, det.Rows.Count)
+        Assert.Equal("000029420000", det.Rows(0)("TariffCode"))
+        Assert.Equal(p.Inv, det.Rows(1)("InvNo"))
+    End Sub
+
+End Class
