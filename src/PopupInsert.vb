@@ -55,7 +55,7 @@ Public Class PopupInsert
                 Conn.Update_Insert_Delete_Data(sSql, SqlConn)
                 sSql = "Update tblResGoodsProductDetail Set ItemNo = ItemNo + 1 Where RefNo = '" & Replace(Trim(sInsRef), "'", "''") & "' and ItemNo >= " & CInt(txItem.Text) & " and ItemNo < " & Trim(sInsItem)
                 Conn.Update_Insert_Delete_Data(sSql, SqlConn)
-            ElseIf CInt(sInsItem) < CInt(txItem.Text) Then
+            ElseIf CInt(sInsItem) < CInt(txItem.Text) AndAlso CInt(sInsItem) <> 0 Then
                 sSql = "Update tblResGoodsDetail Set ItemNo = ItemNo - 1 Where RefNo = '" & Replace(Trim(sInsRef), "'", "''") & "' and ItemNo <= " & CInt(txItem.Text) & " and ItemNo > " & Trim(sInsItem)
                 Conn.Update_Insert_Delete_Data(sSql, SqlConn)
                 sSql = "Update tblResGoodsAuthority Set ItemNo = ItemNo - 1 Where RefNo = '" & Replace(Trim(sInsRef), "'", "''") & "' and ItemNo <= " & CInt(txItem.Text) & " and ItemNo > " & Trim(sInsItem)

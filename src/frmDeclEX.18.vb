@@ -199,7 +199,12 @@ Partial Public Class frmDeclEX
 
 #Region "BUTTON PRESS"
     Private Sub btSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btSearch.Click
-
+        ' Text that is in no row would make the repeated search below run forever.
+        Dim col As Integer = If(txSearch.Text <> "", 2, 7), sText As String = If(txSearch.Text <> "", txSearch.Text, txTariffS.Text)
+        If sText <> "" AndAlso Not lvInvDet.Items.Cast(Of ListViewItem)().Any(Function(i) i.SubItems(col).Text = sText) Then
+            MsgBox("ไม่พบข้อมูลที่ค้นหา")
+            Exit Sub
+        End If
         If txSearch.Text <> "" Then
             ' FindItem resumes after the selected row and returns 0 both for row 0 and for no
             ' match. If the row now selected does not hold the exact text, the search runs again

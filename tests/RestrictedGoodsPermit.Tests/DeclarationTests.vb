@@ -32,6 +32,22 @@ Public Class DeclarationTests
         ctl.GetType().GetMethod(method, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ctl, New Object() {e})
     End Sub
 
+    ''' <summary>The next message box is answered Yes, as the user confirms.</summary>
+    Private Shared Sub AnswerYes()
+        Ui.OnDialog("MessageBoxForm", Sub(f) f.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Yes").PerformClick())
+    End Sub
+
+    ''' <summary>
+    ''' Ui.OnDialog for the program's default-instance dialogs: they are hidden, not disposed, on Close,
+    ''' so the mark Ui leaves on the form is taken off again for their next opening.
+    ''' </summary>
+    Private Shared Sub OnDialog(ByVal formName As String, ByVal action As Action(Of Form))
+        Ui.OnDialog(formName, Sub(f)
+                                  action(f)
+                                  f.Tag = Nothing
+                              End Sub)
+    End Sub
+
     ''' <summary>MainMenu → mainscreen (permit tab).</summary>
     Private Shared Function OpenMainscreen() As Form
         Ui.Run(Sub() Ui.Start().CloseAllChildForm())
@@ -81,6 +97,12 @@ Public Class DeclarationTests
         Return frm
     End Function
 
+    ''' <summary>Brings up the tab of frmDeclEX that holds the button (0 header, 1 detail), then clicks it.</summary>
+    Private Shared Sub ClickOnTab(ByVal frm As Form, ByVal tab As Integer, ByVal name As String)
+        Ui.Run(Sub() Ui.Ctl(Of TabControl)(frm, "TabCDetail").SelectedIndex = tab)
+        Ui.Click(frm, name)
+    End Sub
+
     Private Shared Function Text(ByVal frm As Form, ByVal name As String) As String
         Return Ui.Run(Function() Ui.Ctl(Of Control)(frm, name).Text)
     End Function
@@ -107,6 +129,24 @@ Public Class DeclarationTests
                    Ui.Ctl(Of TextBox)(frm, "txFOBBath_Inv").Text = "3500"
                End Sub)
         Ui.Click(frm, "btSaveD")
+    End Sub
+
+    ''' <summary>A saved header with items of these descriptions (invoice items 1, 2, ...).</summary>
+    Private Shared Function DeclarationWithItems(ByVal ParamArray descs As String()) As RestrictedGoodsPermit.frmDeclEX
+        Dim frm = SavedDeclaration(NewProfile())
+        For i = 0 To descs.Length - 1
+            SaveItem(frm, CStr(i + 1), descs(i))
+        Next
+        Return frm
+    End Function
+
+    ''' <summary>Clicks an item of the list (selects it), which loads it into the item boxes.</summary>
+    Private Shared Sub SelectItem(ByVal frm As Form, ByVal itemNo As String)
+        Ui.Run(Sub()
+                   Dim lv = Ui.Ctl(Of ListView)(frm, "lvInvDet")
+                   lv.SelectedItems.Clear()
+                   lv.Items.Cast(Of ListViewItem)().First(Function(i) i.SubItems(2).Text = itemNo).Selected = True
+               End Sub)
     End Sub
 
     Private Shared Function ItemNos(ByVal frm As Form) As List(Of String)
@@ -180,6 +220,207 @@ Public Class DeclarationTests
         Assert.Equal(2, det.Rows.Count)
         Assert.Equal("000029420000", det.Rows(0)("TariffCode"))
         Assert.Equal(p.Inv, det.Rows(1)("InvNo"))
+    End Sub
+
+    <Fact>
+    Public Sub DeleteItemRenumbersTheRest()
+        Dim frm = DeclarationWithItems("Gloves", "Masks", "Gowns")
+        SelectItem(frm, "2")
+        Assert.Equal("Masks", Text(frm, "txtGoodsDescriptionEnglish_Inv"))
+        AnswerYes()
+        Ui.Click(frm, "btDeleteD")
+        Assert.Equal({"1:Gloves", "2:Gowns"}, ItemNos(frm))
+        Assert.Equal(1, Ui.Db("select * from tblResGoodsDetail where RefNo = '" & Text(frm, "txRefNo") & "' and ItemNo = 2 and DescEN = 'Gowns'").Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub CopyItemAddsItUnderTheNextNumbers()
+        Dim frm = DeclarationWithItems("Gloves", "Masks")
+        SelectItem(frm, "1")
+        Ui.ClearMessages()
+        Ui.Click(frm, "btDCopy")
+        Assert.Equal({"Copy Detail To Item No. : 3 Completed"}, Ui.Messages)
+        Assert.Equal({"1:Gloves", "2:Masks", "3:Gloves"}, ItemNos(frm))
+        Assert.Equal(3, CInt(Ui.Db("select InvItem from tblResGoodsDetail where RefNo = '" & Text(frm, "txRefNo") & "' and ItemNo = 3").Rows(0)(0)))
+    End Sub
+
+    ''' <summary>PopupInsert answered with a position.</summary>
+    Private Shared Sub InsertAt(ByVal frm As Form, ByVal position As String)
+        OnDialog("PopupInsert", Sub(f)
+                                       Ui.Ctl(Of TextBox)(f, "txItem").Text = position
+                                       Ui.Ctl(Of Button)(f, "btUpdate").PerformClick()
+                                   End Sub)
+        Ui.Click(frm, "btInsert")
+    End Sub
+
+    <Fact>
+    Public Sub InsertNewItemAtAPositionShiftsTheOthersDown()
+        Dim frm = DeclarationWithItems("Gloves", "Masks")
+        Ui.Run(Sub()
+                   Ui.Ctl(Of Button)(frm, "btAddD").PerformClick()
+                   Ui.Ctl(Of TextBox)(frm, "txInvItem_Inv").Text = "3"
+                   Ui.Ctl(Of TextBox)(frm, "txtGoodsDescriptionThai_Inv").Text = "Caps TH"
+                   Ui.Ctl(Of TextBox)(frm, "txtGoodsDescriptionEnglish_Inv").Text = "Caps"
+                   Ui.Ctl(Of TextBox)(frm, "txInvoiceQuantity_Inv").Text = "1"
+                   Ui.Ctl(Of ComboBox)(frm, "cbInvoiceQuantityUnit_Inv").Text = "PCE"
+                   Ui.Ctl(Of TextBox)(frm, "txTariff_Inv").Text = "29420000"
+                   Ui.Ctl(Of TextBox)(frm, "txStatCode_Inv").Text = "000"
+                   For Each n In {"txWeight_Inv", "txPackage_Inv", "txFOBForeign_Inv", "txRate_Inv", "txFOBBath_Inv"}
+                       Ui.Ctl(Of TextBox)(frm, n).Text = "1"
+                   Next
+               End Sub)
+        InsertAt(frm, "1")
+        Assert.Equal({"1:Caps", "2:Gloves", "3:Masks"}, ItemNos(frm))
+    End Sub
+
+    <Fact>
+    Public Sub MoveItemToAnEarlierPosition()
+        Dim frm = DeclarationWithItems("Gloves", "Masks", "Gowns")
+        SelectItem(frm, "3")
+        InsertAt(frm, "1")
+        Assert.Equal({"1:Gowns", "2:Gloves", "3:Masks"}, ItemNos(frm))
+    End Sub
+
+    <Fact>
+    Public Sub SearchSelectsTheItemOrSaysItIsNotThere()
+        Dim frm = DeclarationWithItems("Gloves", "Masks", "Gowns")
+        Ui.Run(Sub() Ui.Ctl(Of TextBox)(frm, "txSearch").Text = "2")
+        Ui.Click(frm, "btSearch")
+        Assert.Equal("2", Ui.Run(Function() Ui.Ctl(Of ListView)(frm, "lvInvDet").SelectedItems(0).SubItems(2).Text))
+        Ui.Run(Sub() Ui.Ctl(Of TextBox)(frm, "txSearch").Text = "00")
+        Ui.ClearMessages()
+        Ui.Click(frm, "btSearch")
+        Assert.Equal({"ไม่พบข้อมูลที่ค้นหา"}, Ui.Messages)
+    End Sub
+
+    ''' <summary>Edit Authority, issue and licence typed, Save Item.</summary>
+    Private Shared Sub SaveLicence(ByVal frm As Form, ByVal issue As String, ByVal licence As String)
+        Ui.Click(frm, "btEditAuth")
+        Ui.Run(Sub()
+                   Ui.Ctl(Of ComboBox)(frm, "txIssue").Text = issue
+                   Ui.Ctl(Of TextBox)(frm, "txLicenseNo").Text = licence
+               End Sub)
+        Ui.Click(frm, "btn_saveDetail")
+    End Sub
+
+    <Fact>
+    Public Sub LicenceRowsOfAnItemSaveAndDelete()
+        Dim frm = DeclarationWithItems("Gloves")
+        Dim ref = Text(frm, "txRefNo")
+        SelectItem(frm, "1")
+        Ui.ClearMessages()
+        SaveLicence(frm, "0994000000001", "LIC-A")
+        SaveLicence(frm, "0994000000002", "LIC-B")
+        Assert.Equal({"Update Authority Success", "Update Authority Success"}, Ui.Messages)
+        Assert.Equal(2, Ui.Db("select * from tblResGoodsAuthority where RefNo = '" & ref & "' and ItemNo = 1").Rows.Count)
+        Ui.Click(frm, "btEditAuth")
+        Ui.Run(Sub()
+                   Dim lv = Ui.Ctl(Of ListView)(frm, "lst_detail")
+                   lv.Items(0).Selected = True
+                   Raise(lv, "OnClick", EventArgs.Empty)
+               End Sub)
+        AnswerYes()
+        Ui.Click(frm, "Button1")
+        Assert.Equal({"LIC-B"}, Ui.Run(Function() Ui.Ctl(Of ListView)(frm, "lst_detail").Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(4).Text).ToArray()))
+        Assert.Equal(1, Ui.Db("select * from tblResGoodsAuthority where RefNo = '" & ref & "' and ItemNo = 1").Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub ValidateAllDetailNamesTheItemWithoutLicence()
+        Dim frm = DeclarationWithItems("Gloves", "Masks")
+        SelectItem(frm, "1")
+        SaveLicence(frm, "0994000000001", "LIC-A")
+        Ui.ClearMessages()
+        Ui.Click(frm, "btValid")
+        Assert.Single(Ui.Messages)
+        Assert.Contains("Item : 2", Ui.Messages(0))
+        Assert.DoesNotContain("Item : 1", Ui.Messages(0))
+        SelectItem(frm, "2")
+        SaveLicence(frm, "0994000000001", "LIC-A")
+        Ui.ClearMessages()
+        Ui.Click(frm, "btValid")
+        Assert.Equal({"Validate Data Detail is Completed"}, Ui.Messages)
+    End Sub
+
+    ''' <summary>mainscreen's Search with these filters; the references listed.</summary>
+    Private Shared Function ListReferences(ByVal screen As Form, ByVal fromDate As Date, ByVal toDate As Date, ByVal ref As String, ByVal inv As String) As String()
+        Return Ui.Run(Function()
+                          Ui.Ctl(Of DateTimePicker)(screen, "txt_sdate").Value = fromDate
+                          Ui.Ctl(Of DateTimePicker)(screen, "txt_edate").Value = toDate
+                          Ui.Ctl(Of TextBox)(screen, "txRef").Text = ref
+                          Ui.Ctl(Of TextBox)(screen, "txInv").Text = inv
+                          Ui.Ctl(Of Button)(screen, "btn_list").PerformClick()
+                          Return Ui.Ctl(Of ListView)(screen, "lsIMHeader").Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(2).Text).ToArray()
+                      End Function)
+    End Function
+
+    <Fact>
+    Public Sub MainscreenSearchesByArrivalDateReferenceAndInvoice()
+        Dim p1 = NewProfile(), p2 = NewProfile()
+        Dim ref1 = Text(SavedDeclaration(p1), "txRefNo"), ref2 = Text(SavedDeclaration(p2), "txRefNo")
+        Dim screen = OpenMainscreen()
+        Assert.Equal({ref2}, ListReferences(screen, New Date(2024, 3, 9), New Date(2024, 3, 9), "", p2.Inv))
+        Assert.Equal({ref1}, ListReferences(screen, New Date(2024, 3, 1), New Date(2024, 3, 31), ref1, ""))
+        Assert.Empty(ListReferences(screen, New Date(2024, 3, 10), New Date(2024, 3, 31), ref1, ""))
+    End Sub
+
+    <Fact>
+    Public Sub MainscreenShowsTheItemsAndResponsesOfTheSelectedReference()
+        Dim ref = Text(DeclarationWithItems("Gloves", "Masks"), "txRefNo")
+        Ui.Db("insert into tblResponse(RefNo, Senddate, rcvdate, Status, InvoiceNo, InvoiceItem, LicenseIssue, Message) values('" & ref & "', '2024-03-10 08:00:00', '2024-03-10 09:30:00', 'A', 'INV', '1', '0994000000001', 'Accepted')")
+        Dim screen = OpenMainscreen()
+        ListReferences(screen, New Date(2024, 3, 9), New Date(2024, 3, 9), ref, "")
+        Ui.Run(Sub()
+                   Dim lv = Ui.Ctl(Of ListView)(screen, "lsIMHeader")
+                   lv.Items(0).Selected = True
+                   Raise(lv, "OnClick", EventArgs.Empty)
+               End Sub)
+        Assert.Equal({"Gloves TH", "Masks TH"}, Ui.Run(Function() Ui.Ctl(Of ListView)(screen, "lstIMDecDetail").Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(6).Text).ToArray()))
+        Assert.Equal("Accepted", Ui.Run(Function() Ui.Ctl(Of ListView)(screen, "lsIMResponse").Items(0).SubItems(7).Text))
+    End Sub
+
+    <Fact>
+    Public Sub ResendMarksTheReferenceAndItsItems()
+        Dim ref = Text(DeclarationWithItems("Gloves"), "txRefNo")
+        Dim screen = OpenMainscreen()
+        ListReferences(screen, New Date(2024, 3, 9), New Date(2024, 3, 9), ref, "")
+        Ui.Run(Sub() Ui.Ctl(Of ListView)(screen, "lsIMHeader").Items(0).Selected = True)
+        AnswerYes()
+        Ui.ClearMessages()
+        Ui.Click(screen, "btn_resend")
+        Assert.Equal({"Resend Status Completed"}, Ui.Messages)
+        Assert.Equal("Y", Ui.Db("select Status from tblResGoodsControl where RefNo = '" & ref & "'").Rows(0)(0))
+        Assert.Equal("Y", Ui.Db("select Status from tblResGoodsDetail where RefNo = '" & ref & "'").Rows(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub AddStartsABlankDeclarationThatSavesUnderTheNextNumber()
+        Dim p = NewProfile()
+        Dim frm = DeclarationWithItems("Gloves")
+        ClickOnTab(frm, 0, "btAdd")
+        Assert.Equal("", Text(frm, "txRefNo"))
+        Assert.Equal(0, Ui.Run(Function() Ui.Ctl(Of ListView)(frm, "lvInvDet").Items.Count))
+        FillHeader(frm, p)
+        Ui.ClearMessages()
+        Ui.Click(frm, "btSave")
+        Assert.Equal({"Save Control Completed"}, Ui.Messages)
+        Assert.Equal(p.Carrier & "000000042", Text(frm, "txRefNo"))
+    End Sub
+
+    <Fact>
+    Public Sub CopyRefCopiesTheHeaderItemsAndLicencesToTheNextNumber()
+        Dim frm = DeclarationWithItems("Gloves", "Masks")
+        Dim ref = Text(frm, "txRefNo")
+        SelectItem(frm, "2")
+        SaveLicence(frm, "0994000000001", "LIC-A")
+        Dim newRef = ref.Substring(0, 4) & "000000043"
+        Ui.ClearMessages()
+        ClickOnTab(frm, 0, "btRef")
+        Assert.Equal({"Copy Data To Reference No. : " & newRef & " Completed"}, Ui.Messages)
+        Assert.Equal(newRef, Text(frm, "txRefNo"))
+        Assert.Equal({"1:Gloves", "2:Masks"}, ItemNos(frm))
+        Assert.Equal(Ui.Db("select INVNO from tblResGoodsControl where RefNo = '" & ref & "'").Rows(0)(0), Ui.Db("select INVNO from tblResGoodsControl where RefNo = '" & newRef & "'").Rows(0)(0))
+        Assert.Equal("LIC-A", Ui.Db("select LicenseNo from tblResGoodsAuthority where RefNo = '" & newRef & "' and ItemNo = 2").Rows(0)(0))
     End Sub
 
 End Class
