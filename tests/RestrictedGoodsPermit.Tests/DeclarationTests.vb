@@ -423,4 +423,41 @@ Public Class DeclarationTests
         Assert.Equal("LIC-A", Ui.Db("select LicenseNo from tblResGoodsAuthority where RefNo = '" & newRef & "' and ItemNo = 2").Rows(0)(0))
     End Sub
 
+    ''' <summary>Opens a combo's list, picks the entry that starts with the text, and leaves the combo.</summary>
+    Private Shared Sub Pick(ByVal frm As Form, ByVal name As String, ByVal entry As String)
+        Ui.Run(Sub()
+                   Dim cb = Ui.Ctl(Of ComboBox)(frm, name)
+                   Raise(cb, "OnDropDown", EventArgs.Empty)
+                   cb.SelectedIndex = Enumerable.Range(0, cb.Items.Count).First(Function(i) cb.GetItemText(cb.Items(i)).StartsWith(entry))
+                   Raise(cb, "OnSelectionChangeCommitted", EventArgs.Empty)
+                   Raise(cb, "OnLeave", EventArgs.Empty)
+                   Raise(cb, "OnLostFocus", EventArgs.Empty)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub HeaderLookupsTurnPickedCodesIntoNames()
+        Dim p = NewProfile()
+        Ui.Db("insert into tblCtrlAgentPort(GOVCode, Portcode, FName) values('" & p.Gov & "', 'CO1', 'Office One')")
+        Ui.Db("insert into tblReqFactName(GOVCode, ReqFactName) values('" & p.Gov & "', 'Factory " & p.Gov & "')")
+        Ui.Db("insert into tblPersonal(PersonalID, PersonalName, FlagInform) values('" & p.Tax & "', 'Inform " & p.Gov & "', 'Y')")
+        Dim frm = NewDeclaration()
+        Pick(frm, "cbGov", p.Gov & " |")
+        Pick(frm, "cbCtrlOfficeCode", "CO1 |")
+        Pick(frm, "cbLicenseType", "1 |")
+        Pick(frm, "cbPurchaseCountry", "JP |")
+        Pick(frm, "cbLoading", "THBK |")
+        Pick(frm, "txReqFactName", "Factory " & p.Gov)
+        Pick(frm, "txInformName", "Inform " & p.Gov)
+        Assert.Equal({p.Gov, "Agency " & p.Gov, "CO1", "Office One", "1", "Import", "JP", "Japan", "THBK", "Bangkok Port", "Factory " & p.Gov, p.Tax},
+                     {"cbGov", "txGov", "cbCtrlOfficeCode", "txCtrlOfficeCode", "cbLicenseType", "txLicenseType", "cbPurchaseCountry", "txPurchaseCountry", "cbLoading", "txLoading", "txReqFactName", "txInformId"}.Select(Function(n) Text(frm, n)).ToArray())
+        Ui.ClearMessages()
+        Ui.Run(Sub()
+                   Dim cb = Ui.Ctl(Of ComboBox)(frm, "cbDestinationCountry")
+                   cb.Text = "QQ"
+                   Raise(cb, "OnLeave", EventArgs.Empty)
+               End Sub)
+        Assert.Equal({"ไม่พบประเทศนี้ในระบบกรุณาป้อนใหม่"}, Ui.Messages)
+    End Sub
+
 End Class
