@@ -460,4 +460,42 @@ Public Class DeclarationTests
         Assert.Equal({"ไม่พบประเทศนี้ในระบบกรุณาป้อนใหม่"}, Ui.Messages)
     End Sub
 
+    <Fact>
+    Public Sub ItemLookupsFillProductTariffLocationAndBahtAmount()
+        Dim p = NewProfile()
+        Dim k = p.Carrier
+        Ui.Db("insert into tblProduct(TaxNo, ProductID, DescTH, DescEN, BrandName, TariffCode, StatisticalCode) values('" & p.Tax & "', 'A" & k & "', 'Caps TH', 'Caps', 'TOP', '65050000', '000')")
+        Ui.Db("insert into tblProduct(TaxNo, ProductID, DescTH, DescEN, BrandName, TariffCode, StatisticalCode) values('" & p.Tax & "', 'P" & k & "', 'Gloves TH', 'Nitrile gloves', 'SAFE', '40151900', '001')")
+        Ui.Db("insert into REFTRS(TAR_CL, TAR_ST, THAIDESCR, ENGDESCR) values('9" & k & "123', '002', 'Tariff TH', 'Tariff " & k & "')", RestrictedGoodsPermit.modGParam.StrEzyConn)
+        Ui.Db("insert into tblLocationGoods(LocationCode, LocationName, Adress, Province) values('L" & k & "', 'Warehouse " & k & "', '1 Port Rd', 'Bangkok')")
+        Ui.Db("insert into tblCurrency(CurrencyCountryCode, BaseCurrency, BathCurrency, StartDate, EndDate) select 'JPZ', 100, 30.5, '2024-01-01', '2024-12-31' where not exists (select 1 from tblCurrency where CurrencyCountryCode = 'JPZ')")
+        Dim frm = SavedDeclaration(p)
+        Ui.Run(Sub() Ui.Ctl(Of TabControl)(frm, "TabCDetail").SelectedIndex = 1)
+        Pick(frm, "cbProduct", "P" & k)
+        Assert.Equal({"SAFE", "Nitrile gloves"}, {Text(frm, "txBrand_Inv"), Text(frm, "txtGoodsDescriptionEnglish_Inv")})
+        OnDialog("select_tariff", Sub(f)
+                                      Ui.Ctl(Of TextBox)(f, "txtTarrCode").Text = "9" & k
+                                      Ui.Ctl(Of Button)(f, "btnSearch").PerformClick()
+                                      Ui.Ctl(Of ListView)(f, "lst_tariff").Items(0).Selected = True
+                                      Ui.Ctl(Of Button)(f, "btn_ok").PerformClick()
+                                  End Sub)
+        Ui.Click(frm, "bttariff")
+        Assert.Equal({"9" & k & "123", "002"}, {Text(frm, "txTariff_Inv"), Text(frm, "txStatCode_Inv")})
+        OnDialog("Master_GoodsLocation", Sub(f)
+                                             Dim lv = Ui.Ctl(Of ListView)(f, "lst_Customer")
+                                             lv.Items.Cast(Of ListViewItem)().First(Function(i) i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Any(Function(x) x.Text = "L" & k)).Selected = True
+                                             Raise(lv, "OnClick", EventArgs.Empty)
+                                             Ui.Ctl(Of Button)(f, "btn_select").PerformClick()
+                                         End Sub)
+        Ui.Click(frm, "btLocation")
+        Assert.Equal({"L" & k, "Warehouse " & k, "Bangkok"}, {Text(frm, "txLocattionCode_Inv"), Text(frm, "txLocationName_Inv"), Text(frm, "txt_province")})
+        Pick(frm, "cbCurr_Inv", "JPZ |")
+        Ui.Run(Sub()
+                   Dim fob = Ui.Ctl(Of TextBox)(frm, "txFOBForeign_Inv")
+                   fob.Text = "200"
+                   Raise(fob, "OnLostFocus", EventArgs.Empty)
+               End Sub)
+        Assert.Equal({"JPZ", "61.00"}, {Text(frm, "cbCurr_Inv").Trim(), Text(frm, "txFOBBath_Inv")})
+    End Sub
+
 End Class
