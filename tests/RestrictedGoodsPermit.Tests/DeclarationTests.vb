@@ -38,14 +38,15 @@ Public Class DeclarationTests
     End Sub
 
     ''' <summary>
-    ''' Ui.OnDialog for the program's default-instance dialogs: they are hidden, not disposed, on Close,
-    ''' so the mark Ui leaves on the form is taken off again for their next opening.
+    ''' Ui.OnDialog, with the action posted to the dialog's own message loop so that the message boxes it
+    ''' brings up are answered too. The program's default-instance dialogs are hidden, not disposed, on
+    ''' Close, so the mark Ui leaves on the form is taken off again for their next opening.
     ''' </summary>
     Private Shared Sub OnDialog(ByVal formName As String, ByVal action As Action(Of Form))
-        Ui.OnDialog(formName, Sub(f)
-                                  action(f)
-                                  f.Tag = Nothing
-                              End Sub)
+        Ui.OnDialog(formName, Sub(f) f.BeginInvoke(New MethodInvoker(Sub()
+                                                                         action(f)
+                                                                         f.Tag = Nothing
+                                                                     End Sub)))
     End Sub
 
     ''' <summary>MainMenu → mainscreen (permit tab).</summary>
@@ -84,6 +85,7 @@ Public Class DeclarationTests
                    Ui.Ctl(Of ComboBox)(frm, "cbDischarge").Text = "THBK"
                    Ui.Ctl(Of TextBox)(frm, "txInformId").Text = "3100000000001"
                    Ui.Ctl(Of ComboBox)(frm, "txInformName").Text = "Somchai"
+                   Ui.Ctl(Of ComboBox)(frm, "txReqFactName").Text = "Factory"
                End Sub)
     End Sub
 
@@ -127,13 +129,20 @@ Public Class DeclarationTests
                    Ui.Ctl(Of ComboBox)(frm, "cbCurr_Inv").Text = "USD"
                    Ui.Ctl(Of TextBox)(frm, "txRate_Inv").Text = "35"
                    Ui.Ctl(Of TextBox)(frm, "txFOBBath_Inv").Text = "3500"
+                   Ui.Ctl(Of TextBox)(frm, "txBrand_Inv").Text = "SAFE"
+                   Ui.Ctl(Of TextBox)(frm, "txCharacteristic_Inv").Text = "Powder"
+                   Ui.Ctl(Of ComboBox)(frm, "cbOriginCountry_Inv").Text = "JP"
                End Sub)
         Ui.Click(frm, "btSaveD")
     End Sub
 
     ''' <summary>A saved header with items of these descriptions (invoice items 1, 2, ...).</summary>
     Private Shared Function DeclarationWithItems(ByVal ParamArray descs As String()) As RestrictedGoodsPermit.frmDeclEX
-        Dim frm = SavedDeclaration(NewProfile())
+        Return AgencyDeclarationWithItems(Nothing, descs)
+    End Function
+
+    Private Shared Function AgencyDeclarationWithItems(ByVal gov As String, ByVal ParamArray descs As String()) As RestrictedGoodsPermit.frmDeclEX
+        Dim frm = SavedDeclaration(NewProfile(gov))
         For i = 0 To descs.Length - 1
             SaveItem(frm, CStr(i + 1), descs(i))
         Next
@@ -496,6 +505,106 @@ Public Class DeclarationTests
                    Raise(fob, "OnLostFocus", EventArgs.Empty)
                End Sub)
         Assert.Equal({"JPZ", "61.00"}, {Text(frm, "cbCurr_Inv").Trim(), Text(frm, "txFOBBath_Inv")})
+    End Sub
+
+    <Fact>
+    Public Sub FdaItemLotsAreEnteredInEntryProductDetail()
+        Dim frm = AgencyDeclarationWithItems("FDA", "Gloves")
+        SelectItem(frm, "1")
+        Ui.ClearMessages()
+        OnDialog("Entry_ProductDetail", Sub(f)
+                                            Ui.Ctl(Of Button)(f, "btn_addH").PerformClick()
+                                            Ui.Ctl(Of TextBox)(f, "txLicenseNo").Text = "LOT1"
+                                            Ui.Ctl(Of TextBox)(f, "txMesure").Text = "2.5"
+                                            Ui.Ctl(Of ComboBox)(f, "txMUnit").Text = "KGM"
+                                            Ui.Ctl(Of TextBox)(f, "txQty").Text = "10"
+                                            Ui.Ctl(Of ComboBox)(f, "txQUnit").Text = "PCE"
+                                            Ui.Ctl(Of CheckBox)(f, "chkExpire").Checked = True
+                                            Ui.Ctl(Of Button)(f, "btn_saveDetail").PerformClick()
+                                            Ui.Ctl(Of Button)(f, "btn_close").PerformClick()
+                                        End Sub)
+        ClickOnTab(frm, 1, "btFDA")
+        Assert.Equal({"Update Success"}, Ui.Messages)
+        Assert.Equal("1", Text(frm, "txPD_cnt"))
+        Dim lot = Ui.Db("select * from tblResGoodsProductDetail where RefNo = '" & Text(frm, "txRefNo") & "' and ItemNo = 1").Rows(0)
+        Assert.Equal({"LOT1", "99991231", "1"}, {lot("LotNo"), lot("ExpiryDate"), lot("seqSort").ToString()})
+    End Sub
+
+    <Fact>
+    Public Sub OaepItemSourcesAreEnteredInEntrySource()
+        Dim frm = AgencyDeclarationWithItems("OAEP", "Cobalt")
+        SelectItem(frm, "1")
+        Ui.ClearMessages()
+        OnDialog("Entry_Source", Sub(f)
+                                     Ui.Ctl(Of TextBox)(f, "txLicenseNo").Text = "SRC-1"
+                                     Ui.Ctl(Of TextBox)(f, "txSRef").Text = "S1"
+                                     Ui.Ctl(Of TextBox)(f, "txName").Text = "Cobalt-60"
+                                     Ui.Ctl(Of TextBox)(f, "txQty").Text = "3"
+                                     Ui.Ctl(Of TextBox)(f, "txUnit").Text = "GBQ"
+                                     Ui.Ctl(Of Button)(f, "btn_saveDetail").PerformClick()
+                                     Ui.Ctl(Of Button)(f, "btn_close").PerformClick()
+                                 End Sub)
+        ClickOnTab(frm, 1, "btSource")
+        Assert.Equal({"Update Success"}, Ui.Messages)
+        Assert.Equal("1", Text(frm, "txSD_cnt"))
+        Assert.Equal("Cobalt-60", Ui.Db("select MaterialName from tblResGoodsSource where RefNo = '" & Text(frm, "txRefNo") & "' and ItemNo = 1 and LicenseNo = 'SRC-1'").Rows(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub AutoAddProductDetailGivesItemsWithoutLotsANoLotRow()
+        Dim frm = DeclarationWithItems("Gloves", "Masks")
+        Dim listed As Integer = 0
+        OnDialog("frmUpdateSDetail", Sub(f)
+                                         listed = Ui.Ctl(Of ListView)(f, "lsUpdate").CheckedItems.Count
+                                         Ui.Ctl(Of Button)(f, "btUpdate").PerformClick()
+                                         Ui.Ctl(Of Button)(f, "Button2").PerformClick()
+                                     End Sub)
+        ClickOnTab(frm, 1, "btUpPD")
+        Assert.Equal(2, listed)
+        Dim lots = Ui.Db("select * from tblResGoodsProductDetail where RefNo = '" & Text(frm, "txRefNo") & "' order by ItemNo")
+        Assert.Equal({"N/A:Y:20240305:2.5:KGM", "N/A:Y:20240305:2.5:KGM"}, lots.Rows.Cast(Of DataRow)().Select(Function(r) r("LotNo") & ":" & r("NoLot") & ":" & r("ManufactureDate") & ":" & CDec(r("Measurement")).ToString("0.###") & ":" & r("MeasurementUnit")).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub ChangeLogListsTheReferencesActivity()
+        Dim frm = DeclarationWithItems("Gloves")
+        Dim log As String() = Nothing
+        OnDialog("frmChangeData", Sub(f)
+                                      log = Ui.Ctl(Of ListView)(f, "lsData").Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text).ToArray()
+                                      Ui.Ctl(Of Button)(f, "btClose").PerformClick()
+                                  End Sub)
+        ClickOnTab(frm, 1, "btLog")
+        Assert.Equal({"Create Header", "Insert Detail"}, log)
+    End Sub
+
+    <Fact>
+    Public Sub PrintExportAndImportOpenTheirScreens()
+        Dim frm = AgencyDeclarationWithItems("FDA", "Gloves")
+        Dim opened As New List(Of String)
+        OnDialog("Frm_ImportReport", Sub(f)
+                                         opened.Add(f.Name)
+                                         f.Close()
+                                     End Sub)
+        ClickOnTab(frm, 0, "btExport")
+        OnDialog("Import_Detail", Sub(f)
+                                      opened.Add(f.Name)
+                                      f.Close()
+                                  End Sub)
+        ClickOnTab(frm, 1, "btImport")
+        ClickOnTab(frm, 0, "btPrint")
+        Ui.Run(Sub()
+                   Dim report = Application.OpenForms.Cast(Of Form)().First(Function(f) f.Name = "Frm_Report")
+                   opened.Add(report.Name)
+                   report.Close()
+               End Sub)
+        Assert.Equal({"Frm_ImportReport", "Import_Detail", "Frm_Report"}, opened)
+    End Sub
+
+    <Fact>
+    Public Sub CloseGoesBackToMainscreen()
+        Dim frm = NewDeclaration()
+        ClickOnTab(frm, 0, "btClose")
+        Assert.Equal({"mainscreen"}, Ui.Run(Function() Ui.Start().MdiChildren.Where(Function(f) f.Visible).Select(Function(f) f.Name).ToArray()))
     End Sub
 
 End Class
