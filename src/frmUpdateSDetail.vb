@@ -222,11 +222,13 @@ Public Class frmUpdateSDetail
             ' Desc is built from fixed text and an integer, so it holds no quote to double.
             sqlLog = sqlLog & "values('" & Replace(txRefNo.Text, "'", "''") & "','UPD','Muti','" & Desc & "','" & Replace(sUserName, "'", "''") & "',getdate())"
             ' A failed log write is ignored, and the success message still shows.
+            SqlConn = Conn.OpenConnection("")
             Try
                 Call Conn.Update_Insert_Delete_Data(sqlLog, SqlConn)
             Catch ex As Exception
 
             End Try
+            Call Conn.CloseConnection(SqlConn)
 
             MsgBox("Update Successful")
         End If

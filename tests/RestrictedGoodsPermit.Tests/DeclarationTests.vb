@@ -563,6 +563,7 @@ Public Class DeclarationTests
         Assert.Equal(2, listed)
         Dim lots = Ui.Db("select * from tblResGoodsProductDetail where RefNo = '" & Text(frm, "txRefNo") & "' order by ItemNo")
         Assert.Equal({"N/A:Y:20240305:2.5:KGM", "N/A:Y:20240305:2.5:KGM"}, lots.Rows.Cast(Of DataRow)().Select(Function(r) r("LotNo") & ":" & r("NoLot") & ":" & r("ManufactureDate") & ":" & CDec(r("Measurement")).ToString("0.###") & ":" & r("MeasurementUnit")).ToArray())
+        Assert.Equal(1, Ui.Db("select * from tblActivityLog where REFNO = '" & Text(frm, "txRefNo") & "' and DESCRIPT = 'Auto Insert Product Detail Success : 2 Record'").Rows.Count)
     End Sub
 
     <Fact>
