@@ -33,7 +33,7 @@ Public Class PopupInsert
 
             SqlConn = Conn.OpenConnection("")
 
-            ' The moved item is parked at ItemNo 0 in all three tables first. That takes it out of
+            ' The moved item is parked at ItemNo 0 in all four tables first. That takes it out of
             ' the shift ranges below, so it is not renumbered together with its neighbours.
             If Trim(sInsItem) <> "" Then
                 ' Single quotes in the reference are doubled to keep it inside the SQL string
@@ -44,10 +44,11 @@ Public Class PopupInsert
                 Conn.Update_Insert_Delete_Data(sSql, SqlConn)
                 sSql = "Update tblResGoodsProductDetail Set ItemNo = 0 Where RefNo = '" & Replace(Trim(sInsRef), "'", "''") & "' and ItemNo = " & Trim(sInsItem)
                 Conn.Update_Insert_Delete_Data(sSql, SqlConn)
+                UpdateSource("Update tblResGoodsSource Set ItemNo = 0 Where RefNo = @RefNo and ItemNo = @Old")
             End If
 
             ' Moving up, for example item 5 to 2: items 2 to 4 become 3 to 5, which leaves 2 free.
-            ' The same range is shifted in all three tables so their item numbers stay aligned.
+            ' The same range is shifted in all four tables so their item numbers stay aligned.
             If CInt(sInsItem) > CInt(txItem.Text) Then
                 sSql = "Update tblResGoodsDetail Set ItemNo = ItemNo + 1 Where RefNo = '" & Replace(Trim(sInsRef), "'", "''") & "' and ItemNo >= " & CInt(txItem.Text) & " and ItemNo < " & Trim(sInsItem)
                 Conn.Update_Insert_Delete_Data(sSql, SqlConn)
@@ -55,6 +56,7 @@ Public Class PopupInsert
                 Conn.Update_Insert_Delete_Data(sSql, SqlConn)
                 sSql = "Update tblResGoodsProductDetail Set ItemNo = ItemNo + 1 Where RefNo = '" & Replace(Trim(sInsRef), "'", "''") & "' and ItemNo >= " & CInt(txItem.Text) & " and ItemNo < " & Trim(sInsItem)
                 Conn.Update_Insert_Delete_Data(sSql, SqlConn)
+                UpdateSource("Update tblResGoodsSource Set ItemNo = ItemNo + 1 Where RefNo = @RefNo and ItemNo >= @New and ItemNo < @Old")
             ElseIf CInt(sInsItem) < CInt(txItem.Text) AndAlso CInt(sInsItem) <> 0 Then
                 sSql = "Update tblResGoodsDetail Set ItemNo = ItemNo - 1 Where RefNo = '" & Replace(Trim(sInsRef), "'", "''") & "' and ItemNo <= " & CInt(txItem.Text) & " and ItemNo > " & Trim(sInsItem)
                 Conn.Update_Insert_Delete_Data(sSql, SqlConn)
@@ -62,6 +64,7 @@ Public Class PopupInsert
                 Conn.Update_Insert_Delete_Data(sSql, SqlConn)
                 sSql = "Update tblResGoodsProductDetail Set ItemNo = ItemNo - 1 Where RefNo = '" & Replace(Trim(sInsRef), "'", "''") & "' and ItemNo <= " & CInt(txItem.Text) & " and ItemNo > " & Trim(sInsItem)
                 Conn.Update_Insert_Delete_Data(sSql, SqlConn)
+                UpdateSource("Update tblResGoodsSource Set ItemNo = ItemNo - 1 Where RefNo = @RefNo and ItemNo <= @New and ItemNo > @Old")
             ElseIf CInt(sInsItem) = 0 Then
                 sSql = "Update tblResGoodsDetail Set ItemNo = ItemNo + 1 Where RefNo = '" & Replace(Trim(sInsRef), "'", "''") & "' and ItemNo >= " & CInt(txItem.Text)
                 Conn.Update_Insert_Delete_Data(sSql, SqlConn)
@@ -69,6 +72,7 @@ Public Class PopupInsert
                 Conn.Update_Insert_Delete_Data(sSql, SqlConn)
                 sSql = "Update tblResGoodsProductDetail Set ItemNo = ItemNo + 1 Where RefNo = '" & Replace(Trim(sInsRef), "'", "''") & "' and ItemNo >= " & CInt(txItem.Text)
                 Conn.Update_Insert_Delete_Data(sSql, SqlConn)
+                UpdateSource("Update tblResGoodsSource Set ItemNo = ItemNo + 1 Where RefNo = @RefNo and ItemNo >= @New")
             End If
 
             Conn.CloseConnection(SqlConn)
@@ -76,6 +80,16 @@ Public Class PopupInsert
             sInsItem = txItem.Text
             Me.Close()
         End If
+    End Sub
+
+    ''' <summary>Moves the item's source rows (tblResGoodsSource) along with the other three tables.</summary>
+    Private Sub UpdateSource(ByVal sSql As String)
+        Using cmd As New SqlCommand(sSql, SqlConn)
+            cmd.Parameters.AddWithValue("@RefNo", Trim(sInsRef))
+            cmd.Parameters.AddWithValue("@Old", CInt(sInsItem))
+            cmd.Parameters.AddWithValue("@New", CInt(txItem.Text))
+            cmd.ExecuteNonQuery()
+        End Using
     End Sub
 #End Region
 #End Region

@@ -512,8 +512,8 @@ Partial Public Class frmDeclEX
             Dim sql As String = ""
             SqlConn = Conn.OpenConnection("")
 
-            ' Rows held at ItemNo 0 for this reference take the chosen number. All three tables
-            ' are updated so detail, authority and lot rows stay keyed alike. Val turns "5" into
+            ' Rows held at ItemNo 0 for this reference take the chosen number. All four tables
+            ' are updated so detail, authority, lot and source rows stay keyed alike. Val turns "5" into
             ' 5, but turns non-numeric text into 0, which leaves the rows at 0.
             sql = "Update tblResGoodsDetail Set ItemNo = " & Val(sInsItem) & " Where RefNo = '" & Replace(Trim(sInsRef), "'", "''") & "' and ItemNo = 0"
             Conn.Update_Insert_Delete_Data(sql, SqlConn)
@@ -523,6 +523,11 @@ Partial Public Class frmDeclEX
 
             sql = "Update tblResGoodsProductDetail Set ItemNo = " & Val(sInsItem) & " Where RefNo = '" & Replace(Trim(sInsRef), "'", "''") & "' and ItemNo = 0"
             Conn.Update_Insert_Delete_Data(sql, SqlConn)
+            Using cmd As New SqlCommand("Update tblResGoodsSource Set ItemNo = @ItemNo Where RefNo = @RefNo and ItemNo = 0", SqlConn)
+                cmd.Parameters.AddWithValue("@ItemNo", Val(sInsItem))
+                cmd.Parameters.AddWithValue("@RefNo", Trim(sInsRef))
+                cmd.ExecuteNonQuery()
+            End Using
 
             MsgBox("แทรกรายการที่ " & txItemNo_Inv.Text & " ไปรายการที่ " & sInsItem & " เรียบร้อย")
 

@@ -608,4 +608,38 @@ Public Class DeclarationTests
         Assert.Equal({"mainscreen"}, Ui.Run(Function() Ui.Start().MdiChildren.Where(Function(f) f.Visible).Select(Function(f) f.Name).ToArray()))
     End Sub
 
+    <Fact>
+    Public Sub CopyRefOfAnFdaDeclarationCopiesTheLots()
+        Dim frm = AgencyDeclarationWithItems("FDA", "Gloves")
+        Dim ref = Text(frm, "txRefNo")
+        SelectItem(frm, "1")
+        SaveLicence(frm, "0994000000001", "LIC-A")
+        OnDialog("frmUpdateSDetail", Sub(f)
+                                         Ui.Ctl(Of Button)(f, "btUpdate").PerformClick()
+                                         Ui.Ctl(Of Button)(f, "Button2").PerformClick()
+                                     End Sub)
+        ClickOnTab(frm, 1, "btUpPD")
+        ClickOnTab(frm, 0, "btRef")
+        Dim newRef = Text(frm, "txRefNo")
+        Assert.NotEqual(ref, newRef)
+        Assert.Equal("N/A", Ui.Db("select LotNo from tblResGoodsProductDetail where RefNo = '" & newRef & "' and ItemNo = 1").Rows(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub MoveItemTakesItsOaepSourcesAlong()
+        Dim frm = AgencyDeclarationWithItems("OAEP", "Cobalt", "Cesium")
+        SelectItem(frm, "2")
+        OnDialog("Entry_Source", Sub(f)
+                                     Ui.Ctl(Of TextBox)(f, "txLicenseNo").Text = "SRC-CS"
+                                     Ui.Ctl(Of TextBox)(f, "txSRef").Text = "S2"
+                                     Ui.Ctl(Of Button)(f, "btn_saveDetail").PerformClick()
+                                     Ui.Ctl(Of Button)(f, "btn_close").PerformClick()
+                                 End Sub)
+        ClickOnTab(frm, 1, "btSource")
+        SelectItem(frm, "2")
+        InsertAt(frm, "1")
+        Assert.Equal({"1:Cesium", "2:Cobalt"}, ItemNos(frm))
+        Assert.Equal(1, CInt(Ui.Db("select ItemNo from tblResGoodsSource where RefNo = '" & Text(frm, "txRefNo") & "' and LicenseNo = 'SRC-CS'").Rows(0)(0)))
+    End Sub
+
 End Class
