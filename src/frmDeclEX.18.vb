@@ -258,8 +258,9 @@ Partial Public Class frmDeclEX
 
         Try
             irow = FindItem(lvInvDet, columnN, bl, curRow)
-            ' A result of 0 is treated as not found, because FindItem uses 0 for that.
-            If irow > 0 Then
+            ' A result of 0 is treated as not found, because FindItem uses 0 for that, unless the scan
+            ' started at row 0: btSearch has checked the text is in the list, so row 0 holds it.
+            If irow > 0 OrElse curRow = 0 Then
                 If Trim(bl) <> "" Then
                     ' FindItemWithText matches the start of the first-column text only. The row it
                     ' finds is deselected before the hit is selected. If no item text starts with

@@ -293,6 +293,10 @@ Public Class DeclarationTests
     <Fact>
     Public Sub SearchSelectsTheItemOrSaysItIsNotThere()
         Dim frm = DeclarationWithItems("Gloves", "Masks", "Gowns")
+        Ui.Run(Sub() Ui.Ctl(Of ListView)(frm, "lvInvDet").SelectedItems.Clear())
+        Ui.Run(Sub() Ui.Ctl(Of TextBox)(frm, "txSearch").Text = "1")
+        Ui.Click(frm, "btSearch")
+        Assert.Equal("1", Ui.Run(Function() Ui.Ctl(Of ListView)(frm, "lvInvDet").SelectedItems(0).SubItems(2).Text))
         Ui.Run(Sub() Ui.Ctl(Of TextBox)(frm, "txSearch").Text = "2")
         Ui.Click(frm, "btSearch")
         Assert.Equal("2", Ui.Run(Function() Ui.Ctl(Of ListView)(frm, "lvInvDet").SelectedItems(0).SubItems(2).Text))
