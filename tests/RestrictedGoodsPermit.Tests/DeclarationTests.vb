@@ -2,6 +2,13 @@ Imports System.Reflection
 
 ''' <summary>The permit declaration jobs: mainscreen's permit tab, frmDeclEX and its dialogs.</summary>
 Public Class DeclarationTests
+    Implements IDisposable
+
+    ''' <summary>Each test closes the screens it opened and leaves no messages behind.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Ui.Run(Sub() Ui.Start().CloseAllChildForm())
+        Ui.ClearMessages()
+    End Sub
 
     Private Shared counter As Integer = New Random().Next(100, 800)
 
