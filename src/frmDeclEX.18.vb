@@ -199,7 +199,12 @@ Partial Public Class frmDeclEX
 
 #Region "BUTTON PRESS"
     Private Sub btSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btSearch.Click
-
+        ' Text that is in no row would make the repeated search below run forever.
+        Dim col As Integer = If(txSearch.Text <> "", 2, 7), sText As String = If(txSearch.Text <> "", txSearch.Text, txTariffS.Text)
+        If sText <> "" AndAlso Not lvInvDet.Items.Cast(Of ListViewItem)().Any(Function(i) i.SubItems(col).Text = sText) Then
+            MsgBox("ไม่พบข้อมูลที่ค้นหา")
+            Exit Sub
+        End If
         If txSearch.Text <> "" Then
             ' FindItem resumes after the selected row and returns 0 both for row 0 and for no
             ' match. If the row now selected does not hold the exact text, the search runs again
@@ -253,8 +258,9 @@ Partial Public Class frmDeclEX
 
         Try
             irow = FindItem(lvInvDet, columnN, bl, curRow)
-            ' A result of 0 is treated as not found, because FindItem uses 0 for that.
-            If irow > 0 Then
+            ' A result of 0 is treated as not found, because FindItem uses 0 for that, unless the scan
+            ' started at row 0: btSearch has checked the text is in the list, so row 0 holds it.
+            If irow > 0 OrElse curRow = 0 Then
                 If Trim(bl) <> "" Then
                     ' FindItemWithText matches the start of the first-column text only. The row it
                     ' finds is deselected before the hit is selected. If no item text starts with
@@ -507,8 +513,8 @@ Partial Public Class frmDeclEX
             Dim sql As String = ""
             SqlConn = Conn.OpenConnection("")
 
-            ' Rows held at ItemNo 0 for this reference take the chosen number. All three tables
-            ' are updated so detail, authority and lot rows stay keyed alike. Val turns "5" into
+            ' Rows held at ItemNo 0 for this reference take the chosen number. All four tables
+            ' are updated so detail, authority, lot and source rows stay keyed alike. Val turns "5" into
             ' 5, but turns non-numeric text into 0, which leaves the rows at 0.
             sql = "Update tblResGoodsDetail Set ItemNo = " & Val(sInsItem) & " Where RefNo = '" & Replace(Trim(sInsRef), "'", "''") & "' and ItemNo = 0"
             Conn.Update_Insert_Delete_Data(sql, SqlConn)
@@ -518,6 +524,11 @@ Partial Public Class frmDeclEX
 
             sql = "Update tblResGoodsProductDetail Set ItemNo = " & Val(sInsItem) & " Where RefNo = '" & Replace(Trim(sInsRef), "'", "''") & "' and ItemNo = 0"
             Conn.Update_Insert_Delete_Data(sql, SqlConn)
+            Using cmd As New SqlCommand("Update tblResGoodsSource Set ItemNo = @ItemNo Where RefNo = @RefNo and ItemNo = 0", SqlConn)
+                cmd.Parameters.AddWithValue("@ItemNo", Val(sInsItem))
+                cmd.Parameters.AddWithValue("@RefNo", Trim(sInsRef))
+                cmd.ExecuteNonQuery()
+            End Using
 
             MsgBox("แทรกรายการที่ " & txItemNo_Inv.Text & " ไปรายการที่ " & sInsItem & " เรียบร้อย")
 
