@@ -7,29 +7,16 @@ Public Class ConfigTests
         Return DateTime.Now.ToString("HHmmssfff")
     End Function
 
-    ''' <summary>Raises a control's protected On... event method, as the user's mouse would.</summary>
-    Private Shared Sub Raise(ByVal ctl As Control, ByVal method As String)
-        ctl.GetType().GetMethod(method, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ctl, New Object() {EventArgs.Empty})
-    End Sub
-
     ''' <summary>Clicks the row of a list whose column holds the text.</summary>
     Private Shared Sub PickRow(ByVal list As ListView, ByVal column As Integer, ByVal text As String)
         list.SelectedItems.Clear()
         list.Items.Cast(Of ListViewItem)().First(Function(i) i.SubItems(column).Text = text).Selected = True
-        Raise(list, "OnClick")
+        Ui.Raise(list, "OnClick")
     End Sub
 
     Private Shared Function Column(ByVal list As ListView, ByVal index As Integer) As List(Of String)
         Return Ui.Run(Function() list.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(index).Text).ToList())
     End Function
-
-    Private Shared Sub SetText(ByVal frm As Form, ByVal values As Dictionary(Of String, String))
-        Ui.Run(Sub()
-                   For Each kv In values
-                       Ui.Ctl(Of Control)(frm, kv.Key).Text = kv.Value
-                   Next
-               End Sub)
-    End Sub
 
     <Fact>
     Public Sub ConfigAddsPicksUpdatesAndDeletesAProfile()
@@ -42,16 +29,16 @@ Public Class ConfigTests
         Dim frm = Ui.OpenScreen("Config")
         Dim list = Ui.Ctl(Of ListView)(frm, "lst_Customer")
         Ui.Click(frm, "btAdd")
-        SetText(frm, New Dictionary(Of String, String) From {{"txt_userid", "XU" & s}, {"txMailbox", mailbox}, {"txRunning", "5"}})
+        Ui.SetText(frm, New Dictionary(Of String, String) From {{"txt_userid", "XU" & s}, {"txMailbox", mailbox}, {"txRunning", "5"}})
         ' The company and the attorney are picked from their lists; the box is cleared first, as the
         ' list comes up with its first row already chosen.
         Ui.Run(Sub()
                    Dim cb = Ui.Ctl(Of ComboBox)(frm, "cbTaxNo")
-                   Raise(cb, "OnDropDown")
+                   Ui.Raise(cb, "OnDropDown")
                    cb.SelectedIndex = -1
                    cb.SelectedIndex = cb.FindStringExact("CU" & s)
                    Dim att = Ui.Ctl(Of ComboBox)(frm, "txInformName")
-                   Raise(att, "OnDropDown")
+                   Ui.Raise(att, "OnDropDown")
                    att.SelectedIndex = -1
                    att.SelectedIndex = att.FindStringExact("Attorney " & s)
                End Sub)
@@ -60,11 +47,7 @@ Public Class ConfigTests
         Dim fbd = DirectCast(frm, RestrictedGoodsPermit.Config).FBDFile
         For Each bt In {"btSend", "btRecv", "btAudit", "btProgram", "btSchema"}
             Ui.Run(Sub() fbd.SelectedPath = folder)
-            ' The dialog's form is reused by the next dialog, so the harness's mark on it is cleared.
-            Ui.OnDialog("DialogForm", Sub(d)
-                                          d.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
-                                          d.Tag = Nothing
-                                      End Sub)
+            Ui.OnDialog("DialogForm", Sub(d) d.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick())
             Ui.Click(frm, bt)
         Next
         Assert.Equal({folder & "\*.xml", folder & "\*.xml", folder & "\", folder & "\", folder & "\*.txt"}, Ui.Run(Function() {"txt_pathsend", "txt_pathrecv", "txt_audilog", "txt_pathprogram", "txt_pathErrschema"}.Select(Function(n) Ui.Ctl(Of TextBox)(frm, n).Text).ToArray()))
@@ -79,13 +62,13 @@ Public Class ConfigTests
         ' Picked from the list and saved again, the profile is updated in place.
         Ui.Run(Sub() PickRow(list, 1, tax))
         Assert.Equal(mailbox, Ui.Run(Function() Ui.Ctl(Of TextBox)(frm, "txMailbox").Text))
-        SetText(frm, New Dictionary(Of String, String) From {{"txRunning", "9"}})
+        Ui.SetText(frm, New Dictionary(Of String, String) From {{"txRunning", "9"}})
         Ui.Click(frm, "btn_save")
         Assert.Equal("9", Ui.Db("select PreArrivalRunning from tblConfig where TaxNo = '" & tax & "'").Rows.Cast(Of DataRow).Single()(0).ToString())
 
         Ui.ClearMessages()
         Ui.Run(Sub() PickRow(list, 1, tax))
-        Ui.OnDialog("MessageBoxForm", Sub(d) d.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Yes").PerformClick())
+        Ui.AnswerYes()
         Ui.Click(frm, "btn_del")
         Assert.Equal({"Delete Record Complete!!"}, Ui.Messages)
         Assert.Empty(Ui.Db("select * from tblConfig where TaxNo = '" & tax & "'").Rows)
@@ -100,7 +83,7 @@ Public Class ConfigTests
         Ui.Db("insert into tblConfig(TaxNo, Branch, AttorIDCard, CarrierCode, PreArrivalRunning, active) values('0108" & s & "', '000000', '', '" & mailbox & "', 7, '1')")
         Dim frm = Ui.OpenScreen("Config")
         Ui.Click(frm, "btAdd")
-        SetText(frm, New Dictionary(Of String, String) From {{"cbTaxNo", "0109" & s}, {"txBranch", "000000"}, {"txMailbox", mailbox}})
+        Ui.SetText(frm, New Dictionary(Of String, String) From {{"cbTaxNo", "0109" & s}, {"txBranch", "000000"}, {"txMailbox", mailbox}})
         Ui.ClearMessages()
         Ui.Click(frm, "btn_save")
         Assert.Equal({"Update Success"}, Ui.Messages)
@@ -112,13 +95,13 @@ Public Class ConfigTests
     Public Sub CompanyconfigSavesTheOwnerProfileAndRejectsARateThatIsNoNumber()
         Dim s = Stamp()
         Dim frm = Ui.OpenScreen("Companyconfig")
-        SetText(frm, New Dictionary(Of String, String) From {{"txt_taxno", "0999" & s}, {"txt_branch", "000000"}, {"txt_comname", "Owner " & s}, {"txt_userid", "OU" & s}, {"txRate", "abc"}})
+        Ui.SetText(frm, New Dictionary(Of String, String) From {{"txt_taxno", "0999" & s}, {"txt_branch", "000000"}, {"txt_comname", "Owner " & s}, {"txt_userid", "OU" & s}, {"txRate", "abc"}})
         Ui.ClearMessages()
         Ui.Click(frm, "btn_save")
         Assert.Equal({"Update Data Company Failed"}, Ui.Messages)
         Assert.Empty(Ui.Db("select * from tblOwnerFreeZone where Com_Tax_No = '0999" & s & "'").Rows)
 
-        SetText(frm, New Dictionary(Of String, String) From {{"txRate", "12.50"}})
+        Ui.SetText(frm, New Dictionary(Of String, String) From {{"txRate", "12.50"}})
         Ui.ClearMessages()
         Ui.Click(frm, "btn_save")
         Assert.Equal({"Update Data Company Successful"}, Ui.Messages)
@@ -138,7 +121,7 @@ Public Class ConfigTests
         Dim frm = Ui.OpenScreen("FrmUser")
         Dim list = Ui.Ctl(Of ListView)(frm, "lst_user")
         Ui.Click(frm, "btn_add")
-        SetText(frm, New Dictionary(Of String, String) From {{"txt_user", user}, {"txt_password", "pw1"}, {"txt_name", "Name One"}, {"cb_role", "user Authority"}})
+        Ui.SetText(frm, New Dictionary(Of String, String) From {{"txt_user", user}, {"txt_password", "pw1"}, {"txt_name", "Name One"}, {"cb_role", "user Authority"}})
         Ui.ClearMessages()
         Ui.Click(frm, "btn_save")
         Assert.Equal({"Update Success"}, Ui.Messages)
@@ -147,7 +130,7 @@ Public Class ConfigTests
         Assert.Contains(user, Column(list, 1))
 
         Ui.Run(Sub() PickRow(list, 1, user))
-        SetText(frm, New Dictionary(Of String, String) From {{"txt_name", "Name Two"}, {"cb_role", "admin"}})
+        Ui.SetText(frm, New Dictionary(Of String, String) From {{"txt_name", "Name Two"}, {"cb_role", "admin"}})
         Ui.Click(frm, "btn_save")
         row = Ui.Db("select * from tblUser where UserName = '" & user & "'").Rows.Cast(Of DataRow).Single()
         Assert.Equal({"pw1", "Name Two", "A"}, {row("Password").ToString(), row("Name").ToString(), row("role").ToString()})
@@ -169,7 +152,7 @@ Public Class ConfigTests
         Dim frm = Ui.OpenScreen("FrmFactory")
         Dim list = Ui.Ctl(Of ListView)(frm, "lst_user")
         Ui.Click(frm, "btn_add")
-        SetText(frm, New Dictionary(Of String, String) From {{"txt_ComTax", tax}, {"txt_Branch", "000001"}, {"txt_name", "Factory One"}, {"txt_TaxIncentive", "BOI-1"}})
+        Ui.SetText(frm, New Dictionary(Of String, String) From {{"txt_ComTax", tax}, {"txt_Branch", "000001"}, {"txt_name", "Factory One"}, {"txt_TaxIncentive", "BOI-1"}})
         Ui.ClearMessages()
         Ui.Click(frm, "btn_save")
         Assert.Equal({"Update Success"}, Ui.Messages)
@@ -178,7 +161,7 @@ Public Class ConfigTests
         Assert.Contains(tax, Column(list, 1))
 
         Ui.Run(Sub() PickRow(list, 1, tax))
-        SetText(frm, New Dictionary(Of String, String) From {{"txt_name", "Factory Two"}})
+        Ui.SetText(frm, New Dictionary(Of String, String) From {{"txt_name", "Factory Two"}})
         Ui.Click(frm, "btn_save")
         Assert.Equal("Factory Two", Ui.Db("select Com_name from tblFactoryFreeZone where Com_Tax_No = '" & tax & "'").Rows.Cast(Of DataRow).Single()(0).ToString())
 

@@ -34,28 +34,6 @@ Public Class DeclarationTests
         Return p
     End Function
 
-    ''' <summary>Raises a control's protected event method as the user's action would.</summary>
-    Private Shared Sub Raise(ByVal ctl As Control, ByVal method As String, ByVal e As EventArgs)
-        ctl.GetType().GetMethod(method, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ctl, New Object() {e})
-    End Sub
-
-    ''' <summary>The next message box is answered Yes, as the user confirms.</summary>
-    Private Shared Sub AnswerYes()
-        Ui.OnDialog("MessageBoxForm", Sub(f) f.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Yes").PerformClick())
-    End Sub
-
-    ''' <summary>
-    ''' Ui.OnDialog, with the action posted to the dialog's own message loop so that the message boxes it
-    ''' brings up are answered too. The program's default-instance dialogs are hidden, not disposed, on
-    ''' Close, so the mark Ui leaves on the form is taken off again for their next opening.
-    ''' </summary>
-    Private Shared Sub OnDialog(ByVal formName As String, ByVal action As Action(Of Form))
-        Ui.OnDialog(formName, Sub(f) f.BeginInvoke(New MethodInvoker(Sub()
-                                                                         action(f)
-                                                                         f.Tag = Nothing
-                                                                     End Sub)))
-    End Sub
-
     ''' <summary>MainMenu → mainscreen (permit tab).</summary>
     Private Shared Function OpenMainscreen() As Form
         Ui.Run(Sub() Ui.Start().CloseAllChildForm())
@@ -81,10 +59,10 @@ Public Class DeclarationTests
                    Ui.Ctl(Of ComboBox)(frm, "cbLicenseType").Text = "1"
                    Ui.Ctl(Of TextBox)(frm, "txInvoiceNo").Text = p.Inv
                    Dim inv = Ui.Ctl(Of DateTimePicker)(frm, "dtpInvoiceDate")
-                   Raise(inv, "OnDropDown", EventArgs.Empty)
+                   Ui.Raise(inv, "OnDropDown", EventArgs.Empty)
                    inv.Value = New Date(2024, 3, 5)
                    Dim arr = Ui.Ctl(Of DateTimePicker)(frm, "dtpArrival")
-                   Raise(arr, "OnDropDown", EventArgs.Empty)
+                   Ui.Raise(arr, "OnDropDown", EventArgs.Empty)
                    arr.Value = New Date(2024, 3, 9)
                    Ui.Ctl(Of ComboBox)(frm, "cbPurchaseCountry").Text = "JP"
                    Ui.Ctl(Of ComboBox)(frm, "cbDestinationCountry").Text = "JP"
@@ -205,7 +183,7 @@ Public Class DeclarationTests
                    Dim lv = Ui.Ctl(Of ListView)(screen, "lsIMHeader")
                    Dim row = lv.Items.Cast(Of ListViewItem)().First(Function(i) i.SubItems(2).Text = ref)
                    row.Selected = True
-                   Raise(lv, "OnDoubleClick", EventArgs.Empty)
+                   Ui.Raise(lv, "OnDoubleClick", EventArgs.Empty)
                End Sub)
         Dim frm = DeclForm()
         Assert.Equal(p.Inv, Text(frm, "txInvoiceNo"))
@@ -243,7 +221,7 @@ Public Class DeclarationTests
         Dim frm = DeclarationWithItems("Gloves", "Masks", "Gowns")
         SelectItem(frm, "2")
         Assert.Equal("Masks", Text(frm, "txtGoodsDescriptionEnglish_Inv"))
-        AnswerYes()
+        Ui.AnswerYes()
         Ui.Click(frm, "btDeleteD")
         Assert.Equal({"1:Gloves", "2:Gowns"}, ItemNos(frm))
         Assert.Equal(1, Ui.Db("select * from tblResGoodsDetail where RefNo = '" & Text(frm, "txRefNo") & "' and ItemNo = 2 and DescEN = 'Gowns'").Rows.Count)
@@ -262,7 +240,7 @@ Public Class DeclarationTests
 
     ''' <summary>PopupInsert answered with a position.</summary>
     Private Shared Sub InsertAt(ByVal frm As Form, ByVal position As String)
-        OnDialog("PopupInsert", Sub(f)
+        Ui.OnDialog("PopupInsert", Sub(f)
                                        Ui.Ctl(Of TextBox)(f, "txItem").Text = position
                                        Ui.Ctl(Of Button)(f, "btUpdate").PerformClick()
                                    End Sub)
@@ -337,9 +315,9 @@ Public Class DeclarationTests
         Ui.Run(Sub()
                    Dim lv = Ui.Ctl(Of ListView)(frm, "lst_detail")
                    lv.Items(0).Selected = True
-                   Raise(lv, "OnClick", EventArgs.Empty)
+                   Ui.Raise(lv, "OnClick", EventArgs.Empty)
                End Sub)
-        AnswerYes()
+        Ui.AnswerYes()
         Ui.Click(frm, "Button1")
         Assert.Equal({"LIC-B"}, Ui.Run(Function() Ui.Ctl(Of ListView)(frm, "lst_detail").Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(4).Text).ToArray()))
         Assert.Equal(1, Ui.Db("select * from tblResGoodsAuthority where RefNo = '" & ref & "' and ItemNo = 1").Rows.Count)
@@ -393,7 +371,7 @@ Public Class DeclarationTests
         Ui.Run(Sub()
                    Dim lv = Ui.Ctl(Of ListView)(screen, "lsIMHeader")
                    lv.Items(0).Selected = True
-                   Raise(lv, "OnClick", EventArgs.Empty)
+                   Ui.Raise(lv, "OnClick", EventArgs.Empty)
                End Sub)
         Assert.Equal({"Gloves TH", "Masks TH"}, Ui.Run(Function() Ui.Ctl(Of ListView)(screen, "lstIMDecDetail").Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(6).Text).ToArray()))
         Assert.Equal("Accepted", Ui.Run(Function() Ui.Ctl(Of ListView)(screen, "lsIMResponse").Items(0).SubItems(7).Text))
@@ -405,7 +383,7 @@ Public Class DeclarationTests
         Dim screen = OpenMainscreen()
         ListReferences(screen, New Date(2024, 3, 9), New Date(2024, 3, 9), ref, "")
         Ui.Run(Sub() Ui.Ctl(Of ListView)(screen, "lsIMHeader").Items(0).Selected = True)
-        AnswerYes()
+        Ui.AnswerYes()
         Ui.ClearMessages()
         Ui.Click(screen, "btn_resend")
         Assert.Equal({"Resend Status Completed"}, Ui.Messages)
@@ -447,11 +425,11 @@ Public Class DeclarationTests
     Private Shared Sub Pick(ByVal frm As Form, ByVal name As String, ByVal entry As String)
         Ui.Run(Sub()
                    Dim cb = Ui.Ctl(Of ComboBox)(frm, name)
-                   Raise(cb, "OnDropDown", EventArgs.Empty)
+                   Ui.Raise(cb, "OnDropDown", EventArgs.Empty)
                    cb.SelectedIndex = Enumerable.Range(0, cb.Items.Count).First(Function(i) cb.GetItemText(cb.Items(i)).StartsWith(entry))
-                   Raise(cb, "OnSelectionChangeCommitted", EventArgs.Empty)
-                   Raise(cb, "OnLeave", EventArgs.Empty)
-                   Raise(cb, "OnLostFocus", EventArgs.Empty)
+                   Ui.Raise(cb, "OnSelectionChangeCommitted", EventArgs.Empty)
+                   Ui.Raise(cb, "OnLeave", EventArgs.Empty)
+                   Ui.Raise(cb, "OnLostFocus", EventArgs.Empty)
                End Sub)
     End Sub
 
@@ -475,7 +453,7 @@ Public Class DeclarationTests
         Ui.Run(Sub()
                    Dim cb = Ui.Ctl(Of ComboBox)(frm, "cbDestinationCountry")
                    cb.Text = "QQ"
-                   Raise(cb, "OnLeave", EventArgs.Empty)
+                   Ui.Raise(cb, "OnLeave", EventArgs.Empty)
                End Sub)
         Assert.Equal({"ไม่พบประเทศนี้ในระบบกรุณาป้อนใหม่"}, Ui.Messages)
     End Sub
@@ -493,7 +471,7 @@ Public Class DeclarationTests
         Ui.Run(Sub() Ui.Ctl(Of TabControl)(frm, "TabCDetail").SelectedIndex = 1)
         Pick(frm, "cbProduct", "P" & k)
         Assert.Equal({"SAFE", "Nitrile gloves"}, {Text(frm, "txBrand_Inv"), Text(frm, "txtGoodsDescriptionEnglish_Inv")})
-        OnDialog("select_tariff", Sub(f)
+        Ui.OnDialog("select_tariff", Sub(f)
                                       Ui.Ctl(Of TextBox)(f, "txtTarrCode").Text = "9" & k
                                       Ui.Ctl(Of Button)(f, "btnSearch").PerformClick()
                                       Ui.Ctl(Of ListView)(f, "lst_tariff").Items(0).Selected = True
@@ -501,10 +479,10 @@ Public Class DeclarationTests
                                   End Sub)
         Ui.Click(frm, "bttariff")
         Assert.Equal({"9" & k & "123", "002"}, {Text(frm, "txTariff_Inv"), Text(frm, "txStatCode_Inv")})
-        OnDialog("Master_GoodsLocation", Sub(f)
+        Ui.OnDialog("Master_GoodsLocation", Sub(f)
                                              Dim lv = Ui.Ctl(Of ListView)(f, "lst_Customer")
                                              lv.Items.Cast(Of ListViewItem)().First(Function(i) i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Any(Function(x) x.Text = "L" & k)).Selected = True
-                                             Raise(lv, "OnClick", EventArgs.Empty)
+                                             Ui.Raise(lv, "OnClick", EventArgs.Empty)
                                              Ui.Ctl(Of Button)(f, "btn_select").PerformClick()
                                          End Sub)
         Ui.Click(frm, "btLocation")
@@ -513,7 +491,7 @@ Public Class DeclarationTests
         Ui.Run(Sub()
                    Dim fob = Ui.Ctl(Of TextBox)(frm, "txFOBForeign_Inv")
                    fob.Text = "200"
-                   Raise(fob, "OnLostFocus", EventArgs.Empty)
+                   Ui.Raise(fob, "OnLostFocus", EventArgs.Empty)
                End Sub)
         Assert.Equal({"JPZ", "61.00"}, {Text(frm, "cbCurr_Inv").Trim(), Text(frm, "txFOBBath_Inv")})
     End Sub
@@ -523,7 +501,7 @@ Public Class DeclarationTests
         Dim frm = AgencyDeclarationWithItems("FDA", "Gloves")
         SelectItem(frm, "1")
         Ui.ClearMessages()
-        OnDialog("Entry_ProductDetail", Sub(f)
+        Ui.OnDialog("Entry_ProductDetail", Sub(f)
                                             Ui.Ctl(Of Button)(f, "btn_addH").PerformClick()
                                             Ui.Ctl(Of TextBox)(f, "txLicenseNo").Text = "LOT1"
                                             Ui.Ctl(Of TextBox)(f, "txMesure").Text = "2.5"
@@ -546,7 +524,7 @@ Public Class DeclarationTests
         Dim frm = AgencyDeclarationWithItems("OAEP", "Cobalt")
         SelectItem(frm, "1")
         Ui.ClearMessages()
-        OnDialog("Entry_Source", Sub(f)
+        Ui.OnDialog("Entry_Source", Sub(f)
                                      Ui.Ctl(Of TextBox)(f, "txLicenseNo").Text = "SRC-1"
                                      Ui.Ctl(Of TextBox)(f, "txSRef").Text = "S1"
                                      Ui.Ctl(Of TextBox)(f, "txName").Text = "Cobalt-60"
@@ -565,7 +543,7 @@ Public Class DeclarationTests
     Public Sub AutoAddProductDetailGivesItemsWithoutLotsANoLotRow()
         Dim frm = DeclarationWithItems("Gloves", "Masks")
         Dim listed As Integer = 0
-        OnDialog("frmUpdateSDetail", Sub(f)
+        Ui.OnDialog("frmUpdateSDetail", Sub(f)
                                          listed = Ui.Ctl(Of ListView)(f, "lsUpdate").CheckedItems.Count
                                          Ui.Ctl(Of Button)(f, "btUpdate").PerformClick()
                                          Ui.Ctl(Of Button)(f, "Button2").PerformClick()
@@ -581,7 +559,7 @@ Public Class DeclarationTests
     Public Sub ChangeLogListsTheReferencesActivity()
         Dim frm = DeclarationWithItems("Gloves")
         Dim log As String() = Nothing
-        OnDialog("frmChangeData", Sub(f)
+        Ui.OnDialog("frmChangeData", Sub(f)
                                       log = Ui.Ctl(Of ListView)(f, "lsData").Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text).ToArray()
                                       Ui.Ctl(Of Button)(f, "btClose").PerformClick()
                                   End Sub)
@@ -593,12 +571,12 @@ Public Class DeclarationTests
     Public Sub PrintExportAndImportOpenTheirScreens()
         Dim frm = AgencyDeclarationWithItems("FDA", "Gloves")
         Dim opened As New List(Of String)
-        OnDialog("Frm_ImportReport", Sub(f)
+        Ui.OnDialog("Frm_ImportReport", Sub(f)
                                          opened.Add(f.Name)
                                          f.Close()
                                      End Sub)
         ClickOnTab(frm, 0, "btExport")
-        OnDialog("Import_Detail", Sub(f)
+        Ui.OnDialog("Import_Detail", Sub(f)
                                       opened.Add(f.Name)
                                       f.Close()
                                   End Sub)
@@ -625,7 +603,7 @@ Public Class DeclarationTests
         Dim ref = Text(frm, "txRefNo")
         SelectItem(frm, "1")
         SaveLicence(frm, "0994000000001", "LIC-A")
-        OnDialog("frmUpdateSDetail", Sub(f)
+        Ui.OnDialog("frmUpdateSDetail", Sub(f)
                                          Ui.Ctl(Of Button)(f, "btUpdate").PerformClick()
                                          Ui.Ctl(Of Button)(f, "Button2").PerformClick()
                                      End Sub)
@@ -640,7 +618,7 @@ Public Class DeclarationTests
     Public Sub MoveItemTakesItsOaepSourcesAlong()
         Dim frm = AgencyDeclarationWithItems("OAEP", "Cobalt", "Cesium")
         SelectItem(frm, "2")
-        OnDialog("Entry_Source", Sub(f)
+        Ui.OnDialog("Entry_Source", Sub(f)
                                      Ui.Ctl(Of TextBox)(f, "txLicenseNo").Text = "SRC-CS"
                                      Ui.Ctl(Of TextBox)(f, "txSRef").Text = "S2"
                                      Ui.Ctl(Of Button)(f, "btn_saveDetail").PerformClick()

@@ -181,7 +181,7 @@ Public Class InvoiceTests
         Assert.Equal(agency, Ui.Db("select Act_TO from tblINV_HDR where INVNO = '" & inv & "'").Rows(0)(0))
 
         ' Process again, with the second item unticked: after the confirmation the items are rebuilt.
-        Ui.OnDialog("MessageBoxForm", Sub(f) f.DialogResult = DialogResult.Yes)
+        Ui.AnswerYes()
         process(True)
         Assert.Equal({"Process Invoice To RestrictedGoodsPermit is Completed !!!!"}, Ui.Messages)
         Assert.Equal(1, Ui.Db("select * from tblResGoodsDetail where RefNo = '" & ref & "'").Rows.Count)

@@ -13,14 +13,6 @@ Public Class ProductCustomerTests
         Return prefix & DateTime.Now.ToString("HHmmssfff")
     End Function
 
-    Private Shared Sub SetText(ByVal frm As Form, ByVal values As Dictionary(Of String, String))
-        Ui.Run(Sub()
-                   For Each kv In values
-                       Ui.Ctl(Of Control)(frm, kv.Key).Text = kv.Value
-                   Next
-               End Sub)
-    End Sub
-
     Private Shared Function ListTexts(ByVal frm As Form, ByVal col As Integer) As List(Of String)
         Return Ui.Run(Function() Ui.Ctl(Of ListView)(frm, "lst_Customer").Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(col).Text).ToList())
     End Function
@@ -66,31 +58,26 @@ Public Class ProductCustomerTests
                       End Function)
     End Function
 
-    ''' <summary>Answers the next Yes/No message box with Yes.</summary>
-    Private Shared Sub AnswerYes()
-        Ui.OnDialog("MessageBoxForm", Sub(f) f.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Yes").PerformClick())
-    End Sub
-
     <Fact>
     Public Sub ProductAddSaveUpdateDelete()
         Dim code = Key("PR"), tax = "0105" & code
         Dim frm = Ui.OpenScreen("Master_Product")
         Ui.Click(frm, "btn_add")
-        SetText(frm, New Dictionary(Of String, String) From {{"txt_taxno", tax}, {"txt_code", code}, {"txtGoodsDescriptionThai_Inv", "สินค้า"}, {"txtGoodsDescriptionEnglish_Inv", "Goods one"}, {"txBrand_Inv", "BR"}})
+        Ui.SetText(frm, New Dictionary(Of String, String) From {{"txt_taxno", tax}, {"txt_code", code}, {"txtGoodsDescriptionThai_Inv", "สินค้า"}, {"txtGoodsDescriptionEnglish_Inv", "Goods one"}, {"txBrand_Inv", "BR"}})
         Ui.ClearMessages()
         Ui.Click(frm, "btn_save")
         Assert.Equal({"Update Success"}, Ui.Messages.ToArray())
         Assert.Equal("Goods one", Ui.Db("select DescEN from tblProduct where ProductID = '" & code & "' and TaxNo = '" & tax & "'").Rows(0)(0))
         Assert.Contains(code, ListTexts(frm, 2))
 
-        SetText(frm, New Dictionary(Of String, String) From {{"txtGoodsDescriptionEnglish_Inv", "Goods two"}})
+        Ui.SetText(frm, New Dictionary(Of String, String) From {{"txtGoodsDescriptionEnglish_Inv", "Goods two"}})
         Ui.ClearMessages()
         Ui.Click(frm, "btn_save")
         Assert.Equal({"Update Success"}, Ui.Messages.ToArray())
         Assert.Equal("Goods two", Ui.Db("select DescEN from tblProduct where ProductID = '" & code & "'").Rows(0)(0))
 
         Ui.ClearMessages()
-        AnswerYes()
+        Ui.AnswerYes()
         Ui.Click(frm, "btn_del")
         Assert.Equal({"Delete Success"}, Ui.Messages.ToArray())
         Assert.Equal(0, Ui.Db("select * from tblProduct where ProductID = '" & code & "'").Rows.Count)
@@ -103,7 +90,7 @@ Public Class ProductCustomerTests
         Dim code = Key("PS"), tax = "0106" & code
         Ui.Db("insert into tblProduct(TaxNo, ProductID, DescTH, DescEN, TariffCode, LicenseNo) values('" & tax & "', '" & code & "', 'ไทย', 'Searched goods', '300490', 'LIC-" & code & "')")
         Dim frm = Ui.OpenScreen("Master_Product")
-        SetText(frm, New Dictionary(Of String, String) From {{"txt_carCode", code}})
+        Ui.SetText(frm, New Dictionary(Of String, String) From {{"txt_carCode", code}})
         Ui.Click(frm, "btn_list")
         Assert.Equal({code}, ListTexts(frm, 2).ToArray())
         ClickRow(frm, 2, code)
@@ -119,7 +106,7 @@ Public Class ProductCustomerTests
         Ui.Db("insert into tblAuthority(GOVCode, LicenseIssue, LicenseNo, TaxNo) values('FDA', '0994000158378', 'L-" & code & "', '" & tax & "')")
         Dim frm = Ui.OpenScreen("Master_Product")
         Ui.Click(frm, "btn_add")
-        SetText(frm, New Dictionary(Of String, String) From {{"txt_taxno", tax}})
+        Ui.SetText(frm, New Dictionary(Of String, String) From {{"txt_taxno", tax}})
         Ui.OnDialog("select_tariff", Sub(f)
                                          Ui.Ctl(Of TextBox)(f, "txtTarrCode").Text = ""
                                          Ui.Ctl(Of TextBox)(f, "txtDESCR").Text = "Medicine " & code
@@ -143,8 +130,8 @@ Public Class ProductCustomerTests
         For Each screen In {"Master_Product", "Master_Customer", "Master_GoodsLocation"}
             Dim frm = Ui.OpenScreen(screen)
             Ui.Click(frm, "btn_add")
-            SetText(frm, New Dictionary(Of String, String) From {{If(screen = "Master_Product", "txtGoodsDescriptionThai_Inv", "txt_name"), "Name"}})
-            If screen = "Master_Product" Then SetText(frm, New Dictionary(Of String, String) From {{"txtGoodsDescriptionEnglish_Inv", "Name"}})
+            Ui.SetText(frm, New Dictionary(Of String, String) From {{If(screen = "Master_Product", "txtGoodsDescriptionThai_Inv", "txt_name"), "Name"}})
+            If screen = "Master_Product" Then Ui.SetText(frm, New Dictionary(Of String, String) From {{"txtGoodsDescriptionEnglish_Inv", "Name"}})
             Ui.ClearMessages()
             Ui.Click(frm, "btn_save")
             Assert.Single(Ui.Messages)
@@ -158,7 +145,7 @@ Public Class ProductCustomerTests
         Dim code = Key("CU")
         Dim frm = Ui.OpenScreen("Master_Customer")
         Ui.Click(frm, "btn_add")
-        SetText(frm, New Dictionary(Of String, String) From {{"txt_code", code}, {"txt_name", "บริษัท " & code}, {"txt_taxno", "0105" & code.Substring(2)}, {"txt_branch", "000000"}})
+        Ui.SetText(frm, New Dictionary(Of String, String) From {{"txt_code", code}, {"txt_name", "บริษัท " & code}, {"txt_taxno", "0105" & code.Substring(2)}, {"txt_branch", "000000"}})
         Ui.ClearMessages()
         Ui.Click(frm, "btn_save")
         Assert.Equal({"Update Success"}, Ui.Messages.ToArray())
@@ -166,7 +153,7 @@ Public Class ProductCustomerTests
         Assert.Contains(code, ListTexts(frm, 1))
 
         ClickRow(frm, 1, code)
-        SetText(frm, New Dictionary(Of String, String) From {{"txt_address", "1 Road"}})
+        Ui.SetText(frm, New Dictionary(Of String, String) From {{"txt_address", "1 Road"}})
         Ui.ClearMessages()
         Ui.Click(frm, "btn_save")
         Assert.Equal({"Update Success"}, Ui.Messages.ToArray())
@@ -185,7 +172,7 @@ Public Class ProductCustomerTests
         Dim code = Key("CS")
         Ui.Db("insert into tblCustomer(CustomerCode, CustomerName, Adress, Company_tax_no) values('" & code & "', 'Found " & code & "', '9 Lane', '0999" & code.Substring(2) & "')")
         Dim frm = Ui.OpenScreen("Master_Customer")
-        SetText(frm, New Dictionary(Of String, String) From {{"txt_carName", "Found " & code}})
+        Ui.SetText(frm, New Dictionary(Of String, String) From {{"txt_carName", "Found " & code}})
         Ui.Click(frm, "btn_list")
         Assert.Equal({code}, ListTexts(frm, 1).ToArray())
         ClickRow(frm, 1, code)
@@ -199,14 +186,14 @@ Public Class ProductCustomerTests
         Dim code = Key("GL")
         Dim frm = Ui.OpenScreen("Master_GoodsLocation")
         Ui.Click(frm, "btn_add")
-        SetText(frm, New Dictionary(Of String, String) From {{"txt_code", code}, {"txt_name", "คลัง " & code}, {"txt_Tel", "021234567"}})
+        Ui.SetText(frm, New Dictionary(Of String, String) From {{"txt_code", code}, {"txt_name", "คลัง " & code}, {"txt_Tel", "021234567"}})
         Ui.ClearMessages()
         Ui.Click(frm, "btn_save")
         Assert.Equal({"Update Success"}, Ui.Messages.ToArray())
         Assert.Equal("021234567", Ui.Db("select Tel from tblLocationGoods where LocationCode = '" & code & "'").Rows(0)(0))
 
         ClickRow(frm, 1, code)
-        SetText(frm, New Dictionary(Of String, String) From {{"txt_province", "Bangkok"}})
+        Ui.SetText(frm, New Dictionary(Of String, String) From {{"txt_province", "Bangkok"}})
         Ui.ClearMessages()
         Ui.Click(frm, "btn_save")
         Assert.Equal({"Update Success"}, Ui.Messages.ToArray())

@@ -61,18 +61,6 @@ Public Class ReportTests
         Return rows
     End Function
 
-    ''' <summary>
-    ''' Ui.OnDialog for the modal default instances (PopupRef, Frm_ImportReport): the action runs once
-    ''' the dialog's own loop is running, and the harness's "answered" mark is cleared afterwards,
-    ''' because the next ShowDialog shows the same form object again.
-    ''' </summary>
-    Private Shared Sub OnDefaultDialog(ByVal formName As String, ByVal action As Action(Of Form))
-        Ui.OnDialog(formName, Sub(f) f.BeginInvoke(New MethodInvoker(Sub()
-                                                                         action(f)
-                                                                         f.Tag = Nothing
-                                                                     End Sub)))
-    End Sub
-
     Private Shared Function ViewerText(ByVal frm As Form) As String
         Return Ui.Run(Function() Ui.Ctl(Of Control)(frm, "crvDisplay").Controls(0).Text)
     End Function
@@ -150,7 +138,7 @@ Public Class ReportTests
         Dim refNo = NewDeclaration("I")
         Dim folder = NewFolder()
         Dim decl = OpenDeclaration(refNo)
-        OnDefaultDialog("Frm_ImportReport", Sub(f)
+        Ui.OnDialog("Frm_ImportReport", Sub(f)
                                                 Ui.Ctl(Of TextBox)(f, "txPath").Text = folder
                                                 Ui.Ctl(Of Button)(f, "Button1").PerformClick()
                                                 f.Close()
@@ -261,7 +249,7 @@ Public Class ReportTests
                    Ui.Ctl(Of ComboBox)(frm, "cbRefTo").Text = refs(2)
                End Sub)
         Dim listed As New List(Of String)
-        OnDefaultDialog("PopupRef", Sub(f)
+        Ui.OnDialog("PopupRef", Sub(f)
                                         For Each item As ListViewItem In Ui.Ctl(Of ListView)(f, "lsRef").Items
                                             listed.Add(item.SubItems(1).Text)
                                             item.Checked = item.SubItems(1).Text <> refs(1)
@@ -308,7 +296,7 @@ Public Class ReportTests
                    Ui.Ctl(Of ComboBox)(frm, "cbRefTo").Text = ""
                End Sub)
         ' Preview with nothing ticked keeps the list open; Cancel then closes it with no report.
-        OnDefaultDialog("PopupRef", Sub(f)
+        Ui.OnDialog("PopupRef", Sub(f)
                                         Ui.Ctl(Of Button)(f, "Button1").PerformClick()
                                         Ui.Ctl(Of Button)(f, "Button2").PerformClick()
                                     End Sub)

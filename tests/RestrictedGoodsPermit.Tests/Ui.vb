@@ -60,6 +60,25 @@ Public Module Ui
         End SyncLock
     End Sub
 
+    ''' <summary>The next message box is answered Yes, as the user confirms.</summary>
+    Public Sub AnswerYes()
+        OnDialog("MessageBoxForm", Sub(f) f.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Yes").PerformClick())
+    End Sub
+
+    ''' <summary>Raises a control's protected On... event method, as the user's mouse or keyboard would.</summary>
+    Public Sub Raise(ByVal ctl As Control, ByVal method As String, Optional ByVal e As EventArgs = Nothing)
+        ctl.GetType().GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(ctl, New Object() {If(e, EventArgs.Empty)})
+    End Sub
+
+    ''' <summary>Types the texts into the named controls of a form.</summary>
+    Public Sub SetText(ByVal frm As Form, ByVal values As Dictionary(Of String, String))
+        Run(Sub()
+                For Each kv In values
+                    Ctl(Of Control)(frm, kv.Key).Text = kv.Value
+                Next
+            End Sub)
+    End Sub
+
     Private ReadOnly answered As New HashSet(Of Form)
 
     Private Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
@@ -74,14 +93,17 @@ Public Module Ui
             answered.Add(frm)
             AddHandler frm.VisibleChanged, Sub() If Not frm.Visible Then answered.Remove(frm)
             If action IsNot Nothing Then
-                Try
-                    action(frm)
-                Catch ex As Exception
-                    SyncLock Messages
-                        Messages.Add("dialog handler failed: " & ex.Message)
-                    End SyncLock
-                    frm.Close()
-                End Try
+                ' Posted to the dialog's own loop, so that the message boxes the action brings up are answered too.
+                frm.BeginInvoke(New MethodInvoker(Sub()
+                                                      Try
+                                                          action(frm)
+                                                      Catch ex As Exception
+                                                          SyncLock Messages
+                                                              Messages.Add("dialog handler failed: " & ex.Message)
+                                                          End SyncLock
+                                                          frm.Close()
+                                                      End Try
+                                                  End Sub))
             Else
                 Dim field = frm.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
                 SyncLock Messages
