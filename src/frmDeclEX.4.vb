@@ -140,8 +140,10 @@ Partial Public Class frmDeclEX
                     txLoading.Text = dt.Rows(0).Item("lodgement_name").ToString()
                 End If
                 cbDischarge.Text = dr("DischargePort").ToString()
-                ds = Conn.SelectDataset("Select * from port_lodgement Where lodgement_code = '" & Replace(cbDischarge.Text, "'", "''") & "'", "port_lodgement2", SqlConn)
-                dt = ds.Tables("port_lodgement2")
+                Dim daDischarge As New SqlClient.SqlDataAdapter("Select * from port_lodgement Where lodgement_code = @code", SqlConn)
+                daDischarge.SelectCommand.Parameters.AddWithValue("@code", cbDischarge.Text)
+                dt = New DataTable
+                daDischarge.Fill(dt)
                 If dt.Rows.Count > 0 Then
                     txDischarge.Text = dt.Rows(0).Item("lodgement_name").ToString()
                 End If
