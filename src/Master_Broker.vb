@@ -22,6 +22,7 @@ Public Class Master_Broker
             ' Fill adds to whatever sSQLrec already holds, so a reload must come after Clear.
             sSQLda.Fill(sSQLrec, "tblBroker")
             With Me.DG_Transpot
+                .DataSource = Nothing
                 .DataSource = sSQLrec.Tables("tblBroker")
             End With
             Call Conn.CloseConnection(SqlConn)

@@ -27,6 +27,7 @@ Public Class Master_Currency
             sSQLda.Fill(sSQLrec, "tblCurrency")
 
             With Me.DG_Currency
+                .DataSource = Nothing
                 .DataSource = sSQLrec.Tables("tblCurrency")
             End With
             Conn.CloseConnection(SqlConn)

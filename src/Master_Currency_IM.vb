@@ -17,6 +17,7 @@ Public Class Master_Currency_IM
             sSQLda = Conn.SelectDataAdapter(strsql, "tblCurrency", SqlConn)
             sSQLda.Fill(sSQLrec, "tblCurrency")
             With DG_Currency
+                .DataSource = Nothing
                 .DataSource = sSQLrec.Tables("tblCurrency")
             End With
 

@@ -20,6 +20,7 @@ Public Class Master_Govtax
             sSQLda = Conn.SelectDataAdapter(strsql, "tblGOVTax", SqlConn)
             sSQLda.Fill(sSQLrec, "tblGOVTax")
             With DG_Transpot
+                .DataSource = Nothing
                 .DataSource = sSQLrec.Tables("tblGOVTax")
             End With
             Conn.CloseConnection(SqlConn)

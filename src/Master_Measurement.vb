@@ -23,6 +23,7 @@ Public Class Master_Measurement
             sSQLda = Conn.SelectDataAdapter(strsql, "tblMeasurement", SqlConn)
             sSQLda.Fill(sSQLrec, "tblMeasurement")
             With DG_Transpot
+                .DataSource = Nothing
                 .DataSource = sSQLrec.Tables("tblMeasurement")
             End With
             Conn.CloseConnection(SqlConn)

@@ -17,6 +17,7 @@ Public Class Master_PackUnit
             sSQLda = Conn.SelectDataAdapter(strsql, "tblUnit", SqlConn)
             sSQLda.Fill(sSQLrec, "tblUnit")
             With DG_Unit
+                .DataSource = Nothing
                 .DataSource = sSQLrec.Tables("tblUnit")
             End With
             Conn.CloseConnection(SqlConn)

@@ -22,6 +22,7 @@ Public Class Master_ReqFactName
             ' same name.
             sSQLda = Conn.SelectDataAdapter(strsql, "tblGOVTax", SqlConn)
             sSQLda.Fill(sSQLrec, "tblGOVTax")
+            DG_Transpot.DataSource = Nothing
             DG_Transpot.DataSource = sSQLrec.Tables("tblGOVTax")
             Conn.CloseConnection(SqlConn)
             With DG_Transpot

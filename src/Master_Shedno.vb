@@ -19,6 +19,7 @@ Public Class Master_Shedno
                 sSQLda.Fill(sSQLrec, "tblPort")
 
             With DG_RTCShed
+                .DataSource = Nothing
                 .DataSource = sSQLrec.Tables("tblPort")
             End With
             ' The adapter and the filled DataSet stay usable after the connection closes; Save

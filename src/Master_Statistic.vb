@@ -31,6 +31,7 @@ Public Class Master_Statistic
             ' btn_Csave clears the DataSet before calling this again.
             sSQLda.Fill(sSQLrec, "REFTRS")
             With DG_Country
+                .DataSource = Nothing
                 .DataSource = sSQLrec.Tables("REFTRS")
             End With
 

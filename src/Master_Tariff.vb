@@ -41,6 +41,7 @@ Public Class Master_Tariff
             sSQLda.Fill(sSQLrec, "REFTRC")
 
             With DG_Country
+                .DataSource = Nothing
                 .DataSource = sSQLrec.Tables("REFTRC")
             End With
             Conn.CloseConnection(SqlConn)

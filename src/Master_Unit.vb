@@ -25,6 +25,7 @@ Public Class Master_Unit
             ' Fill appends rows into sSQLrec, so callers clear it before reloading.
             sSQLda.Fill(sSQLrec, "tblUnit")
             With DG_Unit
+                .DataSource = Nothing
                 .DataSource = sSQLrec.Tables("tblUnit")
                 Conn.CloseConnection(SqlConn)
                 ' Column 0 is expected to be the unit code and column 1 the unit name.

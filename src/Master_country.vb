@@ -19,6 +19,7 @@ Public Class Master_country
             sSQLda = Conn.SelectDataAdapter(strsql, "tblCountry", SqlConn)
             sSQLda.Fill(sSQLrec, "tblCountry")
             With DG_Country
+                .DataSource = Nothing
                 .DataSource = sSQLrec.Tables("tblCountry")
             End With
             Conn.CloseConnection(SqlConn)

@@ -473,6 +473,7 @@ Public Class DeclarationTests
         Assert.Equal({"SAFE", "Nitrile gloves"}, {Text(frm, "txBrand_Inv"), Text(frm, "txtGoodsDescriptionEnglish_Inv")})
         Ui.OnDialog("select_tariff", Sub(f)
                                       Ui.Ctl(Of TextBox)(f, "txtTarrCode").Text = "9" & k
+                                      Ui.Ctl(Of TextBox)(f, "txtDESCR").Text = ""
                                       Ui.Ctl(Of Button)(f, "btnSearch").PerformClick()
                                       Ui.Ctl(Of ListView)(f, "lst_tariff").Items(0).Selected = True
                                       Ui.Ctl(Of Button)(f, "btn_ok").PerformClick()

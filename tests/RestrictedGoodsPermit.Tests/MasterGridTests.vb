@@ -15,6 +15,17 @@ Public Class MasterGridTests
         End SyncLock
     End Function
 
+    ''' <summary>A two-letter country code that tblCountry does not hold yet (other tests add countries too).</summary>
+    Private Shared Function FreeCountry() As String
+        Dim c As String
+        Do
+            SyncLock Rnd
+                c = ChrW(AscW("A"c) + Rnd.Next(26)) & ChrW(AscW("A"c) + Rnd.Next(26))
+            End SyncLock
+        Loop While Ui.Db("select * from tblCountry where CountryCode = '" & c & "'").Rows.Count > 0
+        Return c
+    End Function
+
     Private Shared Function Grid(ByVal frm As Control) As DataGridView
         Dim g = frm.Controls.OfType(Of DataGridView)().FirstOrDefault()
         If g IsNot Nothing Then Return g
@@ -63,7 +74,7 @@ Public Class MasterGridTests
                 New Object() {"Master_Unit", False, "tblUnit", "UnitCode,UnitName", 1, New Func(Of String, Object())(Function(g) {Code(3), "Unit " & g}), "UnitName", "Changed"},
                 New Object() {"Master_Autherity", False, "tblAuthority", "GOVCode,LicenseIssue,LicenseNo,TaxNo,GroupName", 0, New Func(Of String, Object())(Function(g) {g, "T" & g, "L" & Code(8), "C" & g, "Group " & g}), "GroupName", "Changed"},
                 New Object() {"Master_Broker", False, "tblBroker", "Broker_tax_no,Broker_branch,BrokerName", 0, New Func(Of String, Object())(Function(g) {Code(13), "00000", "Broker " & g}), "BrokerName", "Changed"},
-                New Object() {"Master_country", False, "tblCountry", "CountryCode,CountryName", 1, New Func(Of String, Object())(Function(g) {Code(2), "Land " & g}), "CountryName", "Changed"},
+                New Object() {"Master_country", False, "tblCountry", "CountryCode,CountryName", 1, New Func(Of String, Object())(Function(g) {FreeCountry(), "Land " & g}), "CountryName", "Changed"},
                 New Object() {"Master_Currency", False, "tblCurrency", "CurrencyCountryCode,BaseCurrency,BathCurrency,StartDate,EndDate", 0, New Func(Of String, Object())(Function(g) {Code(3), 1D, 35.5D, d1, d2}), "BathCurrency", 36.25D},
                 New Object() {"Master_Currency_IM", False, "tblCurrencyIM", "CurrencyCountryCode,BaseCurrency,BathCurrency,StartDate,EndDate", 0, New Func(Of String, Object())(Function(g) {Code(3), 1D, 35.5D, d1, d2}), "BathCurrency", 36.25D},
                 New Object() {"Master_Govtax", False, "tblGOVTax", "TaxID,SName,FNameTH,FNameEN", 0, New Func(Of String, Object())(Function(g) {"T" & g, Code(10), "Gov " & g, "Gov EN " & g}), "FNameEN", "Changed"},
@@ -94,10 +105,13 @@ Public Class MasterGridTests
         Ui.Db("insert into tblGOVTax(TaxID, SName, FNameTH) values('T" & gov & "', '" & gov & "', 'Agency " & gov & "')")
         Ui.Db("insert into tblCustomer(CustomerCode, CustomerName, Company_tax_no) values('C" & gov & "', 'Company " & gov & "', 'C" & gov & "')")
         Dim colList = cols.Split(","c)
-        Dim a = newRow(gov), b = newRow(gov), n = newRow(gov)
-        For Each r In {a, b}
-            Ui.Db("insert into " & table & "(" & cols & ") values(" & String.Join(",", r.Select(Function(v) Sql(v))) & ")", cs)
-        Next
+        ' Each row is made after the ones before it are stored, so that a fresh code is really free.
+        Dim insert = Function(r As Object()) Ui.Db("insert into " & table & "(" & cols & ") values(" & String.Join(",", r.Select(Function(v) Sql(v))) & ")", cs)
+        Dim a = newRow(gov)
+        insert(a)
+        Dim b = newRow(gov)
+        insert(b)
+        Dim n = newRow(gov)
         ' The key column that tells the rows apart.
         Dim k = Enumerable.Range(0, colList.Length).First(Function(i) Not Equals(a(i), b(i)))
         Dim frm = Ui.OpenScreen(screen)
@@ -112,6 +126,11 @@ Public Class MasterGridTests
         Ui.Click(frm, "btn_Cdel")
         Ui.Click(frm, "btn_Csave")
         Assert.Equal({"Update Success"}, Ui.Messages)
+        ' The grid, loaded again after Save, shows the saved rows.
+        Ui.Run(Sub()
+                   Assert.NotNull(FindRow(Grid(frm), colList(k), CStr(n(k))))
+                   Assert.NotNull(FindRow(Grid(frm), colList(k), CStr(a(k))))
+               End Sub)
         Dim where = Function(r As Object()) " where " & colList(k) & " = " & Sql(r(k))
         Assert.Equal(1, Ui.Db("select * from " & table & where(n), cs).Rows.Count)
         Assert.Equal(0, Ui.Db("select * from " & table & where(b), cs).Rows.Count)
