@@ -49,15 +49,14 @@ Public Class ExcelImportTests
     End Function
 
     ''' <summary>
-    ''' The next import dialog gets the file, reads it (Import) and saves it, as a user does. The
-    ''' clicks run after the dialog's own turn, so that its message boxes are answered.
+    ''' The next import dialog gets the file, reads it (Import) and saves it, as a user does.
     ''' </summary>
     Private Shared Sub ImportWith(ByVal dialog As String, ByVal file As String)
-        Ui.OnDialog(dialog, Sub(f) f.BeginInvoke(New MethodInvoker(Sub()
-                                                                        Ui.Ctl(Of TextBox)(f, "txPathSource").Text = file
-                                                                        Ui.Ctl(Of Button)(f, "btn_list").PerformClick()
-                                                                        Ui.Ctl(Of Button)(f, "btn_save").PerformClick()
-                                                                    End Sub)))
+        Ui.OnDialog(dialog, Sub(f)
+                                Ui.Ctl(Of TextBox)(f, "txPathSource").Text = file
+                                Ui.Ctl(Of Button)(f, "btn_list").PerformClick()
+                                Ui.Ctl(Of Button)(f, "btn_save").PerformClick()
+                            End Sub)
     End Sub
 
     <Fact>
@@ -139,10 +138,10 @@ Public Class ExcelImportTests
         ProductCustomerTests.ShowTabOf(decl, "btFDA")
         Ui.Run(Sub() Ui.Ctl(Of ListView)(decl, "lvInvDet").Items(0).Selected = True)
         ImportWith("Import_ProductDetail", file)
-        Ui.OnDialog("Entry_ProductDetail", Sub(f) f.BeginInvoke(New MethodInvoker(Sub()
-                                                                                      Ui.Ctl(Of Button)(f, "btImport").PerformClick()
-                                                                                      f.Close()
-                                                                                  End Sub)))
+        Ui.OnDialog("Entry_ProductDetail", Sub(f)
+                                               Ui.Ctl(Of Button)(f, "btImport").PerformClick()
+                                               f.Close()
+                                           End Sub)
         Ui.ClearMessages()
         Ui.Click(decl, "btFDA")
         Assert.Equal({"Import Product Detail Completed"}, Ui.Messages.ToArray())
