@@ -437,7 +437,7 @@ Public Class Config
         End If
     End Sub
 
-    Private Sub cbTaxNo_SelectedValueChanged(sender As Object, e As System.EventArgs) Handles cbTaxNo.SelectedValueChanged
+    Private Sub cbTaxNo_SelectedValueChanged(sender As Object, e As System.EventArgs) Handles cbTaxNo.SelectedValueChanged, cbTaxNo.SelectionChangeCommitted
         Dim sql As String = ""
         Dim sSQLrec2 As New DataSet
         Dim dt2 As New DataTable

@@ -790,7 +790,7 @@ Public Class Frm_TransStatusReport
         End If
     End Sub
 
-    Private Sub txComTax_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txComTax.SelectedValueChanged
+    Private Sub txComTax_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txComTax.SelectedValueChanged, txComTax.SelectionChangeCommitted
         Dim str As String = ""
         Dim ds As New DataSet
         Dim dt As New DataTable

@@ -793,7 +793,7 @@ Public Class Master_Product
     ''' <summary>
     ''' Fills the company name and shows the tax number once an item with a value is chosen.
     ''' </summary>
-    Private Sub txt_taxno_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt_taxno.SelectedIndexChanged
+    Private Sub txt_taxno_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt_taxno.SelectedIndexChanged, txt_taxno.SelectionChangeCommitted
         Dim str_sql As String = ""
         Dim ds As New DataSet
         Dim dt As New DataTable

@@ -323,7 +323,7 @@ Partial Public Class frmDeclEX
         End If
     End Sub
 
-    Private Sub cbProduct_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbProduct.SelectedIndexChanged
+    Private Sub cbProduct_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbProduct.SelectedIndexChanged, cbProduct.SelectionChangeCommitted
         Dim sSQL As String = ""
         Dim dsProduct As New DataSet
         Dim dtProduct As New DataTable

@@ -26,7 +26,7 @@ Partial Public Class frmDeclEX
             txAttorneyIDCard.Text = ""
         End If
     End Sub
-    Private Sub txComTax_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txComTax.SelectedValueChanged
+    Private Sub txComTax_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txComTax.SelectedValueChanged, txComTax.SelectionChangeCommitted
         Dim Str As String = ""
         Dim ds As New DataSet
         Dim dtCustomer As New DataTable

@@ -77,6 +77,25 @@ Public Class ConfigTests
     End Sub
 
     <Fact>
+    Public Sub ConfigPickingTheFirstCompanyOfTheListFillsTaxNumberNameAndBranch()
+        Dim s = Stamp()
+        Ui.Db("insert into tblCustomer(CustomerCode, CustomerNameEng, Company_tax_no, Company_branch) values('CF" & s & "', 'First Co " & s & "', '0106" & s & "', '000003')")
+        Dim frm = Ui.OpenScreen("Config")
+        Ui.Click(frm, "btAdd")
+        ' The list comes up with its first entry already chosen, so the user's click on it is no
+        ' change of selection, only the committed pick.
+        Dim code = Ui.Run(Function()
+                              Dim cb = Ui.Ctl(Of ComboBox)(frm, "cbTaxNo")
+                              Ui.Raise(cb, "OnDropDown")
+                              Ui.Raise(cb, "OnSelectionChangeCommitted")
+                              Return cb.GetItemText(cb.Items(0))
+                          End Function)
+        Dim row = Ui.Db("select * from tblCustomer where CustomerCode = '" & code & "'").Rows(0)
+        Assert.Equal({row("Company_tax_no").ToString(), row("CustomerNameEng").ToString(), row("Company_branch").ToString()}, Ui.Run(Function() {"cbTaxNo", "txt_company", "txBranch"}.Select(Function(n) Ui.Ctl(Of Control)(frm, n).Text).ToArray()))
+        Ui.Run(Sub() frm.Close())
+    End Sub
+
+    <Fact>
     Public Sub ConfigSavesANewProfileWithItsMailboxRunningNumberWhenRunningIsLeftBlank()
         Dim s = Stamp()
         Dim mailbox = "R" & s.Substring(6)
