@@ -27,6 +27,7 @@ Public Class Master_Unit
             With DG_Unit
                 .DataSource = Nothing
                 .DataSource = sSQLrec.Tables("tblUnit")
+                HookNewRow(DG_Unit)
                 Conn.CloseConnection(SqlConn)
                 ' Column 0 is expected to be the unit code and column 1 the unit name.
                 .Columns(0).Width = 80

@@ -1,0 +1,58 @@
+''' <summary>
+''' Mono's DataGridView loses a row typed into the new-row line of a grid bound to a DataTable: it
+''' runs its new-row handling twice, so the row shown is not the one being edited. The master
+''' screens call HookNewRow where they bind their grid; entering the new-row line then adds a real
+''' row to the table instead, and such a row left empty is removed again.
+''' </summary>
+Module modGridNewRow
+    Private ReadOnly lines As New Dictionary(Of DataGridView, NewRowLine)
+
+    ''' <summary>Call after each binding of the grid to its DataTable.</summary>
+    Public Sub HookNewRow(ByVal dg As DataGridView)
+        If Not lines.ContainsKey(dg) Then
+            lines(dg) = New NewRowLine With {.Grid = dg}
+            AddHandler dg.Disposed, Sub() lines.Remove(dg)
+        End If
+        lines(dg).Table = dg.DataSource
+    End Sub
+
+    Private Class NewRowLine
+        Public WithEvents Grid As DataGridView
+        Public WithEvents Table As DataTable
+        ' The row added for the user, until it is left.
+        Private added As DataRow
+
+        Private Sub Grid_CellEnter(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles Grid.CellEnter
+            If e.RowIndex <> Grid.NewRowIndex OrElse Not Grid.AllowUserToAddRows Then Return
+            Grid.AllowUserToAddRows = False
+            added = Table.NewRow()
+            Table.Rows.Add(added)
+            Grid.CurrentCell = Grid.Rows.Cast(Of DataGridViewRow)().First(Function(r) CType(r.DataBoundItem, DataRowView).Row Is added).Cells(e.ColumnIndex)
+            Grid.BeginInvoke(New MethodInvoker(Sub() Grid.AllowUserToAddRows = True))
+        End Sub
+
+        ' Deleting the last row, or clearing the table to reload it, must not step into the new-row line.
+        Private Sub Table_RowDeleting(ByVal sender As Object, ByVal e As EventArgs) Handles Table.RowDeleting, Table.TableClearing
+            If Not Grid.AllowUserToAddRows Then Return
+            Grid.AllowUserToAddRows = False
+            Grid.BeginInvoke(New MethodInvoker(Sub() Grid.AllowUserToAddRows = True))
+        End Sub
+
+        ' The row left is checked once the move is over and its typed value is in the table.
+        Private Sub Grid_RowLeave(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles Grid.RowLeave
+            Dim row = added
+            Grid.BeginInvoke(New MethodInvoker(Sub() DropEmpty(row, True)))
+        End Sub
+
+        ' Leaving the grid, such as pressing Save, drops the empty row before Save reads the table.
+        Private Sub Grid_Leave(ByVal sender As Object, ByVal e As EventArgs) Handles Grid.Leave
+            DropEmpty(added, False)
+        End Sub
+
+        Private Sub DropEmpty(ByVal row As DataRow, ByVal keepCurrent As Boolean)
+            If row Is Nothing OrElse row.RowState = DataRowState.Detached Then Return
+            If keepCurrent AndAlso TryCast(Grid.CurrentRow?.DataBoundItem, DataRowView)?.Row Is row Then Return
+            If row.ItemArray.All(Function(v) IsDBNull(v)) Then row.Delete()
+        End Sub
+    End Class
+End Module
