@@ -129,8 +129,9 @@ Public Class Master_Autherity
     ''' tblCustomer.Company_tax_no, while the lists show the names.
     ''' </summary>
     Private Sub GridStyle(ByVal dgview As DataGridView)
-        sSQLrec.Clear()
         dgview.DataSource = Nothing
+        dgview.Columns.Clear()
+        sSQLrec.Clear()
         dgview.Refresh()
         Dim str_sql As String
         With dgview
@@ -162,6 +163,7 @@ Public Class Master_Autherity
             sSQLda.Fill(sSQLrec, "tblGOVTax")
             With DG_Transpot
                 .DataSource = sSQLrec.Tables("tblGOVTax")
+                HookNewRow(DG_Transpot)
                 ' These indexes are the five columns GridStyle adds first. Set_DataGridText
                 ' created three of them read-only, and this makes all five editable.
                 .Columns(0).ReadOnly = False
@@ -245,8 +247,6 @@ Public Class Master_Autherity
             End Try
         End If
         ' The reload also runs after a failed save, so rejected edits are dropped from the grid.
-        ' The table is cleared first because Fill appends to existing rows.
-        sSQLrec.Clear()
         GridStyle(DG_Transpot)
         Set_DataGrid(cbGov.Text)
     End Sub

@@ -24,6 +24,7 @@ Public Class Master_Broker
             With Me.DG_Transpot
                 .DataSource = Nothing
                 .DataSource = sSQLrec.Tables("tblBroker")
+                HookNewRow(DG_Transpot)
             End With
             Call Conn.CloseConnection(SqlConn)
 

@@ -29,6 +29,7 @@ Public Class Master_Currency
             With Me.DG_Currency
                 .DataSource = Nothing
                 .DataSource = sSQLrec.Tables("tblCurrency")
+                HookNewRow(DG_Currency)
             End With
             Conn.CloseConnection(SqlConn)
 

@@ -19,6 +19,7 @@ Public Class Master_Currency_IM
             With DG_Currency
                 .DataSource = Nothing
                 .DataSource = sSQLrec.Tables("tblCurrency")
+                HookNewRow(DG_Currency)
             End With
 
             Conn.CloseConnection(SqlConn)

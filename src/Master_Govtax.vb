@@ -22,6 +22,7 @@ Public Class Master_Govtax
             With DG_Transpot
                 .DataSource = Nothing
                 .DataSource = sSQLrec.Tables("tblGOVTax")
+                HookNewRow(DG_Transpot)
             End With
             Conn.CloseConnection(SqlConn)
             With DG_Transpot

@@ -27,6 +27,7 @@ Public Class Master_Manager
             sSQLda.Fill(sSQLrec, "tblPersonal")
             With DG_Transpot
                 .DataSource = sSQLrec.Tables("tblPersonal")
+                HookNewRow(DG_Transpot)
 
             End With
             Conn.CloseConnection(SqlConn)
@@ -105,7 +106,8 @@ Public Class Master_Manager
             End Try
         End If
         ' Runs whether or not the update succeeded, so any unsaved edits are dropped by the
-        ' reload. Clearing first makes Fill start from an empty table.
+        ' reload. Clearing first makes Fill start from an empty table; the grid lets go of it first.
+        DG_Transpot.DataSource = Nothing
         sSQLrec.Clear()
         Call Set_DataGrid()
     End Sub

@@ -25,6 +25,7 @@ Public Class Master_Measurement
             With DG_Transpot
                 .DataSource = Nothing
                 .DataSource = sSQLrec.Tables("tblMeasurement")
+                HookNewRow(DG_Transpot)
             End With
             Conn.CloseConnection(SqlConn)
 

@@ -19,6 +19,7 @@ Public Class Master_PackUnit
             With DG_Unit
                 .DataSource = Nothing
                 .DataSource = sSQLrec.Tables("tblUnit")
+                HookNewRow(DG_Unit)
             End With
             Conn.CloseConnection(SqlConn)
             With DG_Unit

@@ -110,8 +110,9 @@ Public Class Master_Port
         Return txcol
     End Function
     Private Sub GridStyle(ByVal dgview As DataGridView)
-        sSQLrec.Clear()
         dgview.DataSource = Nothing
+        dgview.Columns.Clear()
+        sSQLrec.Clear()
         dgview.Refresh()
         Dim str_sql As String
         With dgview
@@ -140,6 +141,7 @@ Public Class Master_Port
             sSQLda.Fill(sSQLrec, "tblGOVTax")
             With DG_RTCPort
                 .DataSource = sSQLrec.Tables("tblGOVTax")
+                HookNewRow(DG_RTCPort)
                 ' Columns from GridStyle are created read-only; these lines reopen the first three
                 ' for editing.
                 .Columns(0).ReadOnly = False
@@ -302,7 +304,6 @@ Public Class Master_Port
             End If
         End If
         ' After saving, the grid is rebuilt from the database with the current agency filter.
-        sSQLrec.Clear()
         Call GridStyle(DG_RTCPort)
         Call Set_DataGrid(cbGov.Text)
         txt_filename.Text = ""

@@ -24,6 +24,7 @@ Public Class Master_ReqFactName
             sSQLda.Fill(sSQLrec, "tblGOVTax")
             DG_Transpot.DataSource = Nothing
             DG_Transpot.DataSource = sSQLrec.Tables("tblGOVTax")
+            HookNewRow(DG_Transpot)
             Conn.CloseConnection(SqlConn)
             With DG_Transpot
                 .Columns(0).Width = 100

@@ -109,8 +109,9 @@ Public Class Master_ResGoods
 
 
     Private Sub GridStyle(ByVal dgview As DataGridView)
-        sSQLrec.Clear()
         dgview.DataSource = Nothing
+        dgview.Columns.Clear()
+        sSQLrec.Clear()
         dgview.Refresh()
         Dim str_sql As String = ""
         With dgview
@@ -139,6 +140,7 @@ Public Class Master_ResGoods
             sSQLda.Fill(sSQLrec, "tblPort")
             With DG_RTCPort
                 .DataSource = sSQLrec.Tables("tblPort")
+                HookNewRow(DG_RTCPort)
                 ' Reopens the columns for editing; GridStyle created them read-only.
                 .Columns(0).ReadOnly = False
                 .Columns(1).ReadOnly = False
@@ -290,7 +292,6 @@ Public Class Master_ResGoods
         End If
         ' Reloads from the database with the current agency filter so the grid shows the saved
         ' state.
-        sSQLrec.Clear()
         GridStyle(DG_RTCPort)
         Set_DataGrid(cbGov.Text)
         txt_filename.Text = ""

@@ -21,6 +21,7 @@ Public Class Master_Shedno
             With DG_RTCShed
                 .DataSource = Nothing
                 .DataSource = sSQLrec.Tables("tblPort")
+                HookNewRow(DG_RTCShed)
             End With
             ' The adapter and the filled DataSet stay usable after the connection closes; Save
             ' reuses sSQLda.

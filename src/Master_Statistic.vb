@@ -33,6 +33,7 @@ Public Class Master_Statistic
             With DG_Country
                 .DataSource = Nothing
                 .DataSource = sSQLrec.Tables("REFTRS")
+                HookNewRow(DG_Country)
             End With
 
             Conn.CloseConnection(SqlConn)

@@ -43,6 +43,7 @@ Public Class Master_Tariff
             With DG_Country
                 .DataSource = Nothing
                 .DataSource = sSQLrec.Tables("REFTRC")
+                HookNewRow(DG_Country)
             End With
             Conn.CloseConnection(SqlConn)
 

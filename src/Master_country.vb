@@ -21,6 +21,7 @@ Public Class Master_country
             With DG_Country
                 .DataSource = Nothing
                 .DataSource = sSQLrec.Tables("tblCountry")
+                HookNewRow(DG_Country)
             End With
             Conn.CloseConnection(SqlConn)
             '---Settings width of column---'
