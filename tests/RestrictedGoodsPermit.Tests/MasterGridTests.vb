@@ -47,10 +47,28 @@ Public Class MasterGridTests
         g.BindingContext(g.DataSource).EndCurrentEdit()
     End Sub
 
-    ''' <summary>Adds a row to the grid's table, as the grid's new-row line does once a user leaves it.</summary>
+    ''' <summary>
+    ''' Enters the grid's new-row line and types the values, given in the order of the grid's table
+    ''' columns, into its cells as a user does; a DBNull cell is left as it is.
+    ''' </summary>
     Private Shared Sub AddRow(ByVal g As DataGridView, ByVal values As Object())
-        Dim dt As DataTable = If(TypeOf g.DataSource Is DataTable, g.DataSource, CType(g.DataSource, DataView).Table)
-        dt.Rows.Add(values)
+        Dim dt As DataTable = g.DataSource
+        Dim cols = g.Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible AndAlso dt.Columns.Contains(c.DataPropertyName)).ToList()
+        g.Focus()
+        g.CurrentCell = g.Rows(g.NewRowIndex).Cells(cols(0).Index)
+        Dim row = g.CurrentRow
+        For Each c In cols
+            Dim v = values(dt.Columns(c.DataPropertyName).Ordinal)
+            If IsDBNull(v) Then Continue For
+            g.CurrentCell = row.Cells(c.Index)
+            If TypeOf v Is String AndAlso TypeOf c Is DataGridViewTextBoxColumn Then
+                g.BeginEdit(True)
+                g.EditingControl.Text = v
+            Else
+                g.CurrentCell.Value = v
+            End If
+            g.EndEdit()
+        Next
     End Sub
 
     Private Shared Sub SelectRow(ByVal g As DataGridView, ByVal row As DataGridViewRow)
@@ -174,6 +192,27 @@ Public Class MasterGridTests
         Next
         Assert.Equal({"Update Success", "มีข้อมูล Duplicate ไม่สามารถบันทึกได้", "ป้อนข้อมูลไม่ครบ ไม่สามารถบันทึกได้", "Field ข้อมูลที่่ป้อน มีขนาดเกินกว่า ฐานข้อมูลกำหนด ไม่สามารถบันทึกได้"}, Ui.Messages)
         Assert.Equal("Unit " & unit, CStr(Ui.Db("select UnitName from tblUnit where UnitCode = '" & unit & "'").Rows(0)(0)))
+        Ui.Run(Sub() frm.Close())
+        Ui.ClearMessages()
+    End Sub
+
+    ''' <summary>
+    ''' Master_Unit: two rows typed one after the other into the grid's new-row line are both saved;
+    ''' the new-row line entered and left again adds no empty row.
+    ''' </summary>
+    <Fact>
+    Public Sub RowsTypedIntoTheNewRowLineAreSaved()
+        Ui.Start()
+        Dim u1 = Code(3), u2 = u1.Substring(0, 2) & If(u1.EndsWith("A"), "B", "A")
+        Dim frm = Ui.OpenScreen("Master_Unit")
+        Ui.ClearMessages()
+        For Each r In {New Object() {u1, "Unit " & u1}, New Object() {u2, "Unit " & u2}, New Object() {DBNull.Value, DBNull.Value}}
+            Ui.Run(Sub() AddRow(Grid(frm), r))
+        Next
+        Ui.Run(Sub() SelectRow(Grid(frm), FindRow(Grid(frm), "UnitCode", u1)))
+        Ui.Click(frm, "btn_Csave")
+        Assert.Equal({"Update Success"}, Ui.Messages)
+        Assert.Equal(2, Ui.Db("select * from tblUnit where UnitCode in ('" & u1 & "', '" & u2 & "')").Rows.Count)
         Ui.Run(Sub() frm.Close())
         Ui.ClearMessages()
     End Sub
