@@ -161,11 +161,12 @@ Public Class Master_Manager
 
     Private Sub DG_Transpot_CellLeave(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG_Transpot.CellLeave
         ' Leaving the informant column sets every other row to "N", so only the row just edited
-        ' can keep its flag. The last row is skipped as the grid's new-row placeholder.
+        ' can keep its flag. The last row is skipped as the grid's new-row placeholder, and so is a
+        ' row with no flag yet, such as the one just added for the new-row line.
         If flag Then
             If e.ColumnIndex = 2 Then
                 For Each dgvRow As DataGridViewRow In DG_Transpot.Rows
-                    If dgvRow.Index = DG_Transpot.Rows.Count - 1 Then
+                    If dgvRow.Index = DG_Transpot.Rows.Count - 1 OrElse IsDBNull(dgvRow.Cells(2).Value) Then
                     Else
                         Dim CarType As String
                         CarType = dgvRow.Cells(2).Value
