@@ -2,7 +2,8 @@
 ''' Mono's DataGridView loses a row typed into the new-row line of a grid bound to a DataTable: it
 ''' runs its new-row handling twice, so the row shown is not the one being edited. The master
 ''' screens call HookNewRow where they bind their grid; entering the new-row line then adds a real
-''' row to the table instead, and such a row left empty is removed again.
+''' row to the table instead, and such a row left empty is removed again. A combo cell picked there
+''' gets its entry's value, not the text Mono's combo cell stores.
 ''' </summary>
 Module modGridNewRow
     Private ReadOnly lines As New Dictionary(Of DataGridView, NewRowLine)
@@ -47,6 +48,18 @@ Module modGridNewRow
         ' Leaving the grid, such as pressing Save, drops the empty row before Save reads the table.
         Private Sub Grid_Leave(ByVal sender As Object, ByVal e As EventArgs) Handles Grid.Leave
             DropEmpty(added, False)
+        End Sub
+
+        ' Mono's combo cell stores the text of the entry picked; the table keeps the entry's ValueMember.
+        Private Sub Grid_CellValueChanged(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles Grid.CellValueChanged
+            Dim col = TryCast(Grid.Columns(e.ColumnIndex), DataGridViewComboBoxColumn)
+            Dim list = TryCast(col?.DataSource, DataTable)
+            If list Is Nothing OrElse e.RowIndex < 0 Then Return
+            Dim cell = Grid(e.ColumnIndex, e.RowIndex)
+            Dim text = CStr(If(IsDBNull(cell.Value), "", cell.Value))
+            If list.Rows.Cast(Of DataRow)().Any(Function(r) CStr(r(col.ValueMember)) = text) Then Return
+            Dim picked = list.Rows.Cast(Of DataRow)().FirstOrDefault(Function(r) CStr(r(col.DisplayMember)) = text)
+            If picked IsNot Nothing Then cell.Value = picked(col.ValueMember)
         End Sub
 
         Private Sub DropEmpty(ByVal row As DataRow, ByVal keepCurrent As Boolean)

@@ -64,6 +64,12 @@ Public Class MasterGridTests
             If TypeOf v Is String AndAlso TypeOf c Is DataGridViewTextBoxColumn Then
                 g.BeginEdit(True)
                 g.EditingControl.Text = v
+            ElseIf TypeOf c Is DataGridViewComboBoxColumn Then
+                ' The list entry of that value is picked, as the user's click on the open list does.
+                Dim combo = CType(c, DataGridViewComboBoxColumn)
+                Dim list As DataTable = combo.DataSource
+                g.BeginEdit(True)
+                CType(g.EditingControl, ComboBox).SelectedIndex = list.Rows.IndexOf(list.Select(combo.ValueMember & " = '" & CStr(v) & "'")(0))
             Else
                 g.CurrentCell.Value = v
             End If
@@ -150,7 +156,8 @@ Public Class MasterGridTests
                    Assert.NotNull(FindRow(Grid(frm), colList(k), CStr(a(k))))
                End Sub)
         Dim where = Function(r As Object()) " where " & colList(k) & " = " & Sql(r(k))
-        Assert.Equal(1, Ui.Db("select * from " & table & where(n), cs).Rows.Count)
+        ' The added row is stored with the values typed and picked (the codes, for the combo columns).
+        Assert.Equal(1, Ui.Db("select * from " & table & where(n) & String.Concat(Enumerable.Range(0, colList.Length).Where(Function(i) TypeOf n(i) Is String).Select(Function(i) " and " & colList(i) & " = " & Sql(n(i)))), cs).Rows.Count)
         Assert.Equal(0, Ui.Db("select * from " & table & where(b), cs).Rows.Count)
         If changeCol IsNot Nothing Then Assert.Equal(changeVal, (Ui.Db("select " & changeCol & " from " & table & where(a), cs).Rows(0)(0)))
         ' Close goes back to mainscreen; the screen opened again lists the saved rows.
