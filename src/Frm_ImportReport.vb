@@ -262,9 +262,8 @@ Public Class Frm_ImportReport
                 weight = dr("NetWt").ToString()
                 weightunit = dr("NetWtUnit").ToString()
                 permitno = dr("RestrictedgoodspermitNo").ToString()
-                ' An empty permit date makes CDate throw. The Catch then ends the loop, and the
-                ' rows added so far stay in the grid.
-                permitdate = CDate(dr("RestrictedgoodspermitDate").ToString()).ToString("dd/MM/yyyy")
+                ' A reference without a permit yet has no permit date: it is left blank.
+                permitdate = If(dr("RestrictedgoodspermitDate").ToString() = "", "", CDate(dr("RestrictedgoodspermitDate").ToString()).ToString("dd/MM/yyyy"))
                 permitAuthority = dr("LicenseIssue").ToString()
 
                 ' The leading empty string fills the zero-width first column, so the other 15
@@ -387,7 +386,7 @@ Public Class Frm_ImportReport
                 weight = charcd & dr("NetWt").ToString() & charcd
                 weightunit = charcd & dr("NetWtUnit").ToString() & charcd
                 permitno = charcd & "'" & dr("RestrictedgoodspermitNo").ToString() & charcd
-                permitdate = charcd & CDate(dr("RestrictedgoodspermitDate").ToString()).ToString("yyyy-MM-dd") & charcd
+                permitdate = charcd & If(dr("RestrictedgoodspermitDate").ToString() = "", "", CDate(dr("RestrictedgoodspermitDate").ToString()).ToString("yyyy-MM-dd")) & charcd
                 permitAuthority = charcd & "'" & dr("LicenseIssue").ToString() & charcd
 
                 ' Field order must match the 14-column header at 614. RefNo is fetched but not

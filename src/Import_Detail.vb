@@ -365,6 +365,7 @@ Public Class Import_Detail
         Dim xlPth As String = "H"
         Dim str As String = ""
         Dim BathCurRec As String
+        Dim BaseCurRec As String
         Dim Totbath As String
         Dim Chk_Date As String
         Dim Nmonth As String
@@ -826,9 +827,10 @@ Public Class Import_Detail
                             If dt.Rows.Count > 0 Then
                                 For Each dr In dt.Rows
                                     BathCurRec = dr("BathCurrency").ToString
+                                    BaseCurRec = dr("BaseCurrency").ToString
                                 Next
                                 Try
-                                    Totbath = CType(CType(sAmt, Decimal) * CType(BathCurRec, Decimal), Decimal).ToString("##,###0.00")
+                                    Totbath = CType(CType(sAmt, Decimal) * CType(BathCurRec, Decimal) / CType(BaseCurRec, Decimal), Decimal).ToString("##,###0.00")
                                 Catch ex As Exception
                                     Totbath = "0"
                                 End Try

@@ -4,8 +4,11 @@
 Namespace Microsoft.Office.Interop.Excel
 
     ' The program creates it both as "New Application" and as "New ApplicationClass".
+    ' Excel runs in its own process and shows cells in the machine's formats, whatever culture the
+    ' calling thread takes on later: the stand-in keeps the culture the program had when it made
+    ' the Application.
     Public Class Application
-        Private ReadOnly _workbooks As New Workbooks()
+        Private ReadOnly _workbooks As New Workbooks(Globalization.CultureInfo.CurrentCulture)
 
         Public Property Visible As Boolean
 

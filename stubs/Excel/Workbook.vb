@@ -10,24 +10,30 @@ Imports NPOI.SS.UserModel
 Namespace Microsoft.Office.Interop.Excel
 
     Public Class Workbooks
+        Private ReadOnly _culture As CultureInfo
+
+        Friend Sub New(ByVal culture As CultureInfo)
+            _culture = culture
+        End Sub
+
         Public Function Open(ByVal Filename As String) As Workbook
             If String.Equals(Path.GetExtension(Filename), ".csv", StringComparison.OrdinalIgnoreCase) Then
-                Return New Workbook(ReadCsv(Filename))
+                Return New Workbook(ReadCsv(Filename), _culture)
             End If
             ' The file is read whole and let go, so it is not held open while the workbook is used.
             Using ms As New MemoryStream(File.ReadAllBytes(Filename))
-                Return New Workbook(WorkbookFactory.Create(ms))
+                Return New Workbook(WorkbookFactory.Create(ms), _culture)
             End Using
         End Function
 
-        ' The report forms write the CSV with FileOpen/Print, i.e. in the runtime's default encoding
-        ' and without a BOM; it is read back in that encoding (a BOM, if any, wins). Fields are split
-        ' on commas, with "..." quoting at a field's start, as Excel does. A field that reads as a
-        ' number becomes a number; anything else stays text as written (a leading apostrophe
-        ' included). The single sheet is named after the file, at most 31 characters.
+        ' The report forms write the CSV with FileOpen/Print, which under Mono writes UTF-8 without a
+        ' BOM whatever the machine's locale; it is read back as UTF-8 (a BOM, if any, wins). Fields
+        ' are split on commas, with "..." quoting at a field's start, as Excel does. A field that
+        ' reads as a number becomes a number; anything else stays text as written (a leading
+        ' apostrophe included). The single sheet is named after the file, at most 31 characters.
         Private Shared Function ReadCsv(ByVal fileName As String) As IWorkbook
             Dim text As String
-            Using sr As New StreamReader(fileName, Encoding.Default, True)
+            Using sr As New StreamReader(fileName, Encoding.UTF8, True)
                 text = sr.ReadToEnd()
             End Using
             Dim book As New HSSFWorkbook()
@@ -88,9 +94,11 @@ Namespace Microsoft.Office.Interop.Excel
 
     Public Class Workbook
         Friend Book As IWorkbook
+        Friend ReadOnly Culture As CultureInfo
 
-        Friend Sub New(ByVal book As IWorkbook)
+        Friend Sub New(ByVal book As IWorkbook, ByVal culture As CultureInfo)
             Me.Book = book
+            Me.Culture = culture
         End Sub
 
         Public ReadOnly Property Worksheets As Sheets
@@ -123,7 +131,7 @@ Namespace Microsoft.Office.Interop.Excel
         ' Index is 1-based, as in Excel.
         Default Public ReadOnly Property Item(ByVal Index As Object) As Object
             Get
-                Return New Worksheet(_book.Book.GetSheetAt(CInt(Index) - 1))
+                Return New Worksheet(_book.Book.GetSheetAt(CInt(Index) - 1), _book.Culture)
             End Get
         End Property
     End Class

@@ -18,14 +18,15 @@ Public Class ExcelImportTests
 
     ''' <summary>
     ''' Writes sheet 1 with the header row and the rows: a String is a text cell, a Double a number,
-    ''' a Date a date cell shown d/m/yyyy. The extension (.xls or .xlsx) picks the format.
+    ''' a Date a date cell as Excel keeps a typed date (built-in format 14, the machine's short
+    ''' date). The extension (.xls or .xlsx) picks the format.
     ''' </summary>
     Private Shared Function Sheet(ByVal name As String, ByVal headers() As String, ByVal ParamArray rows()() As Object) As String
         Dim file = Path.Combine(If(Environment.GetEnvironmentVariable("RGP_DATA"), Path.GetTempPath()), name)
         Dim book As IWorkbook = If(name.EndsWith(".xlsx"), CType(New XSSFWorkbook(), IWorkbook), New HSSFWorkbook())
         Dim sh = book.CreateSheet("Sheet1")
         Dim dateStyle = book.CreateCellStyle()
-        dateStyle.DataFormat = book.CreateDataFormat().GetFormat("d/m/yyyy")
+        dateStyle.DataFormat = 14
         Dim all = New List(Of Object()) From {headers.Cast(Of Object)().ToArray()}
         all.AddRange(rows)
         For r = 0 To all.Count - 1
@@ -104,9 +105,9 @@ Public Class ExcelImportTests
     <Fact>
     Public Sub ImportDetailWritesADeclarationsItems()
         Dim code = Key("ID").Substring(0, 11), tax = "0109" & code.Substring(2), inv = "INV-" & code
-        Ui.Db("insert into tblCurrency(CurrencyCountryCode, BaseCurrency, BathCurrency, StartDate, EndDate) values('U" & code.Substring(9) & "', 1, 35.5, '2026-03-01', '2026-03-31')")
+        Ui.Db("insert into tblCurrency(CurrencyCountryCode, BaseCurrency, BathCurrency, StartDate, EndDate) values('U" & code.Substring(9) & "', 100, 22.5, '2026-03-01', '2026-03-31')")
         Dim file = Sheet(code & ".xls", {"INVNO", "INVDATE", "INVITEM", "PRODUCT_ID", "BRAND", "TARCL", "TARST", "THDES1", "DES1", "NUMPKG", "UNITPKG", "WEIGHT", "WEIGHTU", "QTY", "QTYU", "AMOUNT", "INVCURR", "ORICTRY", "AUTHORITY_ISSUE", "AUTHORITY_LICENSENO", "PLOTNO", "PMANUFACTUREDATE", "PEXPIRYDATE", "PQTY", "PQTYUNIT"},
-                         {inv, #3/5/2026#, 1.0, "P-" & code, "Brand", "30049099", "001", "ยา", "Medicine", 2.0, "CT", "1,234.5", "KGM", 10.0, "C62", "1,000.00", "U" & code.Substring(9), "TH", "0994000158378", "LIC-" & code, "LOT-" & code, "1/2/2026", "31/1/2028", 10.0, "C62"})
+                         {inv, #3/5/2026#, 1.0, "P-" & code, "Brand", "30049099", "001", "ยา", "Medicine", 2.0, "CT", "1,234.5", "KGM", 10.0, "C62", "2,000.00", "U" & code.Substring(9), "TH", "0994000158378", "LIC-" & code, "LOT-" & code, "1/2/2026", "31/1/2028", 10.0, "C62"})
         Dim decl = ProductCustomerTests.OpenDeclaration(code, inv, "2026-03-05", tax)
         ProductCustomerTests.ShowTabOf(decl, "btImport")
         ImportWith("Import_Detail", file)
@@ -117,7 +118,8 @@ Public Class ExcelImportTests
         Assert.Equal(1, item.Rows.Count)
         Dim r = item.Rows(0)
         Assert.Equal({"1", inv, "1", "P-" & code, "000030049099", "Medicine"}, r.ItemArray.Take(6).Select(Function(v) v.ToString()).ToArray())
-        Assert.Equal({10D, 1234.5D, 1000D, 35.5D, 35500D}, r.ItemArray.Skip(6).Take(5).Select(Function(v) CDec(v)).ToArray())
+        ' A rate of 22.5 baht per 100 units: 2,000 units are 450 baht.
+        Assert.Equal({10D, 1234.5D, 2000D, 22.5D, 450D}, r.ItemArray.Skip(6).Take(5).Select(Function(v) CDec(v)).ToArray())
         Assert.Equal(#3/5/2026#, CDate(r("InvDate")))
         Assert.Equal("LIC-" & code, Ui.Db("select LicenseNo from tblResGoodsAuthority where RefNo = '" & code & "' and ItemNo = 1").Rows(0)(0))
         Assert.Equal({"LOT-" & code, "20260201", "20280131"}, Ui.Db("select LotNo, ManufactureDate, ExpiryDate from tblResGoodsProductDetail where RefNo = '" & code & "' and ItemNo = 1").Rows(0).ItemArray.Select(Function(v) v.ToString()).ToArray())

@@ -5,14 +5,17 @@ Imports NPOI.SS.UserModel
 
 Public Class ReportTests
 
-    ''' <summary>A declaration as frmDeclEX writes it: control row, one item with its licence and one lot.</summary>
+    ''' <summary>
+    ''' A declaration as frmDeclEX writes it: control row, one item with its licence and one lot. The
+    ''' item's Thai description must reach the exports as typed, whatever the machine's locale.
+    ''' </summary>
     Private Shared Function NewDeclaration(ByVal prefix As String) As String
         Dim refNo = prefix & DateTime.Now.ToString("HHmmssfff")
         Ui.Db("insert into tblCountry(CountryCode, CountryName) select 'ZQ', 'Zqland' where not exists (select 1 from tblCountry where CountryCode = 'ZQ')")
         Ui.Db("insert into tblResGoodsControl(RefNo, INVNO, INVDate, CompanyTaxNo, CompanyBranch, CompanyName, Status, ArrivalDate, VesselName, ConsignmentCN, DestinationCN, DischargePort, LoadPort, GOVCode, RestrictedgoodspermitNo, RestrictedgoodspermitDate, RestrictedgoodsExpiredDate) " &
               "values('" & refNo & "', 'INV-" & refNo & "', '2024-03-05', '0105555000123', '000000', 'Report Co', 'A', '2024-03-06', 'Vessel', 'JP', 'TH', 'JPTYO', 'THBKK', 'FDA', 'P-" & refNo & "', '2024-03-07', '2025-03-07')")
         Ui.Db("insert into tblResGoodsDetail(RefNo, ItemNo, InvNo, InvDate, InvItem, DescTH, DescEN, BrandName, TariffCode, StatisticalCode, Qty, QtyUnit, NetWt, NetWtUnit, Origin, Manufacture, ProductID, Characteristic, PackNo, PackUnit, InvAmtForeign, Currency, Status) " &
-              "values('" & refNo & "', 1, 'INV-" & refNo & "', '2024-03-05', 1, 'Thai desc', 'Eng desc', 'Brandy', '29362100', '000', 12.5, 'KGM', 10.25, 'KGM', 'ZQ', 'Maker Ltd', 'PRD1', 'Powder', 2, 'BX', 100.5, 'USD', 'N')")
+              "values('" & refNo & "', 1, 'INV-" & refNo & "', '2024-03-05', 1, 'ยาเม็ดสีขาว', 'Eng desc', 'Brandy', '29362100', '000', 12.5, 'KGM', 10.25, 'KGM', 'ZQ', 'Maker Ltd', 'PRD1', 'Powder', 2, 'BX', 100.5, 'USD', 'N')")
         Ui.Db("insert into tblResGoodsAuthority(RefNo, ItemNo, LicenseIssue, LicenseNo) values('" & refNo & "', 1, 'FDA', 'LIC-" & refNo & "')")
         Ui.Db("insert into tblResGoodsProductDetail(RefNo, ItemNo, LotNo, ManufactureDate, ExpiryDate, Measurement, MeasurementUnit, Qty, QtyUnit, seqSort, NoLot) " &
               "values('" & refNo & "', 1, 'LOT-A', '20240101', '20260101', 5, 'KGM', 3, 'BX', 1, 'N')")
@@ -155,6 +158,27 @@ Public Class ReportTests
     End Sub
 
     <Fact>
+    Public Sub ImportReportOfAReferenceWithoutPermitPreviewsAndExportsItsRowsWithABlankPermitDate()
+        Dim refNo = NewDeclaration("I")
+        Ui.Db("update tblResGoodsControl set RestrictedgoodspermitNo = null, RestrictedgoodspermitDate = null where RefNo = '" & refNo & "'")
+        Dim folder = NewFolder()
+        Dim decl = OpenDeclaration(refNo)
+        Dim preview As String() = Nothing
+        Ui.OnDialog("Frm_ImportReport", Sub(f)
+                                                preview = Ui.Ctl(Of ListView)(f, "ListView1").Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text & "|" & i.SubItems(14).Text).ToArray()
+                                                Ui.Ctl(Of TextBox)(f, "txPath").Text = folder
+                                                Ui.Ctl(Of Button)(f, "Button1").PerformClick()
+                                                f.Close()
+                                            End Sub)
+        Ui.Click(decl, "btExport")
+        Ui.Run(Sub() Ui.Start().CloseAllChildForm())
+        Assert.Equal({refNo & "|"}, preview)
+        Dim rows = XlsRows(folder)
+        Assert.Equal(2, rows.Count)
+        Assert.Equal({"'", "", "'FDA"}, rows(1).Skip(11).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub RestrictedReportExportLeavesAnXlsWithTheSelectedDeclarationsSections()
         Dim refNo = NewDeclaration("R")
         Dim folder = NewFolder()
@@ -169,7 +193,7 @@ Public Class ReportTests
         Dim rows = XlsRows(folder)
         Assert.Equal(13, rows.Count)
         Assert.Equal({refNo, "'0105555000123", "'000000", "Report Co", "'INV-" & refNo, "'05/03/2024", "Vessel", "JP", "TH", "JPTYO", "THBKK", "FDA", "'P-" & refNo, "'07/03/2024"}, rows(3))
-        Assert.Equal({"1", "'PRD1", "Thai desc", "Eng desc", "'29362100", "'000", "ZQ", "Powder", "12.5", "KGM", "10.25", "KGM", "LIC-" & refNo}, rows(8))
+        Assert.Equal({"1", "'PRD1", "ยาเม็ดสีขาว", "Eng desc", "'29362100", "'000", "ZQ", "Powder", "12.5", "KGM", "10.25", "KGM", "LIC-" & refNo}, rows(8))
         Assert.Equal({"LOT-A", "'01/01/2024", "'01/01/2026", "5", "KGM", "3", "BX"}, rows(11))
     End Sub
 
@@ -236,7 +260,7 @@ Public Class ReportTests
         Assert.EndsWith("ACCEPT_" & refNo & "To.xls", Directory.GetFiles(folder).Single())
         Dim rows = XlsRows(folder)
         Assert.Equal(2, rows.Count)
-        Assert.Equal({refNo, "INV-" & refNo, "'05/03/2024", "1", "PRD1", "Brandy", "Eng desc", "Thai desc", "'29362100", "'000", "JP", "TH", "2", "BX", "10.25", "KGM", "12.5", "KGM", "100.5", "Powder", "USD", "'FDA", "LIC-" & refNo, "LOT-A", "20240101", "20260101", "5", "KGM", "3", "BX"}, rows(1))
+        Assert.Equal({refNo, "INV-" & refNo, "'05/03/2024", "1", "PRD1", "Brandy", "Eng desc", "ยาเม็ดสีขาว", "'29362100", "'000", "JP", "TH", "2", "BX", "10.25", "KGM", "12.5", "KGM", "100.5", "Powder", "USD", "'FDA", "LIC-" & refNo, "LOT-A", "20240101", "20260101", "5", "KGM", "3", "BX"}, rows(1))
     End Sub
 
     <Fact>
