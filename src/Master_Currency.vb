@@ -118,7 +118,7 @@ Public Class Master_Currency
 
         ' Count - 2 skips the grid's trailing new-record row. Existing grid rows are copied into
         ' the new table so the import appends to them.
-        For i As Integer = (DG_Currency.Rows.Count - 2) To 1 Step -1
+        For i As Integer = (DG_Currency.Rows.Count - 2) To 0 Step -1
             dr = dt.NewRow()
             dr("CurrencyCountryCode") = DG_Currency.Item(0, i).Value
             dr("StartDate") = DG_Currency.Item(3, i).Value

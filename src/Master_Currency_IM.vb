@@ -121,7 +121,7 @@ Public Class Master_Currency_IM
 
         ' Count - 2 skips the empty new-row line at the bottom of the grid. Rows already shown are
         ' copied into the import table ahead of the file rows, in reverse order.
-        For k = DG_Currency.Rows.Count - 2 To 1 Step -1
+        For k = DG_Currency.Rows.Count - 2 To 0 Step -1
             dr = dt.NewRow()
             ' Cells are read by position, in the tblCurrencyIM column order that Set_DataGrid
             ' labels.

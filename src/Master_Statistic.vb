@@ -227,7 +227,7 @@ Public Class Master_Statistic
                 Kill(datafile)
             End If
             Download_File(surl, seecpath)
-            UnZip(seecpath, My.Application.Info.DirectoryPath & "\download\")
+            If System.IO.File.Exists(seecpath) Then UnZip(seecpath, My.Application.Info.DirectoryPath & "\download\")
             txt_filename.Text = datafile
 
         End If
@@ -347,6 +347,7 @@ Public Class Master_Statistic
 
                 MsgBox("Import Data Sucessful")
                 ' The grid is reloaded so the imported rows are visible.
+                sSQLrec.Clear()
                 Set_DataGrid()
             Else
                 PopupWait.Close()
@@ -355,6 +356,7 @@ Public Class Master_Statistic
             FileClose(processcode)
             PopupWait.Close()
             MsgBox("Import Data Not Completed!!!")
+            sSQLrec.Clear()
             Set_DataGrid()
         End Try
 

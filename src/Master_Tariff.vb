@@ -165,7 +165,7 @@ Public Class Master_Tariff
             If IO.File.Exists(file) Then Kill(file)
             Call Download_File(url, Filename)
 
-            Call UnZip(Filename, My.Application.Info.DirectoryPath & "\download\")
+            If IO.File.Exists(Filename) Then Call UnZip(Filename, My.Application.Info.DirectoryPath & "\download\")
             txt_filename.Text = file
 
         End If
@@ -256,8 +256,10 @@ Public Class Master_Tariff
                 MsgBox("Import Data Sucessful")
 
                 ' The grid is reloaded so it shows the rows that were just written.
+                sSQLrec.Clear()
                 Call Set_DataGrid()
-
+            Else
+                PopupWait.Close()
             End If
         Catch ex As Exception
             ' Any failure during the import stops at that line. Rows written before it stay in the
@@ -265,6 +267,7 @@ Public Class Master_Tariff
             FileClose(infile)
             PopupWait.Close()
             MsgBox("Import Data Not Completed!!!")
+            sSQLrec.Clear()
             Call Set_DataGrid()
         End Try
     End Sub
@@ -277,6 +280,8 @@ Public Class Master_Tariff
 
 
         Dim path As String = My.Application.Info.DirectoryPath & "\download\"
+        Dim response As HttpWebResponse
+        Dim sr As Stream
         Try
 
             If Not Directory.Exists(path) Then
@@ -284,8 +289,8 @@ Public Class Master_Tariff
             End If
 
             Dim request As System.Net.HttpWebRequest = HttpWebRequest.Create(uri)
-            Dim response As HttpWebResponse = request.GetResponse
-            Dim sr As Stream = response.GetResponseStream()
+            response = request.GetResponse
+            sr = response.GetResponseStream()
             Dim readBytes As Integer
             Dim buffer() As Byte = New Byte(4096) {}
             Dim fstr As New FileStream(filename, System.IO.FileMode.Create)
@@ -298,7 +303,13 @@ Public Class Master_Tariff
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Warning!!")
         Finally
+            If sr IsNot Nothing Then
+                sr.Close()
+            End If
 
+            If response IsNot Nothing Then
+                response.Close()
+            End If
         End Try
 
     End Sub

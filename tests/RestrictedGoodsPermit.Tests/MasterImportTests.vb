@@ -37,7 +37,7 @@ Public Class MasterImportTests
     Private Shared Function GridCodes(ByVal frm As Form) As List(Of String)
         Return Ui.Run(Function()
                           Dim g = frm.Controls.Cast(Of Control)().SelectMany(Function(c) c.Controls.Cast(Of Control)().Concat({c})).OfType(Of DataGridView)().First()
-                          Return g.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value)).ToList()
+                          Return g.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow AndAlso Not IsDBNull(r.Cells(0).Value)).Select(Function(r) CStr(r.Cells(0).Value)).ToList() ' not the empty row Mono leaves on the new-row line (issue 20)
                       End Function)
     End Function
 
@@ -91,6 +91,26 @@ Public Class MasterImportTests
         Ui.ClearMessages()
     End Sub
 
+    ''' <summary>An import keeps every rate the table held, the grid's first too, beside the file's.</summary>
+    <Theory>
+    <InlineData("Master_Currency", "tblCurrency")>
+    <InlineData("Master_Currency_IM", "tblCurrencyIM")>
+    Public Sub CurrencyImportKeepsEveryRateThatWasThere(ByVal screen As String, ByVal table As String)
+        Dim latest = Code(3), cur = Code(3)
+        Ui.Db("insert into " & table & "(CurrencyCountryCode, BaseCurrency, BathCurrency, StartDate, EndDate) values('" & latest & "', 1, 30, '2090-01-01', '2090-12-31')")
+        Dim rates = Function() Ui.Db("select CurrencyCountryCode from " & table).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).OrderBy(Function(c) c).ToList()
+        Dim expected = rates().Concat({cur}).OrderBy(Function(c) c).ToList()
+        Dim local = Path.Combine(Environment.GetEnvironmentVariable("RGP_DATA"), "rates-" & cur & ".txt")
+        File.WriteAllLines(local, {cur & "01012567" & "30062567" & "35.1234".PadLeft(11)})
+        Dim frm = Ui.OpenScreen(screen)
+        Ui.Run(Sub() Ui.Ctl(Of TextBox)(frm, "txt_filename").Text = local)
+        Ui.Click(frm, "btn_Import")
+        Ui.Click(frm, "btn_Csave")
+        Ui.Run(Sub() frm.Close())
+        Ui.ClearMessages()
+        Assert.Equal(expected, rates())
+    End Sub
+
     Private Shared Sub PutZip(ByVal name As String, ByVal lines As IEnumerable(Of String))
         Dim dir = Path.Combine(Environment.GetEnvironmentVariable("RGP_DATA"), name)
         Directory.CreateDirectory(dir)
@@ -100,11 +120,13 @@ Public Class MasterImportTests
         IO.Compression.ZipFile.CreateFromDirectory(dir, zipPath)
     End Sub
 
-    Private Shared Sub ImportFromServer(ByVal screen As String)
+    ''' <summary>Imports with no file chosen; the grid then shows each row of the table once.</summary>
+    Private Shared Sub ImportFromServer(ByVal screen As String, ByVal table As String)
         Dim frm = Ui.OpenScreen(screen)
         Ui.ClearMessages()
         Ui.Click(frm, "btn_Import")
         Assert.Equal({"Import Data Sucessful"}, Ui.Messages)
+        Assert.Equal(Ui.Db("select * from " & table, modGParam.StrEzyConn).Rows.Count, GridCodes(frm).Count)
         Ui.Run(Sub() frm.Close())
         Ui.ClearMessages()
     End Sub
@@ -116,7 +138,8 @@ Public Class MasterImportTests
         Dim tar = Code(12)
         PutZip("REFTRS", {tar & "001" & ("Thai " & tar).PadRight(256) & ("Stat of " & tar).PadRight(256) & "KGM" & "ANN1".PadRight(10) & "20240101" & "20240101" & "99999999",
                           tar & "002" & "Thai 2".PadRight(256) & ("Second of " & tar).PadRight(256) & "LTR" & "ANN2".PadRight(10) & "20240102" & "20240102" & "20251231"})
-        ImportFromServer("Master_Statistic")
+        ImportFromServer("Master_Statistic", "REFTRS")
+        ImportFromServer("Master_Statistic", "REFTRS") ' again, the grid loaded with rows
         Dim rows = Ui.Db("select TAR_ST, ENGDESCR, G_UNIT, FIN_DATE from REFTRS where TAR_CL = '" & tar & "' order by TAR_ST", modGParam.StrEzyConn)
         Assert.Equal({"001", "002"}, rows.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("TAR_ST"))))
         Assert.Equal("Second of " & tar, CStr(rows.Rows(1)("ENGDESCR")))
@@ -143,10 +166,36 @@ Public Class MasterImportTests
         Ui.Start()
         Dim tar = Code(12)
         PutZip("REFTRC", {tar & ("Thai " & tar).PadRight(3000) & ("Tariff of " & tar).PadRight(3000) & "20240101" & "99999999"})
-        ImportFromServer("Master_Tariff")
+        ImportFromServer("Master_Tariff", "REFTRC")
         Dim rows = Ui.Db("select ENGDESCR, STR_DATE, FIN_DATE from REFTRC where TAR_CL = '" & tar & "'", modGParam.StrEzyConn)
         Assert.Equal("Tariff of " & tar, CStr(rows.Rows.Cast(Of DataRow)().Single()("ENGDESCR")))
         Assert.Equal(New Date(2999, 12, 31), CDate(rows.Rows(0)("FIN_DATE")))
+    End Sub
+
+    ''' <summary>Three Tariff downloads in a row all import: each closes its response.</summary>
+    <Fact>
+    Public Sub ThreeTariffDownloadsInARowAllImport()
+        Ui.Start()
+        For i = 1 To 3
+            PutZip("REFTRC", {Code(12) & "Thai".PadRight(3000) & "Tariff".PadRight(3000) & "20240101" & "99999999"})
+            ImportFromServer("Master_Tariff", "REFTRC")
+        Next
+    End Sub
+
+    ''' <summary>With the zip missing on the server the download warns and the import ends, the wait popup closed.</summary>
+    <Theory>
+    <InlineData("Master_Statistic", "REFTRS")>
+    <InlineData("Master_Tariff", "REFTRC")>
+    Public Sub MissingZipWarnsAndEndsTheImport(ByVal screen As String, ByVal name As String)
+        Ui.Start()
+        File.Delete(Path.Combine(Files, name & ".ZIP"))
+        Dim frm = Ui.OpenScreen(screen)
+        Ui.ClearMessages()
+        Ui.Click(frm, "btn_Import")
+        Assert.Contains("404", Ui.Messages.Single())
+        Assert.False(Ui.Run(Function() Application.OpenForms.OfType(Of PopupWait)().Any(Function(f) f.Visible)))
+        Ui.Run(Sub() frm.Close())
+        Ui.ClearMessages()
     End Sub
 
 End Class
