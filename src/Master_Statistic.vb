@@ -228,7 +228,7 @@ Public Class Master_Statistic
                 Kill(datafile)
             End If
             Download_File(surl, seecpath)
-            UnZip(seecpath, My.Application.Info.DirectoryPath & "\download\")
+            If System.IO.File.Exists(seecpath) Then UnZip(seecpath, My.Application.Info.DirectoryPath & "\download\")
             txt_filename.Text = datafile
 
         End If
@@ -348,6 +348,7 @@ Public Class Master_Statistic
 
                 MsgBox("Import Data Sucessful")
                 ' The grid is reloaded so the imported rows are visible.
+                sSQLrec.Clear()
                 Set_DataGrid()
             Else
                 PopupWait.Close()
@@ -356,6 +357,7 @@ Public Class Master_Statistic
             FileClose(processcode)
             PopupWait.Close()
             MsgBox("Import Data Not Completed!!!")
+            sSQLrec.Clear()
             Set_DataGrid()
         End Try
 
