@@ -37,7 +37,7 @@ Public Class MainMenu
     End Sub
 
     ''' <summary>
-    ''' Each menu item's Tag names the form it opens as an MDI child.
+    ''' Each menu item's Tag names the form it opens as an MDI child, in place of the open screens.
     ''' </summary>
     Private Sub MenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles _
             mnuMainscreen.Click, mnuImpDecl.Click, mnuImportXML.Click, mnuMaster_Autherity.Click, _
@@ -49,6 +49,7 @@ Public Class MainMenu
             mnuFrm_TransReport.Click, mnuFrm_TransStatusReport.Click, mnuConfig.Click, mnuCompanyconfig.Click, _
             mnuFrmUser.Click, mnuFrmFactory.Click, mnuDw_auditlog.Click
         Try
+            CloseAllChildForm()
             OpenChild(CType(Activator.CreateInstance(Type.GetType("RestrictedGoodsPermit." & CStr(sender.Tag))), Form))
         Catch ex As Exception
             MessageBox.Show(ex.Message)

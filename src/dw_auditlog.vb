@@ -39,6 +39,8 @@ Public Class dw_auditlog
                 While Not EOF(intfile)
                     line_Aud = line_Aud + 1
                     Str = LineInput(intfile)
+                    ' The next opening reads on from the line after this one.
+                    c_lineAudilog = line_Aud
                     If line_Aud > line Then
                         Dim strrunning As String = "Select * from tblConfig where active = '1' "
                         ds = Conn.SelectDataset(strrunning, "tblRunning", SqlConn)

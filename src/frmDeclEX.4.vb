@@ -85,12 +85,11 @@ Partial Public Class frmDeclEX
                         txADischarge.Text = dt.Rows(0).Item("FName").ToString()
                     End If
                 End If
-                ' Unlike the other lookups, this one has no row-count check. The agency code must
-                ' exist in tblGOVTax, or Rows(0) throws and the outer Catch skips everything after
-                ' it.
                 ds = Conn.SelectDataset("Select * from tblGOVTax Where SName = '" & Replace(cbGov.Text, "'", "''") & "'", "Gov", SqlConn)
                 dt = ds.Tables("Gov")
-                txGov.Text = dt.Rows(0).Item("FNameTH").ToString()
+                If dt.Rows.Count > 0 Then
+                    txGov.Text = dt.Rows(0).Item("FNameTH").ToString()
+                End If
                 txReqFactName.Text = dr("ReqFastName").ToString()
                 txComTax.Text = dr("CompanyTaxNo").ToString()
                 txComBranch.Text = dr("CompanyBranch").ToString()

@@ -325,12 +325,9 @@ Partial Public Class frmImportXML
 
         '------------------read and create temp ----------------
 
-        strTemp = Split(path, "\")
-
-        ' The last segment of the split path is the file name; sPath keeps the folder with its
-        ' trailing backslash.
-        cntStr = UBound(strTemp)
-        str_fname = strTemp(cntStr)
+        ' The file name, from a "\" path or a "/" one as the file dialog gives under Mono; sPath
+        ' keeps the folder with its trailing separator.
+        str_fname = System.IO.Path.GetFileName(path)
         sPath = path.Replace(str_fname, "")
 
 

@@ -150,7 +150,10 @@ Partial Public Class mainscreen
             GovCode = ""
             StrOther = ""
             StrOtherNo = ""
-            sSQLrec = Conn.SelectDataset(StrSqlControl, "tblControl", SqlConn)
+            Dim da As SqlClient.SqlDataAdapter = Conn.SelectDataAdapter(StrSqlControl, "tblControl", SqlConn)
+            da.SelectCommand.Parameters.AddWithValue("@GovCode", sGovCode)
+            sSQLrec = New DataSet
+            da.Fill(sSQLrec, "tblControl")
             dt = sSQLrec.Tables("tblControl")
             lsIMHeader.Items.Clear()
             lstIMDecDetail.Items.Clear()

@@ -46,6 +46,14 @@ Partial Public Class mainscreen
                 sFilter = sFilter & " and INVNO like '%" & Replace(txInv.Text, "'", "''") & "%'"
             End If
         End If
+        sGovCode = Trim(Split(cbGov.Text, "|")(0))
+        If sGovCode <> "" Then
+            If sFilter = "" Then
+                sFilter = " where GOVCode = @GovCode"
+            Else
+                sFilter = sFilter & " and GOVCode = @GovCode"
+            End If
+        End If
         StrSqlControl = "Select * from tblResGoodsControl " & sFilter
         StrSqlControl = StrSqlControl & " Order By INVNO desc"
 

@@ -56,6 +56,8 @@ Partial Public Class mainscreen
     ''' </summary>
     Private AnyData() As String
     Dim StrSqlControl As String = ""
+    ' The government code the Search puts in StrSqlControl as @GovCode.
+    Dim sGovCode As String = ""
     Dim StrSqlQControl As String = ""
     Dim StrSql3Control As String = ""
     Dim StrSql3Detail As String = ""

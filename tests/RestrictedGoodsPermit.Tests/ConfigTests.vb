@@ -193,6 +193,8 @@ Public Class ConfigTests
         Dim main = Ui.Start()
         Ui.Run(Sub() main.Close())
         Ui.Start()
+        ' As in a new process, no line of the log has been read yet (earlier tests' screens read others).
+        RestrictedGoodsPermit.modGParam.c_lineAudilog = 0
         ' The log goes where the program looks: the folder of the first active profile.
         Dim logFile = Path.GetFullPath((RestrictedGoodsPermit.modGParam.pathaudilog & DateTime.Today.ToString("yyyyMMdd") & ".log").Replace("\", "/"))
         Directory.CreateDirectory(Path.GetDirectoryName(logFile))
@@ -204,8 +206,8 @@ Public Class ConfigTests
         Ui.ClearMessages()
         Dim frm = Ui.OpenScreen("dw_auditlog")
         Assert.Empty(Ui.Messages)
-        Dim rows = Ui.Run(Function() Ui.Ctl(Of ListView)(frm, "ls_transaction").Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text & " " & i.SubItems(2).Text & " " & i.SubItems(4).Text).ToList())
-        Assert.Equal({"Sign file " & failed & " Success", "Send File " & failed & " Failed", "Send File " & sent & " Success"}, rows)
+        Dim rows = Function() Ui.Run(Function() Ui.Ctl(Of ListView)(frm, "ls_transaction").Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text & " " & i.SubItems(2).Text & " " & i.SubItems(4).Text).ToList())
+        Assert.Equal({"Sign file " & failed & " Success", "Send File " & failed & " Failed", "Send File " & sent & " Success"}, rows())
         Dim ctrl = Ui.Db("select Status, SendDate from tblResGoodsControl where RefNo = '" & failed & "'").Rows(0)
         Assert.Equal({"N", ""}, {ctrl(0).ToString(), ctrl(1).ToString()})
         Assert.Equal("N", Ui.Db("select status from tblResGoodsDetail where RefNo = '" & failed & "'").Rows(0)(0).ToString())
@@ -214,6 +216,13 @@ Public Class ConfigTests
 
         Ui.Click(frm, "btn_ok")
         Assert.IsType(Of RestrictedGoodsPermit.mainscreen)(Ui.Run(Function() Ui.Start().MdiChildren.Single()))
+
+        ' Opened again after a resend and a new line, it applies only that line, and the resend stays.
+        Ui.Db("update tblResGoodsControl set Status = 'Y' where RefNo = '" & failed & "'")
+        File.AppendAllLines(logFile, {"09:10:00:SendFile " & failed & ".xml:Success"})
+        frm = Ui.OpenScreen("dw_auditlog")
+        Assert.Equal({"Send File " & failed & " Success"}, rows())
+        Assert.Equal("Y", Ui.Db("select Status from tblResGoodsControl where RefNo = '" & failed & "'").Rows(0)(0))
     End Sub
 
 End Class

@@ -363,6 +363,22 @@ Public Class DeclarationTests
     End Sub
 
     <Fact>
+    Public Sub MainscreenSearchesByTheChosenGovernment()
+        Dim p1 = NewProfile(), p2 = NewProfile()
+        Dim ref1 = Text(SavedDeclaration(p1), "txRefNo"), ref2 = Text(SavedDeclaration(p2), "txRefNo")
+        Dim screen = OpenMainscreen()
+        Dim gov = Ui.Run(Function() Ui.Ctl(Of ComboBox)(screen, "cbGov"))
+        Ui.Run(Sub()
+                   Ui.Raise(gov, "OnDropDown")
+                   gov.SelectedIndex = gov.FindStringExact(p1.Gov & " | Agency " & p1.Gov)
+               End Sub)
+        Assert.Equal({ref1}, ListReferences(screen, New Date(2024, 3, 1), New Date(2024, 3, 31), "", ""))
+        ' With the government cleared, every government's references are listed.
+        Ui.Run(Sub() gov.Text = "")
+        Assert.Contains(ref2, ListReferences(screen, New Date(2024, 3, 1), New Date(2024, 3, 31), "", ""))
+    End Sub
+
+    <Fact>
     Public Sub MainscreenShowsTheItemsAndResponsesOfTheSelectedReference()
         Dim ref = Text(DeclarationWithItems("Gloves", "Masks"), "txRefNo")
         Ui.Db("insert into tblResponse(RefNo, Senddate, rcvdate, Status, InvoiceNo, InvoiceItem, LicenseIssue, Message) values('" & ref & "', '2024-03-10 08:00:00', '2024-03-10 09:30:00', 'A', 'INV', '1', '0994000000001', 'Accepted')")

@@ -107,10 +107,8 @@ Public Class ImportXmlTests
         Directory.Delete(dir, True)
     End Sub
 
-    <Fact>
-    Public Sub ZipPackageWithTemsFileFillsTheListsFromItsDeclaration()
-        Dim k = DateTime.Now.ToString("HHmmssfff")
-        Dim dir = NewFolder(k)
+    ''' <summary>Package T&lt;k&gt;.zip in the folder, made from its "pkg" folder: a TEMS_Exchange file and the declaration of invoice ZIP-&lt;k&gt;.</summary>
+    Private Shared Function Package(ByVal dir As String, ByVal k As String) As String
         Dim pkg = Path.Combine(dir, "pkg")
         Directory.CreateDirectory(pkg)
         File.WriteAllText(Path.Combine(pkg, "TEM_" & k & ".xml"), "<?xml version=""1.0""?>" & vbCrLf & "<TEMS_Exchange xmlns=""urn:tems:exchange""><DeclarationNumber>A001" & k & "</DeclarationNumber></TEMS_Exchange>" & vbCrLf)
@@ -118,6 +116,15 @@ Public Class ImportXmlTests
         ' System.IO.Compression.FileSystem is not referenced by the tests, so ZipFile is reached late bound.
         Type.GetType("System.IO.Compression.ZipFile, System.IO.Compression.FileSystem, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089").
             GetMethod("CreateFromDirectory", {GetType(String), GetType(String)}).Invoke(Nothing, {pkg, Path.Combine(dir, "T" & k & ".zip")})
+        Return Path.Combine(dir, "T" & k & ".zip")
+    End Function
+
+    <Fact>
+    Public Sub ZipPackageWithTemsFileFillsTheListsFromItsDeclaration()
+        Dim k = DateTime.Now.ToString("HHmmssfff")
+        Dim dir = NewFolder(k)
+        Dim pkg = Path.Combine(dir, "pkg")
+        Package(dir, k)
 
         Dim frm = Import(dir & "\T" & k & ".zip")
         Assert.Empty(Ui.Messages)
@@ -125,6 +132,30 @@ Public Class ImportXmlTests
         Assert.Equal({"PX1", "PX2"}, Rows(frm, "lsDeclDetail").Select(Function(r) r(4)).ToArray())
         Assert.True(File.Exists(Path.Combine(dir, "Back", "T" & k & ".zip")))
         Assert.Equal({pkg}, Directory.GetDirectories(dir).Where(Function(d) Not d.EndsWith("Back")).ToArray())
+        Ui.Run(Sub() frm.Close())
+        Directory.Delete(dir, True)
+    End Sub
+
+    <Fact>
+    Public Sub BrowsePicksTheFileToImportAsTheDialogGivesIt()
+        Dim k = DateTime.Now.ToString("HHmmssfff")
+        Dim dir = NewFolder(k)
+        File.WriteAllText(Path.Combine(dir, "IMP_B" & k & ".xml"), ImportDeclaration("BRW-" & k))
+        Dim frm = Ui.OpenScreen("frmImportXML")
+        Ui.ClearMessages()
+        For Each picked In {Path.Combine(dir, "IMP_B" & k & ".xml"), Package(dir, k)}
+            ' The file dialog is answered with the file's full name typed in and Open pressed.
+            Ui.OnDialog("DialogForm", Sub(d)
+                                          d.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = picked
+                                          d.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+                                      End Sub)
+            Ui.Click(frm, "Button1")
+            Ui.Click(frm, "btImport")
+            Assert.Equal(picked, Ui.Run(Function() Ui.Ctl(Of TextBox)(frm, "txPathSource").Text))
+            Assert.True(File.Exists(Path.Combine(dir, "Back", Path.GetFileName(picked))))
+        Next
+        Assert.Empty(Ui.Messages)
+        Assert.Equal("ZIP-" & k, Assert.Single(Rows(frm, "lsDeclControl"))(1))
         Ui.Run(Sub() frm.Close())
         Directory.Delete(dir, True)
     End Sub
@@ -161,6 +192,9 @@ Public Class ImportXmlTests
         Dim screen = Ui.OpenScreen("mainscreen")
         Dim decl = InvoiceTests.OpenInDeclEX(screen, ref)
         Assert.Equal(ref, Ui.Run(Function() Ui.Ctl(Of TextBox)(decl, "txRefNo").Text))
+        ' Saved without a government, it still loads its header and items.
+        Assert.Equal({"บริษัท ทดสอบ จำกัด", "OCEAN STAR"}, Ui.Run(Function() {"txComName", "txVesselName"}.Select(Function(n) Ui.Ctl(Of Control)(decl, n).Text).ToArray()))
+        Assert.Equal(2, Ui.Run(Function() Ui.Ctl(Of ListView)(decl, "lvInvDet").Items.Count))
         Ui.Run(Sub() decl.Close())
         Directory.Delete(dir, True)
     End Sub

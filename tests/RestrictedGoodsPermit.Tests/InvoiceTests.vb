@@ -156,13 +156,16 @@ Public Class InvoiceTests
                           Ui.ClearMessages()
                           Ui.Click(screen, "btProcess")
                       End Sub
-        Ui.Run(Sub()
-                   Ui.Ctl(Of TabControl)(screen, "TabControl1").SelectedTab = Ui.Ctl(Of TabPage)(screen, "TabPage4")
-                   Ui.Ctl(Of DateTimePicker)(screen, "dtp_sdate2").Value = #3/10/2031#
-                   Ui.Ctl(Of DateTimePicker)(screen, "dtp_edate2").Value = CDate(Day)
-                   Ui.Ctl(Of TextBox)(screen, "txInvoiceSR").Text = inv
-                   Ui.Ctl(Of Button)(screen, "bt_list2").PerformClick()
-               End Sub)
+        Dim search = Sub()
+                         Ui.Run(Sub()
+                                    Ui.Ctl(Of TabControl)(screen, "TabControl1").SelectedTab = Ui.Ctl(Of TabPage)(screen, "TabPage4")
+                                    Ui.Ctl(Of DateTimePicker)(screen, "dtp_sdate2").Value = #3/10/2031#
+                                    Ui.Ctl(Of DateTimePicker)(screen, "dtp_edate2").Value = CDate(Day)
+                                    Ui.Ctl(Of TextBox)(screen, "txInvoiceSR").Text = inv
+                                    Ui.Ctl(Of Button)(screen, "bt_list2").PerformClick()
+                                End Sub)
+                     End Sub
+        search()
         process(False)
         Assert.Equal({"Please Choose Goverment To Process !!!"}, Ui.Messages)
 
@@ -199,12 +202,12 @@ Public Class InvoiceTests
         imp = OpenImpDecl(False)
         Ui.Run(Sub() Tick(Ui.Ctl(Of ListView)(imp, "lsImDecl"), "IQ" & k, 1))
         Ui.Click(imp, "btSave")
-        Ui.Run(Sub()
-                   imp.Close()
-                   Ui.Ctl(Of TextBox)(screen, "txInvoiceSR").Text = "IQ" & k
-                   Ui.Ctl(Of Button)(screen, "bt_list2").PerformClick()
-               End Sub)
+        Ui.Run(Sub() imp.Close())
+        ' The menu closed mainscreen to open frmImpDecl, so it is opened again.
+        screen = Ui.OpenScreen("mainscreen")
         inv = "IQ" & k
+        search()
+        Ui.Run(Sub() Ui.Ctl(Of ComboBox)(screen, "cbGOV_inv").Text = agency)
         process(False)
         Assert.StartsWith("ไม่พบ Mailbox", Assert.Single(Ui.Messages))
         Assert.Equal(0, Ui.Db("select * from tblResGoodsControl where INVNO = '" & inv & "'").Rows.Count)

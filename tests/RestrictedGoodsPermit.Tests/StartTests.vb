@@ -35,4 +35,13 @@ Public Class StartTests
         Ui.Run(Sub() main.CloseAllChildForm())
     End Sub
 
+    <Fact>
+    Public Sub ClosingAScreenOpenedFromTheMenuLeavesOneMainscreen()
+        Ui.OpenScreen("mainscreen")
+        For Each name In {"Master_Unit", "Master_Broker"}
+            Ui.Click(Ui.OpenScreen(name), "btn_close")
+        Next
+        Assert.Equal({"mainscreen"}, Ui.Run(Function() Ui.Start().MdiChildren.Select(Function(f) f.GetType().Name).ToArray()))
+    End Sub
+
 End Class
