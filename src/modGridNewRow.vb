@@ -56,9 +56,9 @@ Module modGridNewRow
             Dim list = TryCast(col?.DataSource, DataTable)
             If list Is Nothing OrElse e.RowIndex < 0 Then Return
             Dim cell = Grid(e.ColumnIndex, e.RowIndex)
-            Dim text = CStr(If(IsDBNull(cell.Value), "", cell.Value))
-            If list.Rows.Cast(Of DataRow)().Any(Function(r) CStr(r(col.ValueMember)) = text) Then Return
-            Dim picked = list.Rows.Cast(Of DataRow)().FirstOrDefault(Function(r) CStr(r(col.DisplayMember)) = text)
+            Dim text = If(cell.Value, "").ToString()
+            If list.Rows.Cast(Of DataRow)().Any(Function(r) r(col.ValueMember).ToString() = text) Then Return
+            Dim picked = list.Rows.Cast(Of DataRow)().FirstOrDefault(Function(r) r(col.DisplayMember).ToString() = text)
             If picked IsNot Nothing Then cell.Value = picked(col.ValueMember)
         End Sub
 
