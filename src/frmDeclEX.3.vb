@@ -41,8 +41,9 @@ Partial Public Class frmDeclEX
     Private Function DDLshowlist(ByVal cbo As ComboBox, ByVal e As System.Windows.Forms.KeyEventArgs)
         With cbo
             ' Control keys such as Enter, Escape, Tab and Backspace close the list. Printable keys
-            ' open it so the choices show while typing.
-            If e.KeyCode < Keys.Space Then
+            ' open it so the choices show while typing. Shift, held for a capital, leaves it open.
+            If e.KeyCode = Keys.ShiftKey Then
+            ElseIf e.KeyCode < Keys.Space Then
                 .DroppedDown = False
             Else
                 If .DroppedDown = False Then

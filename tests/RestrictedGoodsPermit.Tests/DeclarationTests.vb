@@ -216,6 +216,26 @@ Public Class DeclarationTests
         Assert.Equal(p.Inv, det.Rows(1)("InvNo"))
     End Sub
 
+    ''' <summary>The user types the weight unit KGM in capitals (Shift held): the code stays whole and passes when the box is left.</summary>
+    <Fact>
+    Public Sub WeightUnitTypedWithShiftKeepsTheWholeCode()
+        Dim frm = SavedDeclaration(NewProfile())
+        Ui.ClearMessages()
+        Ui.Run(Sub()
+                   Ui.Ctl(Of TabControl)(frm, "TabCDetail").SelectedIndex = 1
+                   Dim cb = Ui.Ctl(Of ComboBox)(frm, "cbWeightUnit")
+                   cb.Focus()
+                   For Each c In "KGM"
+                       Ui.Raise(cb, "OnKeyDown", New KeyEventArgs(Keys.ShiftKey Or Keys.Shift))
+                       Ui.Raise(cb, "OnKeyDown", New KeyEventArgs(CType(AscW(c), Keys) Or Keys.Shift))
+                       cb.SelectedText = c
+                   Next
+                   Ui.Raise(cb, "OnLeave", EventArgs.Empty)
+               End Sub)
+        Assert.Equal("KGM", Text(frm, "cbWeightUnit"))
+        Assert.Empty(Ui.Messages)
+    End Sub
+
     <Fact>
     Public Sub DeleteItemRenumbersTheRest()
         Dim frm = DeclarationWithItems("Gloves", "Masks", "Gowns")
