@@ -28,7 +28,8 @@ Public Class Config
     Private Function DDLshowlist(ByVal cbo As ComboBox, ByVal e As KeyEventArgs)
 
         With cbo
-            If e.KeyCode < 32 Then
+            If e.KeyCode = Keys.ShiftKey Then ' Shift, held for a capital, leaves the list as it is
+            ElseIf e.KeyCode < 32 Then
                 .DroppedDown = False
             Else
                 If Not .DroppedDown Then .DroppedDown = True

@@ -45,7 +45,8 @@ Public Class Entry_ProductDetail
     ''' </summary>
     Private Function DDLshowlist(ByVal cbo As ComboBox, ByVal e As System.Windows.Forms.KeyEventArgs)
         With cbo
-            If e.KeyCode < 32 Then '31 's TAB key
+            If e.KeyCode = Keys.ShiftKey Then ' Shift, held for a capital, leaves the list as it is
+            ElseIf e.KeyCode < 32 Then '31 's TAB key
                 .DroppedDown = False
             Else
                 If .DroppedDown <> True Then

@@ -70,7 +70,8 @@ Public Class Frm_CanReport
 #Region "Set_Component"
     Private Function DDLshowlist(ByVal cbo As ComboBox, ByVal e As System.Windows.Forms.KeyEventArgs)
         With cbo
-            If e.KeyCode >= 32 Then
+            If e.KeyCode = Keys.ShiftKey Then ' Shift, held for a capital, leaves the list as it is
+            ElseIf e.KeyCode >= 32 Then
                 If .DroppedDown = False Then
                     .DropDownHeight = 250
                     .DroppedDown = True

@@ -82,7 +82,8 @@ Public Class Frm_ImportReport
     ''' </summary>
     Private Function DDLshowlist(ByVal cbo As ComboBox, ByVal e As System.Windows.Forms.KeyEventArgs)
         With cbo
-            If e.KeyCode < 32 Then
+            If e.KeyCode = Keys.ShiftKey Then ' Shift, held for a capital, leaves the list as it is
+            ElseIf e.KeyCode < 32 Then
                 .DroppedDown = False
             ElseIf Not .DroppedDown Then
                 .DropDownHeight = 250

@@ -73,7 +73,8 @@ Public Class Frm_Report
         With cbo
             ' Keys below Space, such as Enter, Tab, Escape and Backspace, close the list. Any
             ' other key opens it.
-            If e.KeyCode < Keys.Space Then
+            If e.KeyCode = Keys.ShiftKey Then ' Shift, held for a capital, leaves the list as it is
+            ElseIf e.KeyCode < Keys.Space Then
                 .DroppedDown = False
             Else
                 If .DroppedDown = False Then

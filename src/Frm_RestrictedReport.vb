@@ -81,7 +81,8 @@ Public Class Frm_RestrictedReport
         With cbo
             ' Keys below Space (such as Enter, Tab, Escape, Backspace) close the list. Any other
             ' key opens it with a height of 250.
-            If e.KeyCode < Keys.Space Then '< spacebar
+            If e.KeyCode = Keys.ShiftKey Then ' Shift, held for a capital, leaves the list as it is
+            ElseIf e.KeyCode < Keys.Space Then '< spacebar
                 .DroppedDown = False
             ElseIf Not .DroppedDown Then
                 .DropDownHeight = 250

@@ -69,7 +69,8 @@ Public Class Frm_TransReport
         With cbo
             ' Keys below Space are control keys such as Enter, Tab and Backspace. They close the
             ' list, while any other key opens it.
-            If e.KeyCode < Keys.Space Then '// special characters
+            If e.KeyCode = Keys.ShiftKey Then ' Shift, held for a capital, leaves the list as it is
+            ElseIf e.KeyCode < Keys.Space Then '// special characters
                 .DroppedDown = False
             ElseIf Not .DroppedDown Then
                 .DropDownHeight = 250

@@ -72,7 +72,8 @@ Public Class Frm_TransStatusReport
         With cbo
             ' Keys below Space (Back, Tab, Enter, Escape, Shift, Ctrl) close the list. Any other
             ' key opens it 250 pixels tall.
-            If e.KeyCode < Keys.Space Then
+            If e.KeyCode = Keys.ShiftKey Then ' Shift, held for a capital, leaves the list as it is
+            ElseIf e.KeyCode < Keys.Space Then
                 .DroppedDown = False
             ElseIf .DroppedDown = False Then
                 .DropDownHeight = 250

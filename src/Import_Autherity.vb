@@ -360,7 +360,8 @@ Public Class Import_Autherity
         With cbo
             ' Printable keys and navigation keys (code Space or higher) open the list. Lower codes
             ' such as Enter, Tab and Escape close it.
-            If e.KeyCode >= Keys.Space Then
+            If e.KeyCode = Keys.ShiftKey Then ' Shift, held for a capital, leaves the list as it is
+            ElseIf e.KeyCode >= Keys.Space Then
                 If Not .DroppedDown Then
                     .DroppedDown = True
                 End If

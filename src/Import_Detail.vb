@@ -1260,7 +1260,8 @@ Public Class Import_Detail
 
     Private Function DDLshowlist(ByVal cbo As System.Windows.Forms.ComboBox, ByVal e As System.Windows.Forms.KeyEventArgs)
         With cbo
-            If e.KeyCode < 32 Then
+            If e.KeyCode = Keys.ShiftKey Then ' Shift, held for a capital, leaves the list as it is
+            ElseIf e.KeyCode < 32 Then
                 'Arrow keys and stuff
                 .DroppedDown = False
             Else

@@ -766,7 +766,8 @@ Public Class Import_Product
     ''' </summary>
     Private Function DDLshowlist(ByVal cbo As System.Windows.Forms.ComboBox, ByVal e As System.Windows.Forms.KeyEventArgs)
         With cbo
-            If e.KeyCode < Keys.Space Then
+            If e.KeyCode = Keys.ShiftKey Then ' Shift, held for a capital, leaves the list as it is
+            ElseIf e.KeyCode < Keys.Space Then
                 .DroppedDown = False
             Else
                 If Not .DroppedDown Then

@@ -529,7 +529,8 @@ Public Class Import_ProductDetail
 
     Private Function DDLshowlist(ByVal cbo As ComboBox, ByVal e As KeyEventArgs)
         With cbo
-            If e.KeyCode < Keys.Space Then
+            If e.KeyCode = Keys.ShiftKey Then ' Shift, held for a capital, leaves the list as it is
+            ElseIf e.KeyCode < Keys.Space Then
                 .DroppedDown = False
             ElseIf .DroppedDown = False Then
                 .DroppedDown = True

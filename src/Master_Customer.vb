@@ -447,7 +447,8 @@ Public Class Master_Customer
         With cbo
             ' Key codes below 32 close the list. These include Backspace, Tab, Enter, Shift, Ctrl
             ' and Escape. Any other key opens the list so typing shows the choices.
-            If e.KeyCode < 32 Then
+            If e.KeyCode = Keys.ShiftKey Then ' Shift, held for a capital, leaves the list as it is
+            ElseIf e.KeyCode < 32 Then
                 .DroppedDown = False
             Else
                 If .DroppedDown = False Then .DroppedDown = True

@@ -375,7 +375,8 @@ Public Class Master_GoodsLocation
     Private Function DDLshowlist(ByVal cbo As System.Windows.Forms.ComboBox, ByVal e As System.Windows.Forms.KeyEventArgs)
         With cbo
             ' Keys below Space close the list. Any other key opens it if it is not already open.
-            If e.KeyCode < Keys.Space Then
+            If e.KeyCode = Keys.ShiftKey Then ' Shift, held for a capital, leaves the list as it is
+            ElseIf e.KeyCode < Keys.Space Then
                 .DroppedDown = False
             Else
                 If .DroppedDown = False Then

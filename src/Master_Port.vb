@@ -25,7 +25,8 @@ Public Class Master_Port
         With cbo
             ' Key codes below 32, such as Enter, Escape, Tab and Backspace, close the list; any
             ' other key opens it.
-            If e.KeyCode < 32 Then
+            If e.KeyCode = Keys.ShiftKey Then ' Shift, held for a capital, leaves the list as it is
+            ElseIf e.KeyCode < 32 Then
                 .DroppedDown = False
             ElseIf Not .DroppedDown Then
                 .DroppedDown = True

@@ -19,7 +19,8 @@ Public Class Master_ResGoods
         With cbo
             ' Key codes below 32 are control keys such as Back, Tab, Enter and Escape; these close
             ' the list, and any other key opens it.
-            If e.KeyCode < 32 Then
+            If e.KeyCode = Keys.ShiftKey Then ' Shift, held for a capital, leaves the list as it is
+            ElseIf e.KeyCode < 32 Then
                 .DroppedDown = False
             Else
                 If Not .DroppedDown Then

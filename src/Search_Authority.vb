@@ -33,7 +33,8 @@ Public Class Search_Authority
     Private Function DDLshowlist(ByVal cbo As ComboBox, ByVal e As System.Windows.Forms.KeyEventArgs)
         Dim co As ComboBox
         co = cbo
-        If e.KeyCode < 32 Then
+        If e.KeyCode = Keys.ShiftKey Then ' Shift, held for a capital, leaves the list as it is
+        ElseIf e.KeyCode < 32 Then
             co.DroppedDown = False
         ElseIf co.DroppedDown = False Then
             co.DroppedDown = True

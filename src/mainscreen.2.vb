@@ -24,7 +24,8 @@ Partial Public Class mainscreen
         With cbo
             ' Key codes below 32 (Back 8, Tab 9, Enter 13, Escape 27) close the list. Space and
             ' every higher code open it, so typing shows the choices.
-            If e.KeyCode < 32 Then
+            If e.KeyCode = Keys.ShiftKey Then ' Shift, held for a capital, leaves the list as it is
+            ElseIf e.KeyCode < 32 Then
                 .DroppedDown = False
             Else
                 If .DroppedDown = False Then .DroppedDown = True
