@@ -23,6 +23,7 @@ Public Class Master_Broker
             sSQLda.Fill(sSQLrec, "tblBroker")
             With Me.DG_Transpot
                 .DataSource = Nothing
+                .Columns.Clear()
                 .DataSource = sSQLrec.Tables("tblBroker")
                 HookNewRow(DG_Transpot)
             End With
@@ -30,10 +31,6 @@ Public Class Master_Broker
 
 
             With Me.DG_Transpot
-                .Columns.Remove("Broker_tax_no")
-                .Columns.Remove("Broker_branch")
-                .Columns.Remove("BrokerName")
-
                 Customer_Code_COL = New DataGridViewTextBoxColumn
                 With Customer_Code_COL
                     .MaxInputLength = 17
@@ -60,6 +57,11 @@ Public Class Master_Broker
                     .HeaderText = "BrokerName"
                 End With
                 .Columns.Add(Customer_name_COL)
+                ' Removed after the adds: under Mono, adding a column to an empty column list binds the
+                ' grid again and brings the generated columns back.
+                .Columns.Remove("Broker_tax_no")
+                .Columns.Remove("Broker_branch")
+                .Columns.Remove("BrokerName")
 
                 ' These indexes refer to the three re-added columns only when tblBroker has no
                 ' other columns.

@@ -24,16 +24,13 @@ Public Class Master_Measurement
             sSQLda.Fill(sSQLrec, "tblMeasurement")
             With DG_Transpot
                 .DataSource = Nothing
+                .Columns.Clear()
                 .DataSource = sSQLrec.Tables("tblMeasurement")
                 HookNewRow(DG_Transpot)
             End With
             Conn.CloseConnection(SqlConn)
 
             'nsert magor column ใส่ เอง 
-            DG_Transpot.Columns.Remove("ProductID")
-            DG_Transpot.Columns.Remove("Volumn")
-            DG_Transpot.Columns.Remove("VolumnUnit")
-
             '------------ Remove ครั้งเดียวพอ เหมือน การ insert ฟิวด์เอง ตอน ด้านล่าง---------
             Dim CName As New DataGridViewTextBoxColumn()
             With CName
@@ -64,6 +61,11 @@ Public Class Master_Measurement
                 .HeaderText = "VolumnUnit"
             End With
             DG_Transpot.Columns.Add(typ)
+            ' Removed after the adds: under Mono, adding a column to an empty column list binds the
+            ' grid again and brings the generated columns back.
+            DG_Transpot.Columns.Remove("ProductID")
+            DG_Transpot.Columns.Remove("Volumn")
+            DG_Transpot.Columns.Remove("VolumnUnit")
             ' size refine
             With DG_Transpot
                 ' Widths are set by index, so they depend on the column order left after the

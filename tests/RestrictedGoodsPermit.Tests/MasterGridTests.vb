@@ -77,6 +77,12 @@ Public Class MasterGridTests
         Next
     End Sub
 
+    ''' <summary>Each column of the grid's table shows once.</summary>
+    Private Shared Sub ColumnsShowOnce(ByVal g As DataGridView)
+        Dim shown = g.Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).Select(Function(c) c.DataPropertyName).ToList()
+        Assert.Equal(shown.Distinct().Count(), shown.Count)
+    End Sub
+
     Private Shared Sub SelectRow(ByVal g As DataGridView, ByVal row As DataGridViewRow)
         g.ClearSelection()
         g.CurrentCell = row.Cells(g.Columns.Cast(Of DataGridViewColumn)().First(Function(c) c.Visible).Index)
@@ -143,6 +149,7 @@ Public Class MasterGridTests
         Ui.Run(Sub()
                    Dim g = Grid(frm)
                    Assert.NotNull(FindRow(g, colList(k), CStr(a(k))))
+                   ColumnsShowOnce(g)
                    AddRow(g, ToTableRow(g, colList, n))
                    If changeCol IsNot Nothing Then SetCell(g, FindRow(g, colList(k), CStr(a(k))), changeCol, changeVal)
                    SelectRow(g, FindRow(g, colList(k), CStr(b(k))))
@@ -154,6 +161,7 @@ Public Class MasterGridTests
         Ui.Run(Sub()
                    Assert.NotNull(FindRow(Grid(frm), colList(k), CStr(n(k))))
                    Assert.NotNull(FindRow(Grid(frm), colList(k), CStr(a(k))))
+                   ColumnsShowOnce(Grid(frm))
                End Sub)
         Dim where = Function(r As Object()) " where " & colList(k) & " = " & Sql(r(k))
         ' The added row is stored with the values typed and picked (the codes, for the combo columns).
