@@ -222,7 +222,7 @@ Public Class Frm_TransReport
 
             'Prepare the array AnyData to be put into each Item of the ListView
 
-            Dim Counter, runtotal As Integer
+            Dim Counter As Integer, runtotal As Decimal
 
             Counter = 0
             runtotal = 0
@@ -266,8 +266,7 @@ Public Class Frm_TransReport
                 mailbox = dr("Mailbox").ToString
 
                 Counter = dr("cnt").ToString
-                ' Rate is text converted implicitly and the product is stored in an Integer, so
-                ' fractions round to even: rate 12.5 times count 3 is 37.5, listed as 38.
+                ' Rate is text converted implicitly; the product keeps its fraction.
                 runtotal = Rate * Counter
 
                 ' The empty first value fills the hidden zero-width first column. The rest follow
@@ -365,7 +364,7 @@ Public Class Frm_TransReport
 
             'Prepare the array AnyData to be put into each Item of the ListView
 
-            Dim Counter, runtotal As Integer
+            Dim Counter As Integer, runtotal As Decimal
 
             For Each dr In dt.Rows
 
@@ -408,8 +407,7 @@ Public Class Frm_TransReport
                 mailbox = charcd + dr("Mailbox").ToString + charcd
 
                 Counter = dr("cnt").ToString
-                ' This uses the same rounding as the list: the Double product is stored in an
-                ' Integer and rounds to even.
+                ' The product keeps its fraction, as in the list.
                 runtotal = CDbl(dr("RATE").ToString) * Counter
 
                 'Write output to the file.

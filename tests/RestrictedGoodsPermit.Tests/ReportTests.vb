@@ -205,6 +205,7 @@ Public Class ReportTests
         For i = 1 To 2
             Ui.Db("insert into tblTrans_Cnt(RefNo, SendDate, SendTime, INVNO, CompanyTaxNo, RATE, USERNAME, GOVCODE, Mailbox, SendFlg) values('" & refNo & "', '2031-01-15 10:20:30', '10:20:30', 'INV-" & refNo & "', '0105555000123', 12.5, 'tester', 'FDA', 'MBX1', '1')")
         Next
+        Ui.Db("insert into tblTrans_Cnt(RefNo, SendDate, SendTime, INVNO, CompanyTaxNo, RATE, USERNAME, GOVCODE, Mailbox, SendFlg) values('" & refNo & "2', '2031-01-15 11:00:00', '11:00:00', 'INV-" & refNo & "', '0105555000123', 7.25, 'tester', 'FDA', 'MBX1', '1')")
         Dim frm = Ui.OpenScreen("Frm_TransReport")
         Ui.Run(Sub()
                    Ui.Ctl(Of ComboBox)(frm, "cbMailbox").SelectedItem = mailbox
@@ -212,6 +213,8 @@ Public Class ReportTests
                    Ui.Ctl(Of DateTimePicker)(frm, "dtpTo").Value = New Date(2031, 1, 15)
                    Ui.Ctl(Of TextBox)(frm, "txPath").Text = folder
                End Sub)
+        Ui.Click(frm, "btPreview")
+        Assert.Equal({"25", "7.25"}, Ui.Run(Function() Ui.Ctl(Of ListView)(frm, "ListView1").Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(8).Text).ToArray()))
         Ui.ClearMessages()
         Ui.Click(frm, "Button1")
         Ui.Run(Sub() frm.Close())
@@ -219,8 +222,9 @@ Public Class ReportTests
         Assert.Empty(Directory.GetFiles(folder, "*.csv"))
         Assert.EndsWith("TransactionReport_" & mailbox & "_15012031To15012031.xls", Directory.GetFiles(folder).Single())
         Dim rows = XlsRows(folder)
-        Assert.Equal(2, rows.Count)
+        Assert.Equal(3, rows.Count)
         Assert.Equal({refNo, "'15/01/2031", "10:20:30", "INV-" & refNo, "'0105555000123", "12.5", "2", "25", "'P-" & refNo, "tester", "MBX1", "FDA"}, rows(1))
+        Assert.Equal("7.25", rows(2)(7))
     End Sub
 
     <Fact>
