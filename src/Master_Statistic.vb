@@ -29,9 +29,10 @@ Public Class Master_Statistic
             sSQLda = Conn.SelectDataAdapter(strsql, "REFTRS", SqlConn)
             ' Fill adds into the existing REFTRS table in sSQLrec rather than replacing it.
             ' btn_Csave clears the DataSet before calling this again.
+            ' The grid is unbound first: Mono's grid, bound while Fill adds rows, moves into its new-row line.
+            DG_Country.DataSource = Nothing
             sSQLda.Fill(sSQLrec, "REFTRS")
             With DG_Country
-                .DataSource = Nothing
                 .DataSource = sSQLrec.Tables("REFTRS")
                 HookNewRow(DG_Country)
             End With

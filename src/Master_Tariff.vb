@@ -38,10 +38,11 @@ Public Class Master_Tariff
             sSQLda = Conn.SelectDataAdapter(strsql, "REFTRC", SqlConn)
             ' Fill adds rows to whatever sSQLrec already holds. Save clears the dataset before it
             ' reloads.
+            ' The grid is unbound first: Mono's grid, bound while Fill adds rows, moves into its new-row line.
+            DG_Country.DataSource = Nothing
             sSQLda.Fill(sSQLrec, "REFTRC")
 
             With DG_Country
-                .DataSource = Nothing
                 .DataSource = sSQLrec.Tables("REFTRC")
                 HookNewRow(DG_Country)
             End With

@@ -29,6 +29,7 @@ Module modGridNewRow
             added = Table.NewRow()
             Table.Rows.Add(added)
             Grid.CurrentCell = Grid.Rows.Cast(Of DataGridViewRow)().First(Function(r) CType(r.DataBoundItem, DataRowView).Row Is added).Cells(e.ColumnIndex)
+            Grid.Focus()
             Grid.BeginInvoke(New MethodInvoker(Sub() Grid.AllowUserToAddRows = True))
         End Sub
 
@@ -45,8 +46,11 @@ Module modGridNewRow
             Grid.BeginInvoke(New MethodInvoker(Sub() DropEmpty(row, True)))
         End Sub
 
-        ' Leaving the grid, such as pressing Save, drops the empty row before Save reads the table.
+        ' Leaving the grid, such as pressing Save, ends the edit (Mono's grid leaves the current row in
+        ' edit, out of GetChanges) and drops the empty row before Save reads the table.
         Private Sub Grid_Leave(ByVal sender As Object, ByVal e As EventArgs) Handles Grid.Leave
+            Grid.EndEdit()
+            Grid.BindingContext(Grid.DataSource).EndCurrentEdit()
             DropEmpty(added, False)
         End Sub
 

@@ -38,13 +38,13 @@ Public Class MasterGridTests
         Return g.Rows.Cast(Of DataGridViewRow)().FirstOrDefault(Function(r) Not r.IsNewRow AndAlso Trim(CStr(If(IsDBNull(r.Cells(c.Index).Value), "", r.Cells(c.Index).Value))) = value)
     End Function
 
-    ''' <summary>Types a value into a cell of the grid and leaves the row, as a user would.</summary>
+    ''' <summary>Types a value into a cell of the grid as a user does, leaving the cell in edit.</summary>
     Private Shared Sub SetCell(ByVal g As DataGridView, ByVal row As DataGridViewRow, ByVal col As String, ByVal value As Object)
         Dim c = g.Columns.Cast(Of DataGridViewColumn)().First(Function(x) x.DataPropertyName = col AndAlso x.Visible)
+        g.Focus()
         g.CurrentCell = row.Cells(c.Index)
-        row.Cells(c.Index).Value = value
-        g.EndEdit()
-        g.BindingContext(g.DataSource).EndCurrentEdit()
+        g.BeginEdit(True)
+        g.EditingControl.Text = CStr(value)
     End Sub
 
     ''' <summary>
@@ -176,6 +176,22 @@ Public Class MasterGridTests
                    Assert.NotNull(FindRow(Grid(frm), colList(k), CStr(n(k))))
                    Assert.Null(FindRow(Grid(frm), colList(k), CStr(b(k))))
                End Sub)
+        ' The first row is typed over and Save clicked at once, with the cell still in edit (the click
+        ' moves the focus to the button first): it is stored. It is typed back the same way.
+        If changeCol IsNot Nothing Then
+            Dim cell = Function() Ui.Run(Function() Grid(frm).Rows(0).Cells(Grid(frm).Columns.Cast(Of DataGridViewColumn)().First(Function(x) x.DataPropertyName = changeCol AndAlso x.Visible).Index).Value)
+            Dim old = cell()
+            For Each v In {changeVal, If(IsDBNull(old), "", old)}
+                Ui.Run(Sub()
+                           SetCell(Grid(frm), Grid(frm).Rows(0), changeCol, v)
+                           Ui.Ctl(Of Button)(frm, "btn_Csave").Focus()
+                       End Sub)
+                Ui.ClearMessages()
+                Ui.Click(frm, "btn_Csave")
+                Assert.Equal({"Update Success"}, Ui.Messages)
+                Assert.Equal(v, Convert.ChangeType(cell(), v.GetType()))
+            Next
+        End If
         Ui.Run(Sub() frm.Close())
         Ui.ClearMessages()
     End Sub

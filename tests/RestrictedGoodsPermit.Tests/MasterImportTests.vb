@@ -182,6 +182,31 @@ Public Class MasterImportTests
         Next
     End Sub
 
+    ''' <summary>
+    ''' A download into an empty table lists each row once with the new-row line after it, and Save
+    ''' then gives no message and stores nothing more.
+    ''' </summary>
+    <Theory>
+    <InlineData("Master_Statistic", "REFTRS")>
+    <InlineData("Master_Tariff", "REFTRC")>
+    Public Sub ImportIntoAnEmptyTableListsEachRowOnce(ByVal screen As String, ByVal table As String)
+        Ui.Start()
+        Dim tar = Code(12)
+        Ui.Db("delete from " & table, modGParam.StrEzyConn)
+        PutZip(table, {If(table = "REFTRS", tar & "001" & "Thai".PadRight(256) & "Stat".PadRight(256) & "KGM" & "ANN1".PadRight(10) & "20240101" & "20240101" & "99999999",
+                                            tar & "Thai".PadRight(3000) & "Tariff".PadRight(3000) & "20240101" & "99999999")})
+        Dim frm = Ui.OpenScreen(screen)
+        Ui.ClearMessages()
+        Ui.Click(frm, "btn_Import")
+        Assert.Equal({"Import Data Sucessful"}, Ui.Messages)
+        Assert.Equal({tar, Nothing}, Ui.Run(Function() Ui.Ctl(Of DataGridView)(frm, "DG_Country").Rows.Cast(Of DataGridViewRow)().Select(Function(r) If(r.IsNewRow, Nothing, CStr(r.Cells(0).Value))).ToArray()))
+        Ui.Click(frm, "btn_Csave")
+        Ui.Run(Sub() frm.Close())
+        Assert.Equal({"Import Data Sucessful"}, Ui.Messages)
+        Assert.Equal(1, Ui.Db("select * from " & table, modGParam.StrEzyConn).Rows.Count)
+        Ui.ClearMessages()
+    End Sub
+
     ''' <summary>With the zip missing on the server the download warns and the import ends, the wait popup closed.</summary>
     <Theory>
     <InlineData("Master_Statistic", "REFTRS")>
