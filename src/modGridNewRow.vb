@@ -29,7 +29,6 @@ Module modGridNewRow
             added = Table.NewRow()
             Table.Rows.Add(added)
             Grid.CurrentCell = Grid.Rows.Cast(Of DataGridViewRow)().First(Function(r) CType(r.DataBoundItem, DataRowView).Row Is added).Cells(e.ColumnIndex)
-            Grid.Focus()
             Grid.BeginInvoke(New MethodInvoker(Sub() Grid.AllowUserToAddRows = True))
         End Sub
 
