@@ -65,6 +65,18 @@ Module modGridNewRow
             If picked IsNot Nothing Then cell.Value = picked(col.ValueMember)
         End Sub
 
+        ' Mono's grid selects the row whose header is clicked but leaves the current row where it was
+        ' (and raises no RowHeaderMouseClick); the screens' Delete removes the current row, so the row
+        ' clicked is made current, as on .NET, and the rows selected stay so.
+        Private Sub Grid_MouseClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Grid.MouseClick
+            Dim hit = Grid.HitTest(e.X, e.Y)
+            If hit.Type <> DataGridViewHitTestType.RowHeader OrElse hit.RowIndex = Grid.NewRowIndex OrElse Grid.CurrentCell?.RowIndex = hit.RowIndex Then Return
+            Dim chosen = Grid.SelectedRows.Cast(Of DataGridViewRow)().ToList()
+            Grid.CurrentCell = Grid(If(Grid.CurrentCell?.ColumnIndex, Grid.Columns.GetFirstColumn(DataGridViewElementStates.Visible).Index), hit.RowIndex)
+            Grid.ClearSelection()
+            chosen.ForEach(Sub(r) r.Selected = True)
+        End Sub
+
         Private Sub DropEmpty(ByVal row As DataRow, ByVal keepCurrent As Boolean)
             If row Is Nothing OrElse row.RowState = DataRowState.Detached Then Return
             If keepCurrent AndAlso TryCast(Grid.CurrentRow?.DataBoundItem, DataRowView)?.Row Is row Then Return

@@ -248,6 +248,34 @@ Public Class MasterGridTests
         Ui.ClearMessages()
     End Sub
 
+    ''' <summary>
+    ''' Master_Unit: with the first row current, a click on the second row's header, Delete and Save
+    ''' remove the row clicked (Mono's grid only selects it, and Delete removes the current row).
+    ''' </summary>
+    <Fact>
+    Public Sub RowHeaderClickThenDeleteRemovesTheRowClicked()
+        Ui.Start()
+        Dim u1 = Code(3), u2 = u1.Substring(0, 2) & If(u1.EndsWith("A"), "B", "A")
+        Ui.Db("insert into tblUnit(UnitCode, UnitName) values('" & u1 & "', 'First'), ('" & u2 & "', 'Second')")
+        Dim frm = Ui.OpenScreen("Master_Unit")
+        Ui.ClearMessages()
+        Ui.Run(Sub()
+                   Dim g = Grid(frm)
+                   g.CurrentCell = FindRow(g, "UnitCode", u1).Cells(0)
+                   Dim r = g.GetRowDisplayRectangle(FindRow(g, "UnitCode", u2).Index, False)
+                   Dim e As New MouseEventArgs(MouseButtons.Left, 1, r.Left + g.RowHeadersWidth \ 2, r.Top + r.Height \ 2, 0)
+                   For Each m In {"OnMouseDown", "OnMouseClick", "OnMouseUp"}
+                       Ui.Raise(g, m, e)
+                   Next
+               End Sub)
+        Ui.Click(frm, "btn_Cdel")
+        Ui.Click(frm, "btn_Csave")
+        Assert.Equal({"Update Success"}, Ui.Messages)
+        Assert.Equal({u1}, Ui.Db("select UnitCode from tblUnit where UnitCode in ('" & u1 & "', '" & u2 & "')").Rows.Cast(Of DataRow)().Select(Function(x) CStr(x(0))))
+        Ui.Run(Sub() frm.Close())
+        Ui.ClearMessages()
+    End Sub
+
     ''' <summary>Master_Broker's Search button opens the search box, which finds a broker by name.</summary>
     <Fact>
     Public Sub BrokerSearchFindsByName()
