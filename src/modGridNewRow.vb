@@ -39,6 +39,20 @@ Module modGridNewRow
             Grid.BeginInvoke(New MethodInvoker(Sub() Grid.AllowUserToAddRows = True))
         End Sub
 
+        ' Mono's grid clears the selection when the current row is deleted; the other rows selected are
+        ' selected again, for Authority's Delete, which goes on through them.
+        Private selected As List(Of DataRow)
+
+        Private Sub Table_RowDeletingSelected(ByVal sender As Object, ByVal e As DataRowChangeEventArgs) Handles Table.RowDeleting
+            selected = Grid.SelectedRows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CType(r.DataBoundItem, DataRowView).Row).ToList()
+        End Sub
+
+        Private Sub Table_RowDeleted(ByVal sender As Object, ByVal e As DataRowChangeEventArgs) Handles Table.RowDeleted
+            For Each r In Grid.Rows.Cast(Of DataGridViewRow)().Where(Function(x) Not x.IsNewRow AndAlso selected.Contains(CType(x.DataBoundItem, DataRowView).Row))
+                r.Selected = True
+            Next
+        End Sub
+
         ' The row left is checked once the move is over and its typed value is in the table.
         Private Sub Grid_RowLeave(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles Grid.RowLeave
             Dim row = added

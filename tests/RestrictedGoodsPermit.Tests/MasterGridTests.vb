@@ -248,31 +248,48 @@ Public Class MasterGridTests
         Ui.ClearMessages()
     End Sub
 
+    ''' <summary>A click on the row's header, scrolled into view, as the grid receives it from the mouse.</summary>
+    Private Shared Sub ClickRowHeader(ByVal g As DataGridView, ByVal row As DataGridViewRow)
+        g.FirstDisplayedScrollingRowIndex = row.Index
+        Dim r = g.GetRowDisplayRectangle(row.Index, False)
+        Dim e As New MouseEventArgs(MouseButtons.Left, 1, r.Left + g.RowHeadersWidth \ 2, r.Top + r.Height \ 2, 0)
+        For Each m In {"OnMouseDown", "OnMouseClick", "OnMouseUp"}
+            Ui.Raise(g, m, e)
+        Next
+    End Sub
+
     ''' <summary>
     ''' Master_Unit: with the first row current, a click on the second row's header, Delete and Save
     ''' remove the row clicked (Mono's grid only selects it, and Delete removes the current row).
+    ''' Master_Autherity: the rows chosen by their headers are all deleted, the one clicked last too
+    ''' (Mono's grid clears the selection when the current row is deleted).
     ''' </summary>
     <Fact>
-    Public Sub RowHeaderClickThenDeleteRemovesTheRowClicked()
+    Public Sub RowHeaderClickThenDeleteRemovesTheRowsClicked()
         Ui.Start()
-        Dim u1 = Code(3), u2 = u1.Substring(0, 2) & If(u1.EndsWith("A"), "B", "A")
+        Dim u1 = Code(3), u2 = u1.Substring(0, 2) & If(u1.EndsWith("A"), "B", "A"), lic = Code(8)
         Ui.Db("insert into tblUnit(UnitCode, UnitName) values('" & u1 & "', 'First'), ('" & u2 & "', 'Second')")
-        Dim frm = Ui.OpenScreen("Master_Unit")
-        Ui.ClearMessages()
-        Ui.Run(Sub()
-                   Dim g = Grid(frm)
-                   g.CurrentCell = FindRow(g, "UnitCode", u1).Cells(0)
-                   Dim r = g.GetRowDisplayRectangle(FindRow(g, "UnitCode", u2).Index, False)
-                   Dim e As New MouseEventArgs(MouseButtons.Left, 1, r.Left + g.RowHeadersWidth \ 2, r.Top + r.Height \ 2, 0)
-                   For Each m In {"OnMouseDown", "OnMouseClick", "OnMouseUp"}
-                       Ui.Raise(g, m, e)
-                   Next
-               End Sub)
-        Ui.Click(frm, "btn_Cdel")
-        Ui.Click(frm, "btn_Csave")
-        Assert.Equal({"Update Success"}, Ui.Messages)
+        Ui.Db("insert into tblAuthority(LicenseIssue, LicenseNo) values('" & lic & "1', 'L'), ('" & lic & "2', 'L'), ('" & lic & "3', 'L')")
+        For Each s In {"Master_Unit", "Master_Autherity"}
+            Dim frm = Ui.OpenScreen(s)
+            Ui.ClearMessages()
+            Ui.Run(Sub()
+                       Dim g = Grid(frm)
+                       If s = "Master_Unit" Then
+                           g.CurrentCell = FindRow(g, "UnitCode", u1).Cells(0)
+                           ClickRowHeader(g, FindRow(g, "UnitCode", u2))
+                       Else
+                           ClickRowHeader(g, FindRow(g, "LicenseIssue", lic & "3"))
+                           FindRow(g, "LicenseIssue", lic & "1").Selected = True ' as a Ctrl-click on its header adds it
+                       End If
+                   End Sub)
+            Ui.Click(frm, "btn_Cdel")
+            Ui.Click(frm, "btn_Csave")
+            Assert.Equal({"Update Success"}, Ui.Messages)
+            Ui.Run(Sub() frm.Close())
+        Next
         Assert.Equal({u1}, Ui.Db("select UnitCode from tblUnit where UnitCode in ('" & u1 & "', '" & u2 & "')").Rows.Cast(Of DataRow)().Select(Function(x) CStr(x(0))))
-        Ui.Run(Sub() frm.Close())
+        Assert.Equal({lic & "2"}, Ui.Db("select LicenseIssue from tblAuthority where LicenseIssue like '" & lic & "%'").Rows.Cast(Of DataRow)().Select(Function(x) CStr(x(0))))
         Ui.ClearMessages()
     End Sub
 
