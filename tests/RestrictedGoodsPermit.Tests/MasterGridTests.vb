@@ -248,21 +248,30 @@ Public Class MasterGridTests
         Ui.ClearMessages()
     End Sub
 
-    ''' <summary>A click on the row's header, scrolled into view, as the grid receives it from the mouse.</summary>
-    Private Shared Sub ClickRowHeader(ByVal g As DataGridView, ByVal row As DataGridViewRow)
+    ''' <summary>
+    ''' A click on the row's header, scrolled into view, as the grid receives it from the mouse; with
+    ''' ctrl, Ctrl is held down in Mono's X11 keyboard state, as the user's key press leaves it.
+    ''' </summary>
+    Private Shared Sub ClickRowHeader(ByVal g As DataGridView, ByVal row As DataGridViewRow, Optional ByVal ctrl As Boolean = False)
         g.FirstDisplayedScrollingRowIndex = row.Index
         Dim r = g.GetRowDisplayRectangle(row.Index, False)
         Dim e As New MouseEventArgs(MouseButtons.Left, 1, r.Left + g.RowHeadersWidth \ 2, r.Top + r.Height \ 2, 0)
+        Dim x11 = GetType(Control).Assembly.GetType("System.Windows.Forms.XplatUIX11")
+        Dim keyboard = x11.GetField("Keyboard", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing)
+        Dim keys As Byte() = keyboard.GetType().GetField("key_state_table", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(keyboard)
+        keys(Windows.Forms.Keys.ControlKey) = If(ctrl, &H80, 0)
         For Each m In {"OnMouseDown", "OnMouseClick", "OnMouseUp"}
             Ui.Raise(g, m, e)
         Next
+        keys(Windows.Forms.Keys.ControlKey) = 0
     End Sub
 
     ''' <summary>
     ''' Master_Unit: with the first row current, a click on the second row's header, Delete and Save
     ''' remove the row clicked (Mono's grid only selects it, and Delete removes the current row).
-    ''' Master_Autherity: the rows chosen by their headers are all deleted, the one clicked last too
-    ''' (Mono's grid clears the selection when the current row is deleted).
+    ''' Master_Autherity: two rows chosen by a header click and a Ctrl-click on another header are both
+    ''' deleted, and no other (making the row clicked current must keep the first selected, and Mono's
+    ''' grid clears the selection when the current row is deleted).
     ''' </summary>
     <Fact>
     Public Sub RowHeaderClickThenDeleteRemovesTheRowsClicked()
@@ -279,8 +288,8 @@ Public Class MasterGridTests
                            g.CurrentCell = FindRow(g, "UnitCode", u1).Cells(0)
                            ClickRowHeader(g, FindRow(g, "UnitCode", u2))
                        Else
-                           ClickRowHeader(g, FindRow(g, "LicenseIssue", lic & "3"))
-                           FindRow(g, "LicenseIssue", lic & "1").Selected = True ' as a Ctrl-click on its header adds it
+                           ClickRowHeader(g, FindRow(g, "LicenseIssue", lic & "1"))
+                           ClickRowHeader(g, FindRow(g, "LicenseIssue", lic & "3"), ctrl:=True)
                        End If
                    End Sub)
             Ui.Click(frm, "btn_Cdel")
