@@ -32,6 +32,7 @@ Public Class Cls_XMLTemplate
         Dim vSQL As String = ""
 
         SqlConn = Conn.OpenConnection(StrConn)
+        Try
         ds = Conn.SelectDataset(vSQL, "Detail", SqlConn)
         dt = ds.Tables("Detail")
 
@@ -86,20 +87,16 @@ Public Class Cls_XMLTemplate
             vXML.AppendLine(String.Format("<ConsignmentPartyType>{0}</ConsignmentPartyType>", "Shipper"))
             Dim shipper_name, shipper_adr As String
             shipper_name = dr("SHIPPER_NAME").ToString
-            ' The ampersand is replaced before the apostrophe, so the "&" in "&apos;" is not
-            ' escaped again. Only these two characters are escaped in this method.
-            shipper_name = shipper_name.Replace("&", "&amp;")
-            shipper_name = shipper_name.Replace("'", "&apos;")
+            ' Values are cut first and then escaped by EscapeAmpApos, so no entity is split. Only
+            ' the ampersand and the apostrophe are escaped in this method.
             shipper_adr = dr("SHIPPER_ADDRESS1").ToString
-            shipper_adr = shipper_adr.Replace("&", "&amp;")
-            shipper_adr = shipper_adr.Replace("'", "&apos;")
             ' The name is cut to 40 characters. Address characters 1–50 go to StreetAddress1 and
             ' 51–100 go to StreetAddress2, which is written only if it is not blank. For example,
             ' a 120-character address loses its last 20 characters.
-            vXML.AppendLine(String.Format("<Name>{0}</Name>", Mid(shipper_name, 1, 40)))
-            vXML.AppendLine(String.Format("<StreetAddress1>{0}</StreetAddress1>", Mid(shipper_adr, 1, 50)))
+            vXML.AppendLine(String.Format("<Name>{0}</Name>", EscapeAmpApos(Mid(shipper_name, 1, 40))))
+            vXML.AppendLine(String.Format("<StreetAddress1>{0}</StreetAddress1>", EscapeAmpApos(Mid(shipper_adr, 1, 50))))
             If Trim(Mid(shipper_adr, 51, 50)) <> "" Then
-                vXML.AppendLine(String.Format("<StreetAddress2>{0}</StreetAddress2>", Mid(shipper_adr, 51, 50)))
+                vXML.AppendLine(String.Format("<StreetAddress2>{0}</StreetAddress2>", EscapeAmpApos(Mid(shipper_adr, 51, 50))))
             End If
             ' City, postal code, country and phone are the same for every bill. They are not read
             ' from the row.
@@ -112,15 +109,11 @@ Public Class Cls_XMLTemplate
             vXML.AppendLine(String.Format("<ConsignmentPartyType>{0}</ConsignmentPartyType>", "Consignee"))
             Dim cnee_name, cnee_adr As String
             cnee_name = dr("CNEE_NAME").ToString
-            cnee_name = cnee_name.Replace("&", "&amp;")
-            cnee_name = cnee_name.Replace("'", "&apos;")
             cnee_adr = dr("CNEE_ADDRESS1").ToString
-            cnee_adr = cnee_adr.Replace("&", "&amp;")
-            cnee_adr = cnee_adr.Replace("'", "&apos;")
-            vXML.AppendLine(String.Format("<Name>{0}</Name>", Mid(cnee_name, 1, 40)))
-            vXML.AppendLine(String.Format("<StreetAddress1>{0}</StreetAddress1>", Mid(cnee_adr, 1, 50)))
+            vXML.AppendLine(String.Format("<Name>{0}</Name>", EscapeAmpApos(Mid(cnee_name, 1, 40))))
+            vXML.AppendLine(String.Format("<StreetAddress1>{0}</StreetAddress1>", EscapeAmpApos(Mid(cnee_adr, 1, 50))))
             If Trim(Mid(cnee_adr, 51, 50)) <> "" Then
-                vXML.AppendLine(String.Format("<StreetAddress2>{0}</StreetAddress2>", Mid(cnee_adr, 51, 50)))
+                vXML.AppendLine(String.Format("<StreetAddress2>{0}</StreetAddress2>", EscapeAmpApos(Mid(cnee_adr, 51, 50))))
             End If
             vXML.AppendLine(String.Format("<City>{0}</City>", "OSA"))
             vXML.AppendLine(String.Format("<PostalZipCode>{0}</PostalZipCode>", "99999"))
@@ -153,14 +146,10 @@ Public Class Cls_XMLTemplate
             End If
             ' Escaping happens after the fallback, so consignee values copied into the notify
             ' party are escaped here, in the same way as in the consignee block.
-            noti_name = noti_name.Replace("&", "&amp;")
-            noti_name = noti_name.Replace("'", "&apos;")
-            noti_adr = noti_adr.Replace("&", "&amp;")
-            noti_adr = noti_adr.Replace("'", "&apos;")
-            vXML.AppendLine(String.Format("<Name>{0}</Name>", Mid(noti_name, 1, 40)))
-            vXML.AppendLine(String.Format("<StreetAddress1>{0}</StreetAddress1>", Mid(noti_adr, 1, 50)))
+            vXML.AppendLine(String.Format("<Name>{0}</Name>", EscapeAmpApos(Mid(noti_name, 1, 40))))
+            vXML.AppendLine(String.Format("<StreetAddress1>{0}</StreetAddress1>", EscapeAmpApos(Mid(noti_adr, 1, 50))))
             If Trim(Mid(noti_adr, 51, 50)) <> "" Then
-                vXML.AppendLine(String.Format("<StreetAddress2>{0}</StreetAddress2>", Mid(noti_adr, 51, 50)))
+                vXML.AppendLine(String.Format("<StreetAddress2>{0}</StreetAddress2>", EscapeAmpApos(Mid(noti_adr, 51, 50))))
             End If
             vXML.AppendLine(String.Format("<City>{0}</City>", "OSA"))
             vXML.AppendLine(String.Format("<PostalZipCode>{0}</PostalZipCode>", "99999"))
@@ -230,6 +219,9 @@ Public Class Cls_XMLTemplate
             Next
             vXML.AppendLine("</BillOfLading>")
         Next
+        Finally
+            Conn.CloseConnection(SqlConn)
+        End Try
 
         GenXML = vXML.ToString
     End Function
@@ -342,6 +334,7 @@ Public Class Cls_XMLTemplate
             vXML.AppendLine(String.Format("<RegistrationID>{0}</RegistrationID>", dr("SenderRegistrationID").ToString))
             vXML.AppendLine("</DocumentControl>")
         Next
+        Conn.CloseConnection(SqlConn)
 
 
         GenXMLControl = vXML.ToString
@@ -359,6 +352,11 @@ Public Class Cls_XMLTemplate
         text = text.Replace("<", "&lt;")
         text = text.Replace(">", "&gt;")
         Return text
+    End Function
+
+    ' The ampersand is replaced before the apostrophe, so the "&" in "&apos;" is not escaped again.
+    Private Function EscapeAmpApos(ByVal text As String) As String
+        Return text.Replace("&", "&amp;").Replace("'", "&apos;")
     End Function
 
     ''' <summary>
@@ -651,6 +649,7 @@ Public Class Cls_XMLTemplate
 
             vXML.AppendLine("</GoodsShipment>")
         Next
+        Conn.CloseConnection(SqlConn)
 
 
         GenXMLDetail = vXML.ToString
