@@ -48,7 +48,8 @@ Public Class FrmFactory
             Conn.CloseConnection(SqlConn)
 
         Catch ex As Exception
-            ' Any error is swallowed here, so the list may stay empty or only partly filled.
+            ' Any error is shown here; the list may stay empty or only partly filled.
+            MsgBox(ex.ToString)
             Conn.CloseConnection(SqlConn)
         End Try
     End Sub
