@@ -51,6 +51,7 @@ Public Class FrmUser
             Next
             Conn.CloseConnection(SqlConn)
         Catch ex As Exception
+            MsgBox(ex.ToString)
             Conn.CloseConnection(SqlConn)
         End Try
     End Sub
