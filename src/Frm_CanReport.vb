@@ -98,6 +98,7 @@ Public Class Frm_CanReport
             Conn.CloseConnection(SqlConn)
         Catch Ex As Exception
             Conn.CloseConnection(SqlConn)
+            MessageBox.Show(Ex.Message, "ผลการตรวจสอบ", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
     End Function
 
@@ -277,14 +278,21 @@ Public Class Frm_CanReport
 
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MessageBox.Show(ex.Message, "ผลการตรวจสอบ", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            Exit Sub
         End Try
 
+        Dim oldRpt As ReportDocument = TryCast(crvDisplay.ReportSource, ReportDocument)
         rpt = New ReportDocument
         rpt.Load(CurrentReports)
         rpt.SetDataSource(oRptData)
         rpt.Database.Tables("RestrictedGoodsPermit_ResGoodsCancel_Row").SetDataSource(oRptData)
         crvDisplay.ReportSource = rpt
         crvDisplay.Show()
+        If oldRpt IsNot Nothing Then
+            oldRpt.Close()
+            oldRpt.Dispose()
+        End If
     End Sub
 
     Private Function Convertdate(ByVal mn As DateTime) As String

@@ -23,6 +23,13 @@ Namespace CrystalDecisions.CrystalReports.Engine
             _fileName = filename
         End Sub
 
+        ' Releases the report: the layout path and the data handed to it are dropped.
+        Public Sub Close()
+            _fileName = ""
+            _database.Tables.List.Clear()
+            _subreports.List.Clear()
+        End Sub
+
         Public ReadOnly Property FileName() As String
             Get
                 Return _fileName
