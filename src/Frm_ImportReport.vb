@@ -322,11 +322,12 @@ Public Class Frm_ImportReport
 
         ' ReportPath is shared state. When txPath is blank, the previous value is kept. Replacing
         ' "\\" collapses the doubled separator when the chosen path already ends in "\", so "C:\"
-        ' gives "C:\".
+        ' gives "C:\". The first character is left out of the replace so that a network path keeps
+        ' its leading "\\".
         If Trim(txPath.Text) <> "" Then
             ReportPath = txPath.Text & "\"
         End If
-        ReportPath = ReportPath.Replace("\\", "\")
+        ReportPath = Microsoft.VisualBasic.Left(ReportPath, 1) & Microsoft.VisualBasic.Mid(ReportPath, 2).Replace("\\", "\")
 
         If Not (System.IO.Directory.Exists(ReportPath)) Then
 
@@ -407,6 +408,8 @@ Public Class Frm_ImportReport
         Catch ex As Exception
 
             Call Conn.CloseConnection(SqlConn)
+            MsgBox("Export Excel Report to Path :" & " " & ReportPath & " Failed")
+            Exit Sub
 
         End Try
 
@@ -460,6 +463,18 @@ Public Class Frm_ImportReport
         Catch ex As Exception
 
             System.Threading.Thread.CurrentThread.CurrentCulture = myculture
+            Try
+                If excelWorkbook IsNot Nothing Then excelWorkbook.Close(False)
+            Catch lEX As Exception
+            End Try
+            Try
+                If app IsNot Nothing Then
+                    app.Quit()
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(app)
+                    app = Nothing
+                End If
+            Catch lEX As Exception
+            End Try
             MsgBox("Export Excel Report to Path :" & " " & ReportPath & " Failed")
 
             Exit Sub
