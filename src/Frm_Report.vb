@@ -18,6 +18,7 @@ Public Class Frm_Report
     Dim AnyData() As String
     Dim wItem As ListViewItem
     Dim indexUpdate As String = ""
+    Private ReportDoc As CrystalDecisions.CrystalReports.Engine.ReportDocument
 
     ''' <summary>
     ''' The layout file is expected in the executable's folder.
@@ -220,6 +221,15 @@ Public Class Frm_Report
         End Try
     End Sub
 
+    Private Sub Frm_Report_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
+        If ReportDoc IsNot Nothing Then
+            crvDisplay.ReportSource = Nothing
+            ReportDoc.Close()
+            ReportDoc.Dispose()
+            ReportDoc = Nothing
+        End If
+    End Sub
+
     Private Sub cmdPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrint.Click
         crvDisplay.PrintReport()
     End Sub
@@ -272,6 +282,7 @@ Public Class Frm_Report
             dt = sSQLrec.Tables("tblResGoodsControl")
 
             Dim str2 As String
+            Dim detailsAdded As Boolean = False
             For Each dr In dt.Rows
                 Dim rp_dr00 As New ResGoodsControl_Row()
 
@@ -316,18 +327,21 @@ Public Class Frm_Report
                     rp_dr00.InvoiceDate = ""
                 End If
 
-                SqlConn = Conn.OpenConnection("")
-                str4 = "Select * From tblResGoodsDetail where RefNo = '" & SqlText(sReferenceNo) & "'"
-                ds2 = Conn.SelectDataset(str4, "tblResGoodsDetail", SqlConn)
-                dt2 = ds2.Tables("tblResGoodsDetail")
+                If Not detailsAdded Then
+                    SqlConn = Conn.OpenConnection("")
+                    str4 = "Select * From tblResGoodsDetail where RefNo = '" & SqlText(sReferenceNo) & "'"
+                    ds2 = Conn.SelectDataset(str4, "tblResGoodsDetail", SqlConn)
+                    dt2 = ds2.Tables("tblResGoodsDetail")
+                End If
                 ' Counts every detail row for the reference, not only those of this row's invoice.
                 rp_dr00.DetailCnt = dt2.Rows.Count.ToString("##,##0")
 
                 vResGoodsControl.Add(rp_dr00)
 
-                ' This loop runs inside the control-row loop. Each control row for the reference
-                ' adds the full detail set again.
+                ' This loop runs inside the control-row loop. The full detail set for the
+                ' reference is added only once, with the first control row.
                 For Each dr2 In dt2.Rows
+                    If detailsAdded Then Exit For
                     Dim rp_dr01 As New ResGoodsDetail_Row()
 
                     Dim str5 As String
@@ -422,13 +436,16 @@ Public Class Frm_Report
 
 
                 Next dr2
+                detailsAdded = True
             Next
             Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MessageBox.Show(ex.Message, "ผลการตรวจสอบ", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
 
         Dim rpt As New CrystalDecisions.CrystalReports.Engine.ReportDocument
+        ReportDoc = rpt
         rpt.Load(CurrentReports)
         ' The table names and the subreport name must match those defined inside LPIForm.rpt, or
         ' these calls fail.
