@@ -233,7 +233,11 @@ Public Class Frm_RestrictedReport
             ' That way a typed path ending in "\" still gives a single separator.
             modGParam.ReportPath = txPath.Text & "\"
         End If
-        modGParam.ReportPath = modGParam.ReportPath.Replace("\\", "\")
+        If modGParam.ReportPath.StartsWith("\\") Then
+            modGParam.ReportPath = "\\" & modGParam.ReportPath.Substring(2).Replace("\\", "\")
+        Else
+            modGParam.ReportPath = modGParam.ReportPath.Replace("\\", "\")
+        End If
         ' The folder dialog cannot create folders, and the path can also be typed by hand, so the
         ' folder is created here when missing.
         If Directory.Exists(modGParam.ReportPath) = False Then
@@ -326,6 +330,8 @@ Public Class Frm_RestrictedReport
 
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MsgBox("Export Excel Report to Path : " & modGParam.ReportPath & " Failed")
+            Exit Sub
         End Try
 
 
@@ -459,6 +465,8 @@ Public Class Frm_RestrictedReport
 
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MsgBox("Export Excel Report to Path : " & modGParam.ReportPath & " Failed")
+            Exit Sub
         End Try
 
         Dim objAppExcel As New Microsoft.Office.Interop.Excel.Application
@@ -596,7 +604,7 @@ Public Class Frm_RestrictedReport
             ' It reads as หนึ่ง when it stands alone or follows a 0 (101 reads หนึ่งร้อยหนึ่ง).
             If i = l And n = 1 Then
                 If l = 1 Then Return "หนึ่ง"
-                If l > 1 And s.Chars(l - 2) = "0" Then
+                If l > 1 And (s.Chars(l - 2) = "0" Or s.Chars(l - 2) = "-") Then
                     strRet.Append("หนึ่ง")
                 Else
                     strRet.Append("เอ็ด")
@@ -795,9 +803,12 @@ Public Class Frm_RestrictedReport
                 CompBranch = dr.Item("CompanyBranch").ToString
                 CompName = dr.Item("CompanyName").ToString
                 InvNo = dr.Item("INVNO").ToString
-                ' An empty or unparsable ArrivalDate throws here. The catch ends the header fill,
-                ' and only the rows added so far stay in the list.
-                InvDate = CDate(dr.Item("ArrivalDate").ToString).ToString("dd/MM/yyyy")
+                ' An empty or unparsable ArrivalDate leaves the date column empty for that row.
+                Try
+                    InvDate = CDate(dr.Item("ArrivalDate").ToString).ToString("dd/MM/yyyy")
+                Catch ex As Exception
+                    InvDate = ""
+                End Try
                 Status = dr.Item("status").ToString
                 GovCode = dr.Item("GOVCode").ToString
 
