@@ -292,8 +292,8 @@ Public Class Frm_TransStatusReport
         End If
 
         ' Collapses the doubled separator produced when the chosen path already ends in a
-        ' backslash.
-        ReportPath = ReportPath.Replace("\\", "\")
+        ' backslash, keeping the leading pair of a network path.
+        ReportPath = Microsoft.VisualBasic.Left(ReportPath, 1) & Microsoft.VisualBasic.Mid(ReportPath, 2).Replace("\\", "\")
         If Not System.IO.Directory.Exists(ReportPath) Then
             MkDir(ReportPath)
         End If
@@ -465,6 +465,8 @@ Public Class Frm_TransStatusReport
             Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MsgBox("Export Excel Report to Path : " & ReportPath & " Failed")
+            Exit Sub
         End Try
 
 
@@ -510,6 +512,23 @@ Public Class Frm_TransStatusReport
             MsgBox("Export Excel Report to Path : " & ReportPath & " Completed")
         Catch ex As Exception
             System.Threading.Thread.CurrentThread.CurrentCulture = ci
+            Try
+                If xlwb IsNot Nothing Then
+                    xlwb.Close(False)
+                End If
+            Catch ex2 As Exception
+
+            End Try
+            Try
+                If xlApp IsNot Nothing Then
+                    xlApp.Quit()
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(xlApp)
+                End If
+            Catch ex3 As Exception
+
+            End Try
+            xlwb = Nothing
+            xlApp = Nothing
             MsgBox("Export Excel Report to Path : " & ReportPath & " Failed")
         End Try
 
@@ -796,7 +815,7 @@ Public Class Frm_TransStatusReport
         Dim ds As New DataSet
         Dim dt As New DataTable
         If Not txComTax.Text = "" Then
-            If IsDBNull(txComTax.SelectedValue) Or txComTax.SelectedValue.ToString = Nothing Then
+            If IsDBNull(txComTax.SelectedValue) OrElse txComTax.SelectedValue Is Nothing OrElse txComTax.SelectedValue.ToString = Nothing Then
             Else
                 str = " Select *  from tblCustomer Where CustomerCode = '" & SqlQuote(txComTax.Text) & "'"
                 SqlConn = Conn.OpenConnection("")
