@@ -137,18 +137,18 @@ Public Class Import_Autherity
         Try
             oBook = xOpen.Workbooks.Open(strPath)
             oSheet = oBook.Worksheets(1)
-            ' UsedRange can start below row 1 or to the right of column A. These counts are used
-            ' as plain sheet coordinates starting at 1.
-            Dim row As Long = oSheet.UsedRange.Rows.Count
-            Dim col As Long = oSheet.UsedRange.Columns.Count
+            ' UsedRange can start below row 1 or to the right of column A. These values are the
+            ' last used row and column as plain sheet coordinates.
+            Dim row As Long = oSheet.UsedRange.Row + oSheet.UsedRange.Rows.Count - 1
+            Dim col As Long = oSheet.UsedRange.Column + oSheet.UsedRange.Columns.Count - 1
             Dim strnamefromdisplay As String = ""
             Dim strChkcondition As Boolean = False
 
-            For i As Long = 1 To row
-                ' Row 1 is the header. Each field's column is found by its header text, trimmed
+            For i As Long = oSheet.UsedRange.Row To row
+                ' The first used row is the header. Each field's column is found by its header text, trimmed
                 ' and case-insensitive, in three accepted spellings. A missing header leaves its
                 ' index at 0, and that field then reads as empty on every row.
-                If i = 1 Then
+                If i = oSheet.UsedRange.Row Then
                     For j As Long = 1 To col
                         exUsedRange = oSheet.Cells(i, j)
                         strnamefromdisplay = exUsedRange.Text
@@ -216,16 +216,29 @@ Public Class Import_Autherity
                 End If
             Next
             oBook.Close()
-            ' The workbook's COM reference is released before the Excel processes are killed.
+            ' The workbook's COM reference is released before this Excel instance quits.
+            ReleaseComObject(exUsedRange)
+            ReleaseComObject(oSheet)
             ReleaseComObject(oBook)
             oBook = Nothing
-            closeExcel()
+            xOpen.Quit()
+            ReleaseComObject(xOpen)
             System.Threading.Thread.CurrentThread.CurrentCulture = objCI
 
         Catch ex As Exception
             System.Threading.Thread.CurrentThread.CurrentCulture = objCI
             Conn.CloseConnection(SqlPaperConn)
             Conn.CloseConnection(SqlConn)
+            Try
+                If Not oBook Is Nothing Then oBook.Close(False)
+            Catch
+            End Try
+            ReleaseComObject(exUsedRange)
+            ReleaseComObject(oSheet)
+            ReleaseComObject(oBook)
+            xOpen.Quit()
+            ReleaseComObject(xOpen)
+            MsgBox("Read Excel File Failed : " & ex.Message)
         End Try
     End Sub
     Private Sub ReleaseComObject(ByRef Reference As Object)

@@ -77,6 +77,19 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
+        ' The number of the range's first row and first column, from 1.
+        Public ReadOnly Property Row As Integer
+            Get
+                Return _row + 1
+            End Get
+        End Property
+
+        Public ReadOnly Property Column As Integer
+            Get
+                Return _col + 1
+            End Get
+        End Property
+
         Public ReadOnly Property Count As Integer
             Get
                 Select Case _countOf
