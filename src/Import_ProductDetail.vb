@@ -387,11 +387,13 @@ Public Class Import_ProductDetail
             oWB.Close()
             ReleaseComObject(oWB)
             oWB = Nothing
-            Call closeExcel()
+            oXL.Quit()
+            ReleaseComObject(oXL)
 
             System.Threading.Thread.CurrentThread.CurrentCulture = cultureBefore
 
         Catch ex As Exception
+            MsgBox(ex.Message)
             Conn.CloseConnection(SqlPaperConn)
             Conn.CloseConnection(SqlConn)
             If oWB IsNot Nothing Then
@@ -399,7 +401,8 @@ Public Class Import_ProductDetail
             End If
             ReleaseComObject(oWB)
             oWB = Nothing
-            Call closeExcel()
+            oXL.Quit()
+            ReleaseComObject(oXL)
 
             System.Threading.Thread.CurrentThread.CurrentCulture = cultureBefore
 
