@@ -99,6 +99,7 @@ Public Class Master_Customer
 
             sSQL = Conn.SelectDataset(StrSql, "tblcuswhere", SqlConn)
             dtt = sSQL.Tables("tblcuswhere")
+            Conn.CloseConnection(SqlConn)
 
             For Each drCus As DataRow In dtt.Rows
 
@@ -130,6 +131,7 @@ Public Class Master_Customer
             Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MessageBox.Show(ex.Message, "RestrictedGoodsPermit")
             Exit Sub
         End Try
     End Sub
@@ -207,9 +209,9 @@ Public Class Master_Customer
             End If
             Me.txt_code.Enabled = False
 
+            Conn.CloseConnection(SqlConn)
             StrSql = "select * from tblCustomer "
             Set_DataGrid()
-            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
             Exit Sub
@@ -381,11 +383,11 @@ Public Class Master_Customer
     End Sub
 
     Private Sub Select_shipper()
-        ' Eleven slots, 0 to 10. Slot 0 is the country code taken from SelectedValue, so the combo
-        ' must have a selected item.
+        ' Eleven slots, 0 to 10. Slot 0 is the country code taken from SelectedValue, or empty
+        ' when the combo has no selected item.
         shp_array = New String(10) {}
 
-        shp_array(0) = Me.cb_country.SelectedValue.ToString
+        shp_array(0) = Convert.ToString(Me.cb_country.SelectedValue)
         shp_array(1) = Me.txt_name.Text
         shp_array(2) = Me.txt_nameEng.Text
         shp_array(3) = Me.txt_address.Text
@@ -402,7 +404,7 @@ Public Class Master_Customer
         ' Same slot layout as shp_array.
         con_array = New String(10) {}
 
-        con_array(0) = Me.cb_country.SelectedValue.ToString
+        con_array(0) = Convert.ToString(Me.cb_country.SelectedValue)
         con_array(1) = Me.txt_name.Text
         con_array(2) = Me.txt_nameEng.Text
         con_array(3) = Me.txt_address.Text
