@@ -105,6 +105,7 @@ Public Class Master_GoodsLocation
             Conn.CloseConnection(modGParam.SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(modGParam.SqlConn)
+            MessageBox.Show(ex.Message, "RestrictedGoodsPermit")
         End Try
 
     End Sub
