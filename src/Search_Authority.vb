@@ -120,6 +120,7 @@ Public Class Search_Authority
                 Dim strsql As String = " Select * from tblGOVTax where SName = '" & SqlText(txtSplit(0)) & "'"
                 ds = Conn.SelectDataset(strsql, "tblGOVTax", SqlConn)
                 dt = ds.Tables("tblGOVTax")
+                txGov.Text = ""
                 For Each dr In dt.Rows
                     txGov.Text = dr("TaxID").ToString
                 Next
@@ -323,6 +324,8 @@ Public Class Search_Authority
             Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            lst_Customer.Items.Clear()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
