@@ -42,8 +42,8 @@ Public Class frmChangeData
             descriptnew = dr("DESCRIPT").ToString()
             descriptold = dr("ITEM").ToString()
             loginname = dr("USERNAME").ToString()
-            ' A null LSTUpdate becomes an empty string, which CDate cannot convert.
-            date_time = CDate(dr("LSTUpdate").ToString()).ToString("dd/MM/yyyy HH:mm:ss")
+            ' A null LSTUpdate is listed with an empty date-time, since CDate cannot convert it.
+            date_time = If(IsDBNull(dr("LSTUpdate")), "", CDate(dr("LSTUpdate").ToString()).ToString("dd/MM/yyyy HH:mm:ss"))
             ' The empty first value fills the hidden zero-width first column; the rest must follow
             ' the column order description, item, date-time, user.
             AnyData = {"", descriptnew, descriptold, date_time, loginname}
