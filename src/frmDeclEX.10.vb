@@ -43,8 +43,9 @@ Partial Public Class frmDeclEX
                 Dim sql As String = " Select * from tblRestrictedGoods where RestrictedGoodsCode = '" & Replace(strSplit(0), "'", "''") & "' and GovCode = '" & Replace(cbGov.Text, "'", "''") & "'"
                 sSQLrec = Conn.SelectDataset(sql, "tblRestrictedGoods", SqlConn)
                 dt = sSQLrec.Tables("tblRestrictedGoods")
-                ' When no row matches, the previous description is left in place. When several
+                ' When no row matches, the description is cleared. When several
                 ' rows match, the last one wins.
+                txResGoods_Inv.Text = ""
                 For Each dr In dt.Rows
                     txResGoods_Inv.Text = dr.Item("RestrictedGoodsDesc").ToString
                 Next
@@ -382,9 +383,12 @@ Partial Public Class frmDeclEX
                             Conn.CloseConnection(SqlConn)
                         Catch ex As Exception
                             ' Any failure (no rate row, non-numeric value text, database error)
-                            ' ends here. The connection is still closed, but boxes already written
-                            ' before the failure keep their new text and no message is shown.
+                            ' ends here. The connection is still closed, the rate boxes are
+                            ' cleared and a message is shown.
                             Conn.CloseConnection(SqlConn)
+                            txRate_Inv.Text = ""
+                            txbase_Inv.Text = ""
+                            MessageBox.Show("Exchange rate could not be calculated: " & ex.Message, "Warning!!")
 
                         End Try
 
