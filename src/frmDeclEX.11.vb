@@ -54,6 +54,7 @@ Partial Public Class frmDeclEX
                                 MessageBox.Show("ไม่พบ Currency Code นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
                                 cbCurr_Inv.Text = ""
                                 cbCurr_Inv.Select()
+                                Me.Conn.CloseConnection(SqlConn)
                                 Exit Sub
                             End If
                             ' A rate row applies when the arrival date at midnight lies within
@@ -67,6 +68,7 @@ Partial Public Class frmDeclEX
                                 MessageBox.Show("ไม่พบ Currency Code นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
                                 cbCurr_Inv.Text = ""
                                 cbCurr_Inv.Select()
+                                Me.Conn.CloseConnection(SqlConn)
                                 Exit Sub
                             End If
 
@@ -239,8 +241,8 @@ Partial Public Class frmDeclEX
         Dim FOBForeign As String
 
 
-        If cbCurr_Inv.Text <> "" Then
-            Dim AllDescHS() As String = Split(cbCurr_Inv.Text, "|")
+        If cbCurr_Inv.GetItemText(cbCurr_Inv.SelectedItem) <> "" Then
+            Dim AllDescHS() As String = Split(cbCurr_Inv.GetItemText(cbCurr_Inv.SelectedItem), "|")
             Dim AscDesc As Integer = UBound(AllDescHS)
             If AllDescHS.Length > 0 Then
                 Dim strCurCode As String = AllDescHS(0)
@@ -397,6 +399,7 @@ Partial Public Class frmDeclEX
                 Me.Conn.CloseConnection(SqlConn)
             Catch ex As Exception
                 Me.Conn.CloseConnection(SqlConn)
+                MessageBox.Show(ex.Message, "Warning!!")
                 Exit Sub
             End Try
         End If
