@@ -25,6 +25,7 @@ Partial Public Class frmDeclEX
         End If
         sSQLrec = Conn.SelectDataset(StrSQLMailbox, "tblRunning", SqlConn)
         dt = sSQLrec.Tables("tblRunning")
+        Pre_carrier = ""
         ' When several config rows match, the values from the last row win. When none match,
         ' nothing in this loop assigns Pre_Running or Pre_carrier.
         For Each dr In dt.Rows
@@ -67,7 +68,11 @@ Partial Public Class frmDeclEX
                 ' If the counter update fails, the handler closes the connection and exits. The
                 ' header row already inserted under NewRef stays in place.
                 Try
-                    Conn.Update_Insert_Delete_Data(strsql, SqlConn)
+                    If Not Conn.Update_Insert_Delete_Data(strsql, SqlConn) Then
+                        MsgBox("Update Running Reference ไม่สมบูรณ์ กรุณาตรวจสอบ System Configuration")
+                        Conn.CloseConnection(SqlConn)
+                        Exit Sub
+                    End If
                 Catch ex As Exception
                     MsgBox("Update Running Reference ไม่สมบูรณ์ กรุณาตรวจสอบ System Configuration")
                     Conn.CloseConnection(SqlConn)
@@ -122,6 +127,10 @@ Partial Public Class frmDeclEX
                 Catch ex As SqlException
 
                 End Try
+            Else
+                Conn.CloseConnection(SqlConn)
+                MsgBox("Copy Reference Error !!!! ")
+                Exit Sub
             End If
             Conn.CloseConnection(SqlConn)
             ' sReferenceNo is switched to the new reference before Setdata_byRef runs.
@@ -330,7 +339,7 @@ Partial Public Class frmDeclEX
 
         If txComTax.Text <> "" Then
             ' The handler does nothing when no product is selected.
-            If IsDBNull(cbProduct.SelectedValue) Or cbProduct.SelectedValue.ToString = Nothing Then
+            If cbProduct.SelectedValue Is Nothing OrElse IsDBNull(cbProduct.SelectedValue) OrElse cbProduct.SelectedValue.ToString = Nothing Then
                 Exit Sub
             End If
 
@@ -439,7 +448,7 @@ Partial Public Class frmDeclEX
         If lvInvDet.SelectedItems.Count > 0 Then
             Dim nItem As String
             ' Sub-item 2 holds the item number passed to Setdata_Detail.
-            nItem = lvInvDet.Items(e.ItemIndex).SubItems(2).Text
+            nItem = lvInvDet.SelectedItems(0).SubItems(2).Text
 
             Setdata_Detail(nItem)
         Else
