@@ -244,6 +244,15 @@ Partial Public Class frmDeclEX
             itNoInv = itNoInv + 1
             strITInv = itNoInv.ToString
 
+            sQuery = "select count(*) as cntit from tblResGoodsDetail where refno = '" & sRefNoSql & "' and ItemNo = " & sItemNoSql
+            ds = Conn.SelectDataset(sQuery, "cntit", SqlConn)
+            dt = ds.Tables("cntit")
+            If dt.Rows.Count = 0 OrElse CInt(dt.Rows(0).Item("cntit")) = 0 Then
+                Conn.CloseConnection(SqlConn)
+                MsgBox("Copy Detail Error !!!! ")
+                Exit Sub
+            End If
+
             sInsertD = "INSERT INTO [dbo].[tblResGoodsDetail]([RefNo],[ItemNo],[InvNo],[InvDate],[InvItem],[DeclarItem],[DescTH],[DescEN],[DGDescTH],[DGDescEN],[BrandName]"
             sInsertD = sInsertD + " ,[DGGoodsInform],[Characteristic],[TariffCode],[StatisticalCode],[RestrictedGoodsCode],[Qty],[QtyUnit],[NetWt],[NetWtUnit],[PackNo],[PackUnit]"
             sInsertD = sInsertD + " ,[Origin],[Purchase],[InvAmtForeign],[Currency],[ExchangeRate],[InvAmtBaht],[GLocationCode],[GLocationName],[Address],[District],[SubProvince]"
