@@ -211,7 +211,7 @@ Partial Public Class frmDeclEX
             ' from the next row, so it keeps stepping until a selected row in column 2 equals the
             ' search text.
             goItem(txSearch.Text, 2)
-            If lvInvDet.SelectedItems(0).SubItems.Item(2).Text <> txSearch.Text Then
+            If lvInvDet.SelectedItems.Count > 0 AndAlso lvInvDet.SelectedItems(0).SubItems.Item(2).Text <> txSearch.Text Then
                 Call btSearch_Click(sender, e)
             End If
         ElseIf txTariffS.Text <> "" Then
@@ -219,7 +219,7 @@ Partial Public Class frmDeclEX
             ' The tariff box is searched only when the search box is empty, and it is matched
             ' against column 7 in the same repeating way.
             goItem(txTariffS.Text, 7)
-            If lvInvDet.SelectedItems(0).SubItems.Item(7).Text <> txTariffS.Text Then
+            If lvInvDet.SelectedItems.Count > 0 AndAlso lvInvDet.SelectedItems(0).SubItems.Item(7).Text <> txTariffS.Text Then
                 Call btSearch_Click(sender, e)
             End If
         End If
@@ -280,9 +280,8 @@ Partial Public Class frmDeclEX
                     Try
                         lvInvDet.Items(curRow - 1).Selected = False
                         irow = FindItem(lvInvDet, columnN, bl, 0)
-                        ' FindItem never returns a negative number, so this test always passes.
-                        ' When nothing matches at all, row 0 ends up selected.
-                        If irow >= 0 Then
+                        ' A result of 0 counts as a match only when row 0 really holds the text.
+                        If irow > 0 OrElse lvInvDet.Items(0).SubItems(columnN).Text = bl Then
                             If Trim(bl) <> "" Then
                                 srow = lvInvDet.FindItemWithText(Trim(bl)).Index
                                 lvInvDet.Items(srow).Selected = False
@@ -291,6 +290,8 @@ Partial Public Class frmDeclEX
                             lvInvDet.Focus()
                             lvInvDet.Items(irow).Selected = True
                             lvInvDet.EnsureVisible(irow)
+                        Else
+                            MsgBox("ไม่พบข้อมูลที่ค้นหา")
                         End If
                     Catch ex As Exception
                         MsgBox("ไม่พบข้อมูลที่ค้นหา")
@@ -423,8 +424,8 @@ Partial Public Class frmDeclEX
                             Dim strSelect As String = "Select * from tblResGoodsProductDetail Where RefNo = '" & Replace(str_refno, "'", "''") & "' and ItemNo = " & iRow("ItemNo").ToString
                             cDS = Conn.SelectDataset(strSelect, "tblResGoodsProductDetail", SqlConn)
                             cDT = cDS.Tables("tblResGoodsProductDetail")
-                            ' Only the last lot row's values survive this loop, so the checks
-                            ' below cover just that row, in the order the query returns rows.
+                            ' The checks below run for every lot row, in the order the query
+                            ' returns rows.
                             For Each cRow In cDT.Rows
                                 str_seqsort = cRow("seqSort").ToString
                                 str_invitem = cRow("LotNo").ToString
@@ -432,7 +433,6 @@ Partial Public Class frmDeclEX
                                 str_unitmea = cRow("MeasurementUnit").ToString
                                 str_qty = cRow("Qty").ToString
                                 str_unit = cRow("QtyUnit").ToString
-                            Next
 
                             Try
                                 ' CDec throws on empty or non-numeric text. Both cases get the
@@ -460,6 +460,7 @@ Partial Public Class frmDeclEX
                             If Trim(str_unit) = "" Then
                                 str_err = str_err & "ข้อมูล Qty Unit ที่ Item : " & iRow("ItemNo").ToString & " Lot ลำดับที่ : " & str_seqsort & " ต้องไม่เป็นค่าว่าง " & vbNewLine
                             End If
+                            Next
 
                         Else
                             ' An FDA item with an authority row but no lot rows is an error.

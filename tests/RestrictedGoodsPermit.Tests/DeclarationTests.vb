@@ -360,6 +360,21 @@ Public Class DeclarationTests
         Assert.Equal({"Validate Data Detail is Completed"}, Ui.Messages)
     End Sub
 
+    <Fact>
+    Public Sub ValidateAllDetailChecksEveryLotOfAnFdaItem()
+        Dim frm = AgencyDeclarationWithItems("FDA", "Gloves")
+        Dim ref = Text(frm, "txRefNo")
+        SelectItem(frm, "1")
+        SaveLicence(frm, "0994000000001", "LIC-A")
+        ' Lot 1 has no quantity; lot 2, read last, is complete.
+        For lot = 1 To 2
+            Ui.Db("insert into tblResGoodsProductDetail(RefNo, ItemNo, LotNo, Measurement, MeasurementUnit, Qty, QtyUnit, seqSort, NoLot) values('" & ref & "', 1, 'L" & lot & "', 1, 'KGM', " & (lot - 1) & ", 'C62', " & lot & ", 'N')")
+        Next
+        Ui.ClearMessages()
+        Ui.Click(frm, "btValid")
+        Assert.Contains("Qty ที่ Item : 1 Lot ลำดับที่ : 1 ", Assert.Single(Ui.Messages))
+    End Sub
+
     ''' <summary>mainscreen's Search with these filters; the references listed.</summary>
     Private Shared Function ListReferences(ByVal screen As Form, ByVal fromDate As Date, ByVal toDate As Date, ByVal ref As String, ByVal inv As String) As String()
         Return Ui.Run(Function()
