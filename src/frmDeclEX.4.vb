@@ -371,6 +371,7 @@ Partial Public Class frmDeclEX
     ''' </summary>
     Private Sub setGrid_Detail()
         SqlConn = Conn.OpenConnection("")
+        Try
         If Trim(cbLicenseType.Text) = "0" Then
             Label58.Enabled = False
             cbPurchaseCountry_Inv.Enabled = False
@@ -451,9 +452,9 @@ Partial Public Class frmDeclEX
         sSQLrec = Conn.SelectDataset(sQuery, "tblAllDetail", SqlConn)
         dt = sSQLrec.Tables("tblAllDetail")
         For Each dr In dt.Rows
-            ' There is no Try in this method. Every detail row needs an InvDate that CDate can
-            ' parse, or the exception leaves the method before CloseConnection runs. The invoice
-            ' date ends up as the last row's InvDate.
+            ' There is no Catch in this method. Every detail row needs an InvDate that CDate can
+            ' parse, or the exception leaves the method after the Finally closes the connection.
+            ' The invoice date ends up as the last row's InvDate.
             dtpInvoiceDate.Text = CDate(dr("InvDate").ToString())
 
             ItemNo = dr("ItemNo").ToString
@@ -509,7 +510,9 @@ Partial Public Class frmDeclEX
             lvInvDet.Items.Add(wItem)
             lvInvDet.Sort()
         Next
-        Conn.CloseConnection(SqlConn)
+        Finally
+            Conn.CloseConnection(SqlConn)
+        End Try
     End Sub
     '====================================================================
     Private Sub cbGov_DropDown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbGov.DropDown
