@@ -397,6 +397,7 @@ Partial Public Class frmDeclEX
             Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
     ''' <summary>
