@@ -185,7 +185,7 @@ Partial Public Class frmDeclEX
     End Sub
     ''' <summary>
     ''' The office code's name comes from FName in tblCtrlAgentPort. There is no existence check
-    ''' here: an unknown code or GovCode pair simply leaves txCtrlOfficeCode as it was.
+    ''' here: an unknown code or GovCode pair simply leaves txCtrlOfficeCode empty.
     ''' </summary>
     Private Sub cbCtrlOfficeCode_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbCtrlOfficeCode.Leave
 
@@ -199,6 +199,7 @@ Partial Public Class frmDeclEX
                 ' Portcode can resolve to a different name, or to no row, under another GovCode.
                 strSQL = " Select * from tblCtrlAgentPort where Portcode = '" & Arr(0).Replace("'", "''") & "' and GovCode = '" & cbGov.Text.Replace("'", "''") & "'"
                 Set_Dropdown2(strSQL, "Portcode", cbCtrlOfficeCode, "Portcode")
+                txCtrlOfficeCode.Text = ""
 
                 modGParam.SqlConn = Conn.OpenConnection("")
                 Dim SQLstr = " Select * from tblCtrlAgentPort where Portcode = '" & Arr(0).Replace("'", "''") & "' and GovCode = '" & cbGov.Text.Replace("'", "''") & "'"
