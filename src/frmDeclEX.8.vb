@@ -31,7 +31,7 @@ Partial Public Class frmDeclEX
         Dim ds As New DataSet
         Dim dtCustomer As New DataTable
         If txComTax.Text <> "" Then
-            If IsDBNull(txComTax.SelectedValue) = True Or txComTax.SelectedValue.ToString = Nothing Then
+            If txComTax.SelectedValue Is Nothing OrElse IsDBNull(txComTax.SelectedValue) = True OrElse txComTax.SelectedValue.ToString = Nothing Then
             Else
                 Str = " Select *  from tblCustomer Where CustomerCode = '" & Replace(txComTax.Text, "'", "''") & "'"
                 SqlConn = Conn.OpenConnection("")
