@@ -111,8 +111,10 @@ Partial Public Class frmDeclEX
                 sSQLrec = Conn.SelectDataset(sSQLUpdate, "tblRunning", SqlConn)
                 dt = sSQLrec.Tables("tblRunning")
                 ' When several configuration rows match, the values from the last row win. When
-                ' none match, Pre_Running and Pre_carrier keep what they held from an earlier save
-                ' on this form, because they are form-level fields.
+                ' none match, Pre_Running and Pre_carrier stay cleared, so nothing from an earlier
+                ' save on this form is reused.
+                Pre_Running = 0
+                Pre_carrier = ""
                 For Each dr In dt.Rows
                     ' The column text is converted to Integer on assignment, so the stored running
                     ' value must be numeric.
@@ -127,6 +129,7 @@ Partial Public Class frmDeclEX
                 ' inserted and no number is taken.
                 If Trim(Pre_carrier) = "" Then
                     MsgBox("ไม่พบ Mailbox ในการสร้าง Reference ตาม Company Tax : " & Trim(txComTax.Text) & " และ Branch : " & Trim(txComBranch.Text) & " กรุณาตรวจสอบ System Configuration")
+                    Conn.CloseConnection(SqlConn)
                     Exit Sub
                 End If
 
@@ -318,7 +321,11 @@ Partial Public Class frmDeclEX
                 End If
             End If
 
-            MsgBox("Save Control Completed")
+            If ret Then
+                MsgBox("Save Control Completed")
+            Else
+                MessageBox.Show("Other Error is Not Save", "RestrictedGoodsPermit")
+            End If
 
             Conn.CloseConnection(SqlConn)
         Catch ex As SqlException
