@@ -40,10 +40,10 @@ Public Class frmImpDecl
     End Function
 
     Private Function SqlNumber(ByVal value As String) As String
-        If String.IsNullOrWhiteSpace(value) Then Return value
+        If String.IsNullOrWhiteSpace(value) Then Return "NULL"
         ' The text is parsed with the current culture and written back with the invariant culture,
         ' so the SQL always uses '.' as the decimal separator. For example, "12,5" under a
-        ' comma-decimal culture becomes "12.5". Blank or whitespace input is returned unchanged,
+        ' comma-decimal culture becomes "12.5". Blank or whitespace input becomes NULL and is
         ' not parsed. Non-numeric text throws FormatException, which the outer Try in the save
         ' routines catches, and that ends the whole run.
         Return Decimal.Parse(value, NumberStyles.Float).ToString(CultureInfo.InvariantCulture)
@@ -55,8 +55,8 @@ Public Class frmImpDecl
         Dim refno As String = ""
         ' The range covers whole days, from 00:00:00 on the start date through 23:59:59 on the end
         ' date. A start date after the end date matches nothing in BETWEEN.
-        sDate = dtp_sDate.Value.ToString("yyyy-MM-dd 00:00:00")
-        eDate = dtp_eDate.Value.ToString("yyyy-MM-dd 23:59:59")
+        sDate = dtp_sDate.Value.ToString("yyyy-MM-dd 00:00:00", CultureInfo.InvariantCulture)
+        eDate = dtp_eDate.Value.ToString("yyyy-MM-dd 23:59:59", CultureInfo.InvariantCulture)
 
         If rbImport.Checked = True Then
             FindImport(sDate, eDate)
@@ -118,7 +118,12 @@ Public Class frmImpDecl
                 cntDet = Conn.SelectData("Select * From INV_DET Where REFNO = '" & SqlText(dr("REFNO").ToString) & "' ", "cntDDEC", SqlPaperConn)
                 If cntDet > 0 Then
                     Dim cntDEC_NO As Integer = 0
-                    cntDEC_NO = Conn.SelectData("Select * From tblINV_HDR Where INVNO = '" & SqlText(dr("INVNO").ToString) & "' and Act_TO is not null ", "cntDEC_NO", SqlConn)
+                    For Each vPart As String In Split(dr("INVNO").ToString, ",")
+                        If Trim(vPart) <> "" Then
+                            cntDEC_NO = Conn.SelectData("Select * From tblINV_HDR Where INVNO = '" & SqlText(Trim(vPart)) & "' and Act_TO is not null ", "cntDEC_NO", SqlConn)
+                            If cntDEC_NO < 1 Then Exit For
+                        End If
+                    Next
                     If cntDEC_NO < 1 Then
                         ' Same subitem layout as FindImport. The save routines read REFNO from
                         ' index 5 and DOCTYPE from index 6, so any reordering must change them
@@ -444,6 +449,8 @@ Public Class frmImpDecl
                 Next
                 MessageBox.Show("Import Data From EzyPlus Completed", "Completed")
             Catch ex As Exception
+                Conn.CloseConnection(SqlConn)
+                Conn.CloseConnection(SqlPaperConn)
                 MsgBox(ex.ToString)
             End Try
 
@@ -627,7 +634,7 @@ Public Class frmImpDecl
                                             vTHDES1 = rdr("THDES1").ToString & rdr("THDES2").ToString & rdr("THDES3").ToString
                                             ' Empty numeric source fields become "0" before
                                             ' SqlNumber. INVITEM and INVEXCH have no default, and
-                                            ' a blank value passes through SqlNumber unchanged.
+                                            ' a blank value becomes NULL in SqlNumber.
                                             If rdr("QTY").ToString = "" Then
                                                 vQTY = "0"
                                             Else
@@ -794,6 +801,8 @@ Public Class frmImpDecl
                 Next
                 MessageBox.Show("Import Data From EzyPlus Completed", "Completed")
             Catch ex As Exception
+                Conn.CloseConnection(SqlConn)
+                Conn.CloseConnection(SqlPaperConn)
                 MsgBox(ex.ToString)
             End Try
 
