@@ -212,6 +212,7 @@ Partial Public Class frmImportXML
 
             nFileNum = FreeFile()
             FileOpen(nFileNum, strfile, OpenMode.Input, OpenAccess.Read)
+            sCase = ""
             While Not EOF(nFileNum)
                 str = LineInput(nFileNum)
                 nShow = 0
@@ -231,8 +232,8 @@ Partial Public Class frmImportXML
                 End If
 
 
-                ' sCase is overwritten on every line, so its final value comes from the last line
-                ' read, normally the closing root tag.
+                ' sCase keeps the type from the last line read that names a root tag, normally the
+                ' closing root tag.
                 c = InStr(str, "CustomsImportDeclaration", CompareMethod.Text)
 
                 If c > 0 Then
@@ -241,8 +242,6 @@ Partial Public Class frmImportXML
                     c = InStr(str, "CustomsExportDeclaration", CompareMethod.Text)
                     If c > 0 Then
                         sCase = "EX"
-                    Else
-                        sCase = ""
                     End If
                 End If
 
@@ -377,7 +376,7 @@ Partial Public Class frmImportXML
 
             FileCopy(path, FileNameNew)
 
-            str_fname = str_fname.Replace(".xml", "")
+            str_fname = Replace(str_fname, ".xml", "", 1, -1, CompareMethod.Text)
 
             ' The declaration code is the text after the last underscore, e.g. "IMP_A12345.xml"
             ' gives "A12345". Without an underscore the whole name is used.

@@ -98,6 +98,13 @@ Public Class ImportXmlTests
         Assert.Equal({"EXI-" & k, "2031-04-01", "1", "PE1", "Resin"}, item.Skip(1).Take(5).ToArray())
         Assert.Equal("0.25", item(21))
 
+        ' A name in upper case and a blank last line: the declaration is still read.
+        File.WriteAllText(Path.Combine(dir, "IMP_C" & k & ".XML"), ImportDeclaration("INC-" & k) & vbCrLf)
+        Ui.Run(Sub() Ui.Ctl(Of TextBox)(frm, "txPathSource").Text = dir & "\IMP_C" & k & ".XML")
+        Ui.Click(frm, "btImport")
+        Assert.Empty(Ui.Messages)
+        Assert.Equal("INC-" & k, Assert.Single(Rows(frm, "lsDeclControl"))(1))
+
         ' An empty path does nothing.
         Ui.Run(Sub() Ui.Ctl(Of TextBox)(frm, "txPathSource").Text = "")
         Ui.Click(frm, "btImport")
