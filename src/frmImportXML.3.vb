@@ -15,13 +15,14 @@ Partial Public Class frmImportXML
         Dim DocumentType As String, ReferenceNumber As String, TaxIncentivesID As String
         strFileName = "" : Dim intItem As Integer = 0
         Dim cancelList As String = ""
-        ' These are set once for the whole folder. A file with no DocumentControl or Detail match
-        ' keeps the values read from the previous file.
+        ' These start empty and are cleared again at the start of each file, so no file keeps the
+        ' values read from the previous file.
         DocumentType = "" : TaxIncentivesID = "" : ReferenceNumber = ""
         ' "*.*" lists only files directly in strPath, not subfolders. The order in which files are
         ' returned is not guaranteed.
         FilePath = Directory.GetFiles(strPath, "*.*")
         For Each strFileName In FilePath
+            DocumentType = "" : TaxIncentivesID = "" : ReferenceNumber = ""
 
             ' checkFileT sets sCase. Only "IM" and "EX" files are read. Any other file is skipped
             ' but is still removed when the folder is deleted.
@@ -35,9 +36,8 @@ Partial Public Class frmImportXML
                 Xd.XmlResolver = Nothing
                 Xd.Load(strFileName)
                 ' This absolute XPath has no namespace manager, so it only matches a root element
-                ' without a default namespace. If it matches nothing, DocumentType keeps its
-                ' earlier value, which is "" for the first file, and the type check falls to the
-                ' warning.
+                ' without a default namespace. If it matches nothing, DocumentType stays "" and
+                ' the type check falls to the warning.
                 Xlist = Xd.SelectNodes("/CustomsImportDeclaration/DocumentControl")
                 If Xlist.Count > 0 Then
                     For Each Xitem In Xlist
@@ -55,7 +55,7 @@ Partial Public Class frmImportXML
                             Try
                                 ' The Catch absorbs the error when a Detail has no
                                 ' ImportTaxIncentivesID. TaxIncentivesID then keeps the value from
-                                ' an earlier Detail or file.
+                                ' an earlier Detail in the same file.
                                 TaxIncentivesID = Xitem.Item("ImportTaxIncentivesID").InnerText
                             Catch
 
@@ -134,8 +134,8 @@ Partial Public Class frmImportXML
                 lsDeclControl.Items.Add(wItem)
 
 
-                ' These are declared once per file, not per Detail. A Detail that lacks an element
-                ' shows the value from the previous Detail in that file rather than a blank.
+                ' These are declared once per file and cleared for each Detail, so a Detail that
+                ' lacks an element shows a blank.
                 Dim packing_num As String = "", kind_num As String = "", prod_name As String = "", prod_desc_eng As String = ""
                 Dim net_weight As String = "", net_weight_unit As String = "", qty As String = "", qty_unit As String = ""
                 Dim baht_value As String = "", case_filing As String = "", itm_detl_num As String = "", tariff_item_no As String = ""
@@ -148,6 +148,9 @@ Partial Public Class frmImportXML
                 If ShipmentDetail.Count > 0 Then
 
                     For Each Detail In ShipmentDetail
+                        prod_name = "" : prod_desc_eng = "" : net_weight = "" : net_weight_unit = "" : qty = "" : qty_unit = ""
+                        baht_value = "" : case_filing = "" : itm_detl_num = "" : tariff_item_no = ""
+                        duty = "" : vat = "" : sale_taxe = "" : other_taxe = "" : activity_no = ""
                         ' Every Detail must carry ItemNumber and ProductCode. There is no Nothing
                         ' check on either.
                         packing_num = Detail.Item("ItemNumber").InnerText : kind_num = Detail.Item("ProductCode").InnerText
@@ -350,6 +353,9 @@ Partial Public Class frmImportXML
                 ShipmentDetail = Xd.SelectNodes("/CustomsExportDeclaration/GoodsShipment/Detail")
                 If ShipmentDetail.Count > 0 Then
                     For Each Detail In ShipmentDetail
+                        prod_name = "" : prod_desc_eng = "" : net_weight = "" : net_weight_unit = "" : qty = "" : qty_unit = ""
+                        baht_value = "" : itm_detl_num = "" : tariff_item_no = "" : tariff_id_no = ""
+                        duty = "" : vat = "" : sale_taxe = "" : other_taxe = "" : activity_no = ""
                         packing_num = Detail.Item("ItemNumber").InnerText : kind_num = Detail.Item("ProductCode").InnerText
 
                         GoodsDescription = Detail.SelectNodes(".//Invoice")
