@@ -118,6 +118,7 @@ Public Class frmUpdateSDetail
 
         sStr = "Select * from tblResGoodsDetail where RefNo = '" & Replace(sReferenceNo, "'", "''") & "'"
         SqlConn = Conn.OpenConnection("")
+        Try
 
         sSQLrec = Conn.SelectDataset(sStr, "t", SqlConn)
         dt = sSQLrec.Tables("t")
@@ -131,8 +132,8 @@ Public Class frmUpdateSDetail
             Nwt = dr("NetWt").ToString
             Nwtunt = dr("NetWtUnit").ToString
             ' Dates are kept as eight-digit year-month-day text in the hidden column for the
-            ' insert. An empty InvDate makes CDate throw.
-            invdate = CDate(dr("InvDate").ToString).ToString("yyyyMMdd")
+            ' insert. An empty InvDate leaves the column empty.
+            invdate = If(dr("InvDate").ToString.Trim = "", "", CDate(dr("InvDate").ToString).ToString("yyyyMMdd"))
 
             Dim rowcnt As Integer = 0
             ' This runs on the connection opened above, once for each goods line. Lines that
@@ -153,7 +154,9 @@ Public Class frmUpdateSDetail
             End If
 
         Next
+        Finally
         Conn.CloseConnection(SqlConn)
+        End Try
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
