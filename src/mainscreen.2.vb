@@ -204,6 +204,7 @@ Partial Public Class mainscreen
             Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
@@ -364,6 +365,8 @@ Partial Public Class mainscreen
             Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            lsIMResponse.Items.Clear()
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
     Private Sub Setdata_3Detail(ByVal INVNo As String)
