@@ -8,9 +8,9 @@ Partial Public Class mainscreen
         Dim sFilter As String = ""
         If txt_sdate.Text <> "" Then
             If txt_edate.Text = "" Then
-                ' Without an end date the message shows but the date filter is skipped, and the
-                ' list below still runs with any reference or invoice filter.
+                ' Without an end date the message shows and the list is not run.
                 MsgBox("กรุณา ป้อนข้อมูล End date")
+                Exit Sub
             Else
                 If sFilter = "" Then
                     ' sFilter always starts empty, so the first condition opens with " where" and
@@ -24,8 +24,9 @@ Partial Public Class mainscreen
         Else
             If txt_edate.Text = "" Then
             Else
-                ' Same as above: only the warning shows, and the query runs without a date range.
+                ' Same as above: the warning shows and the list is not run.
                 MsgBox("กรุณา ป้อนข้อมูล Start date")
+                Exit Sub
             End If
         End If
 
