@@ -58,6 +58,7 @@ Partial Public Class mainscreen
             If Trim(Pre_carrier) = "" Then
 
                 MsgBox("ไม่พบ Mailbox ในการสร้าง Reference ตาม Company Tax : " & Trim(xtax) & " และ Branch : " & Trim(FullZero(xbranch, 6)) & " กรุณาตรวจสอบ System Configuration")
+                Conn.CloseConnection(SqlConn)
                 Exit Sub
             End If
 
@@ -255,6 +256,9 @@ Partial Public Class mainscreen
                                 End If
                             End If
                         Next
+                        If chk = False Then
+                            Throw New Exception("Insert detail is not completed")
+                        End If
 
                     End If
 
@@ -308,7 +312,11 @@ Partial Public Class mainscreen
 
 
                     Conn.CloseConnection(SqlConn)
-                    MsgBox("Process Invoice To RestrictedGoodsPermit is Completed !!!!")
+                    If chk = True Then
+                        MsgBox("Process Invoice To RestrictedGoodsPermit is Completed !!!!")
+                    Else
+                        MsgBox("Process Invoice To RestrictedGoodsPermit is Not Completed !!!!")
+                    End If
                 Else
 
                     ' add 20171226 check status reference 
@@ -316,15 +324,15 @@ Partial Public Class mainscreen
                         ' Status A or S blocks any change. Only the first matching reference row
                         ' is checked.
                         MessageBox.Show("Invoice No : " & xval & ",Reference No : " & dtb.Rows(0).Item("RefNo").ToString & " มีสถานะเป็น Accept หรือ Send ไม่สามารถ Update ได้ ", "Warnong !!!")
+                        Conn.CloseConnection(SqlConn)
                     Else
                         ' Yes rebuilds only the items under the existing RefNo. The header row,
                         ' the running number and Act_TO are left unchanged.
                         If MessageBox.Show("หน่วยงาน : " & cbGOV_inv.Text & " Invoice No : " & xval & " ถูกนำไปทำ Reference ในการส่งข้อมูลแล้ว ต้องการเปลี่ยนแปลงข้อมูล Detail หรือไม่ [Yes/No] ?", "Warning!!!", MessageBoxButtons.YesNo) = System.Windows.Forms.DialogResult.Yes Then
 
                             REFX = dtb.Rows(0).Item("RefNo").ToString
-                            ' REF is also the key the Catch block deletes by. A failure during
-                            ' this rebuild therefore removes this reference's header row along
-                            ' with its items.
+                            ' The Catch block deletes by REF only on the create path, so a
+                            ' failure during this rebuild keeps this reference's header row.
                             REF = REFX
 
                             Dim Sq As Integer = 0
@@ -429,14 +437,17 @@ Partial Public Class mainscreen
                             Next
                             Conn.CloseConnection(SqlConn)
                             MsgBox("Process Invoice To RestrictedGoodsPermit is Completed !!!!")
+                        Else
+                            Conn.CloseConnection(SqlConn)
                         End If
                     End If
                 End If
 
 
             Catch ex As Exception
-                ' On any exception, all four tables are cleared for REF. On the create path, REF
-                ' is the new number, which has not yet been written back to tblConfig.
+                ' On an exception in the create path, all four tables are cleared for REF, the
+                ' new number, which has not yet been written back to tblConfig.
+                If numrec <= 0 Then
                 strsql = "Delete From tblResGoodsControl Where RefNo = '" & Replace(REF, "'", "''") & "'"
                 Conn.Update_Insert_Delete_Data(strsql, SqlConn)
 
@@ -448,6 +459,7 @@ Partial Public Class mainscreen
 
                 strsql = "Delete From tblResGoodsProductDetail Where RefNo = '" & Replace(REF, "'", "''") & "'"
                 Conn.Update_Insert_Delete_Data(strsql, SqlConn)
+                End If
 
                 MsgBox("Process Invoice To RestrictedGoodsPermit is Not Completed !!!!")
                 Conn.CloseConnection(SqlConn)
