@@ -293,7 +293,11 @@ Partial Public Class mainscreen
                                 str44 = ""
 
                                 str24 = dr2.Item("INVCURR").ToString
-                                strU28 = dr2.Item("INVEXCH").ToString
+                                If dr2.Item("INVEXCH").ToString = "" Then
+                                    strU28 = "0"
+                                Else
+                                    strU28 = dr2.Item("INVEXCH").ToString
+                                End If
 
                                 strU16 = dr2.Item("BRAND").ToString
 
@@ -419,6 +423,7 @@ Partial Public Class mainscreen
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
             Conn.CloseConnection(SqlPaperConn)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
