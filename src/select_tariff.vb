@@ -87,6 +87,7 @@ Public Class select_tariff
 
         Catch ex As Exception
             EzyConn.CloseConnection(SqlConn)
+            MsgBox("Search failed: " & ex.Message)
         End Try
 
     End Sub
