@@ -445,7 +445,7 @@ Public Class Config
 
         If cbTaxNo.Text <> "" Then
             ' Returns early when the selection carries no bound value.
-            If IsDBNull(cbTaxNo.SelectedValue) = True Or cbTaxNo.SelectedValue.ToString = Nothing Then
+            If cbTaxNo.SelectedValue Is Nothing OrElse IsDBNull(cbTaxNo.SelectedValue) = True OrElse cbTaxNo.SelectedValue.ToString = Nothing Then
                 Exit Sub
             End If
 

@@ -799,7 +799,7 @@ Public Class Master_Product
         Dim ds As New DataSet
         Dim dt As New DataTable
         If txt_taxno.Text <> "" Then
-            If IsDBNull(txt_taxno.SelectedValue) Or txt_taxno.SelectedValue.ToString = Nothing Then
+            If txt_taxno.SelectedValue Is Nothing OrElse IsDBNull(txt_taxno.SelectedValue) OrElse txt_taxno.SelectedValue.ToString = Nothing Then
             Else
                 str_sql = " Select *  from tblCustomer Where Company_tax_no = '" & txt_taxno.SelectedValue.ToString.Replace("'", "''") & "'"
                 SqlConn = Conn.OpenConnection("")
