@@ -897,7 +897,8 @@ Public Class Import_Detail
             ReleaseComObject(xlWorkBook)
             xlWorkBook = Nothing
 
-            closeExcel()
+            xlApp.Quit()
+            ReleaseComObject(xlApp)
 
             Thread.CurrentThread.CurrentCulture = language
         Catch ex As Exception
@@ -909,8 +910,10 @@ Public Class Import_Detail
             ReleaseComObject(xlWorkBook)
             xlWorkBook = Nothing
 
-            closeExcel()
+            xlApp.Quit()
+            ReleaseComObject(xlApp)
             Thread.CurrentThread.CurrentCulture = language
+            MsgBox("Read Excel File Failed : " & ex.Message)
         End Try
     End Sub
 

@@ -525,17 +525,23 @@ Public Class Import_Product
             ' oBooks through ByRef.
             ReleaseComObject(oBooks)
             oBooks = Nothing
-            closeExcel()
+            oExcel.Quit()
+            ReleaseComObject(oExcel)
             System.Threading.Thread.CurrentThread.CurrentCulture = myCI
 
 
         Catch ex As Exception
 
-            ' A failure in any row stops the read silently. Items already added stay in the list
-            ' and can still be saved.
+            ' A failure in any row stops the read with a message. Items already added stay in the
+            ' list and can still be saved.
             Conn.CloseConnection(SqlPaperConn)
             Conn.CloseConnection(SqlConn)
+            If oBooks IsNot Nothing Then oBooks.Close()
+            ReleaseComObject(oBooks)
+            oExcel.Quit()
+            ReleaseComObject(oExcel)
             System.Threading.Thread.CurrentThread.CurrentCulture = myCI
+            MsgBox("Read Excel File Failed : " & ex.Message)
 
         End Try
     End Sub
