@@ -307,8 +307,9 @@ Public Class Frm_TransReport
             ReportPath = txPath.Text & "\"
 
         End If
-        ' Collapses the doubled backslash left when the chosen folder already ends with one.
-        ReportPath = ReportPath.Replace("\\", "\")
+        ' Collapses the doubled backslash left when the chosen folder already ends with one,
+        ' keeping the leading pair of a network path.
+        ReportPath = Microsoft.VisualBasic.Left(ReportPath, 1) & Microsoft.VisualBasic.Mid(ReportPath, 2).Replace("\\", "\")
         If Not System.IO.Directory.Exists(ReportPath) Then
             MkDir(ReportPath)
         End If
@@ -424,6 +425,8 @@ Public Class Frm_TransReport
             Conn.CloseConnection(sqlConn)
         Catch ex As Exception
             Conn.CloseConnection(sqlConn)
+            MsgBox("Export Excel Report to Path : " & ReportPath & " Failed")
+            Exit Sub
         End Try
 
         excelapp = New Microsoft.Office.Interop.Excel.ApplicationClass
@@ -465,6 +468,19 @@ Public Class Frm_TransReport
             MsgBox("Export Excel Report to Path : " & ReportPath & " Completed")
         Catch ex As Exception
             Thread.CurrentThread.CurrentCulture = Culture
+            Try
+                If excelbook IsNot Nothing Then excelbook.Close(False)
+            Catch ex2 As Exception
+            End Try
+            Try
+                If excelapp IsNot Nothing Then
+                    excelapp.Quit()
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(excelapp)
+                End If
+            Catch ex3 As Exception
+            End Try
+            excelbook = Nothing
+            excelapp = Nothing
             MsgBox("Export Excel Report to Path : " & ReportPath & " Failed")
         End Try
     End Sub
