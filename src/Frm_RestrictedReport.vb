@@ -507,6 +507,19 @@ Public Class Frm_RestrictedReport
             MsgBox("Export Excel Report to Path : " & modGParam.ReportPath & " Completed")
         Catch ex As Exception
             System.Threading.Thread.CurrentThread.CurrentCulture = SaveCultureInfo
+            Try
+                If objBookExcel IsNot Nothing Then objBookExcel.Close(False)
+            Catch ex2 As Exception
+            End Try
+            Try
+                If objAppExcel IsNot Nothing Then
+                    objAppExcel.Quit()
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(objAppExcel)
+                End If
+            Catch ex3 As Exception
+            End Try
+            objBookExcel = Nothing
+            objAppExcel = Nothing
             MsgBox("Export Excel Report to Path : " & modGParam.ReportPath & " Failed")
         End Try
 
