@@ -61,7 +61,7 @@ Namespace Shell32
 
 End Namespace
 
-' frmImportXML.4.vb has "Imports Interop.Shell32" (Interop.Shell32 is the interop assembly's name on
+' frmImportXML.ReadDeclaration.vb has "Imports Interop.Shell32" (Interop.Shell32 is the interop assembly's name on
 ' Windows). Without this namespace that line binds to the Friend class Interop of System.dll and fails.
 Namespace Interop.Shell32
     Friend Module Placeholder
