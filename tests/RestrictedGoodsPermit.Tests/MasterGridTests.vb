@@ -1,7 +1,7 @@
 Imports RestrictedGoodsPermit
 
 ''' <summary>
-''' The master grid screens (issue 11): list a table in a DataGridView, add, change and delete rows,
+''' The master grid screens: list a table in a DataGridView, add, change and delete rows,
 ''' Save through SqlCommandBuilder, Close back to mainscreen.
 ''' </summary>
 Public Class MasterGridTests

@@ -2,7 +2,7 @@ Imports System.IO
 Imports RestrictedGoodsPermit
 
 ''' <summary>
-''' The master-data imports from the reference files (issue 6): from a chosen file, or downloaded
+''' The master-data imports from the reference files: from a chosen file, or downloaded
 ''' from sURL (the file server stand-in serving $RGP_DATA/files) when none is chosen.
 ''' </summary>
 Public Class MasterImportTests
@@ -37,7 +37,7 @@ Public Class MasterImportTests
     Private Shared Function GridCodes(ByVal frm As Form) As List(Of String)
         Return Ui.Run(Function()
                           Dim g = frm.Controls.Cast(Of Control)().SelectMany(Function(c) c.Controls.Cast(Of Control)().Concat({c})).OfType(Of DataGridView)().First()
-                          Return g.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow AndAlso Not IsDBNull(r.Cells(0).Value)).Select(Function(r) CStr(r.Cells(0).Value)).ToList() ' not the empty row Mono leaves on the new-row line (issue 20)
+                          Return g.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow AndAlso Not IsDBNull(r.Cells(0).Value)).Select(Function(r) CStr(r.Cells(0).Value)).ToList() ' not the empty row Mono leaves on the new-row line
                       End Function)
     End Function
 
