@@ -172,8 +172,8 @@ Public Class frmUpdateSDetail
                 Dim sqlStr As String = ""
                 Dim ItemNo As String = ""
                 Dim ProductID As String = ""
-                Dim ManDate As String = ""
-                Dim MFC As String = ""
+                Dim NetWtUnit As String = ""
+                Dim NetWt As String = ""
                 Dim Qty As String = ""
                 Dim QtyUnt As String = ""
                 Dim invdate As String = ""
@@ -188,8 +188,8 @@ Public Class frmUpdateSDetail
                     ' SubItems 5 and 6 are the Net Weight and Net Weight Unit columns, so the net
                     ' weight goes into Measurement and its unit into MeasurementUnit. The indexes
                     ' follow the order of AnyData in SetGrid.
-                    MFC = lsUpdate.Items(i).SubItems(5).Text
-                    ManDate = lsUpdate.Items(i).SubItems(6).Text
+                    NetWt = lsUpdate.Items(i).SubItems(5).Text
+                    NetWtUnit = lsUpdate.Items(i).SubItems(6).Text
                     invdate = lsUpdate.Items(i).SubItems(7).Text
 
                     ' A connection is opened and closed for each ticked line, not once for the
@@ -208,8 +208,8 @@ Public Class frmUpdateSDetail
                         cmdIns.Parameters.AddWithValue("@RefNo", If(sReferenceNo, ""))
                         cmdIns.Parameters.AddWithValue("@ItemNo", ItemNo)
                         cmdIns.Parameters.AddWithValue("@InvDate", invdate)
-                        cmdIns.Parameters.AddWithValue("@Measurement", MFC)
-                        cmdIns.Parameters.AddWithValue("@MeasurementUnit", ManDate)
+                        cmdIns.Parameters.AddWithValue("@Measurement", NetWt)
+                        cmdIns.Parameters.AddWithValue("@MeasurementUnit", NetWtUnit)
                         cmdIns.Parameters.AddWithValue("@Qty", Qty)
                         cmdIns.Parameters.AddWithValue("@QtyUnit", QtyUnt)
                         cmdIns.ExecuteNonQuery()

@@ -150,14 +150,14 @@ Partial Public Class mainscreen
                                 ' Sub-item 2 is the invoice item number, matched unquoted against
                                 ' INVITEM, so it goes through ToSqlNumber. Sub-item 9 is stored as
                                 ' ProductID and also selects licences and measurements.
-                                REFX = lstEXDecDetail.Items(it).SubItems(2).Text
+                                xitem = lstEXDecDetail.Items(it).SubItems(2).Text
                                 xroute = lstEXDecDetail.Items(it).SubItems(9).Text
                                 strsql = "Insert INTO tblResGoodsDetail([RefNo],[ItemNo],[InvNo],[InvDate],[InvItem],[DescTH],[DescEN],[BrandName],[TariffCode],[StatisticalCode],[Qty],[QtyUnit],[NetWt],[NetWtUnit]"
                                 strsql = strsql & ",[PackNo],[PackUnit],[Origin],[Purchase],[InvAmtForeign],[Currency],[ExchangeRate],[InvAmtBaht],[Status],[LastUser],[LastUpdate],ProductID,Characteristic,GOVCode) "
 
                                 strsql = strsql & " Select '" & Replace(REF, "'", "''") & "'," & Sq.ToString & ",INVNO,INVDATE,INVITEM,THDESC,ENDESC,BRAND,TARCL,TARST,QTY,QTYU,WEIGHT,WEIGHTU"
                                 strsql = strsql & ",NUMPKG,UNITPKG,ORICTRY,PURCTY,AMTF,INVCURR,INVEXCH,AMTB,'N','" & Replace(Trim(sLoginUser), "'", "''") & "','" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "','" & Replace(xroute, "'", "''") & "',Characteristic,'" & Replace(Trim(cbGOV_inv.Text), "'", "''") & "' "
-                                strsql = strsql & " from tblINV_DET Where INVNO = '" & Replace(xval, "'", "''") & "' and INVITEM = " & ToSqlNumber(REFX)
+                                strsql = strsql & " from tblINV_DET Where INVNO = '" & Replace(xval, "'", "''") & "' and INVITEM = " & ToSqlNumber(xitem)
 
                                 chk = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
 
