@@ -116,15 +116,15 @@ Public Class Import_Autherity
 
         Dim strRunFileNo As String = ""
         Dim str_namewebexists As String = ""
-        Dim colImportItemName, colImportItemWeb, strChk_Stamp As Integer
-        Dim str_namewebonline, SHPRemark As String
+        Dim colCompanyTaxNo, colLicenseIssue, colLicenseNo As Integer
+        Dim str_licenseissue, str_licenseno As String
 
         Dim xOpen As New Excel.Application
         Dim str_itemwebname As String = ""
         Dim exUsedRange As Excel.Range
         Dim oSheet As Excel.Worksheet
         Dim oBook As Excel.Workbook
-        Dim str_prdid As String
+        Dim str_taxno As String
         Dim cInvTypeSend As String = "H"
 
         Dim objCI As System.Globalization.CultureInfo
@@ -154,45 +154,45 @@ Public Class Import_Autherity
                         strnamefromdisplay = exUsedRange.Text
                         Select Case UCase(Trim(strnamefromdisplay))
                             Case "COMPANY TAX NO", "COMPANY_TAX_NO", "COMPANYTAXNO"
-                                colImportItemName = j
+                                colCompanyTaxNo = j
                             Case "LICENSE ISSUE", "LICENSE_ISSUE", "LICENSEISSUE"
-                                colImportItemWeb = j
+                                colLicenseIssue = j
                             Case "LICENSE NO", "LICENSE_NO", "LICENSENO"
-                                strChk_Stamp = j
+                                colLicenseNo = j
                         End Select
                     Next
                 Else
 
-                    If colImportItemName = 0 Then
-                        str_prdid = ""
+                    If colCompanyTaxNo = 0 Then
+                        str_taxno = ""
                     Else
-                        exUsedRange = oSheet.Cells(i, colImportItemName)
-                        str_prdid = Trim(exUsedRange.Text)
+                        exUsedRange = oSheet.Cells(i, colCompanyTaxNo)
+                        str_taxno = Trim(exUsedRange.Text)
                     End If
 
-                    If colImportItemWeb = 0 Then
-                        str_namewebonline = ""
+                    If colLicenseIssue = 0 Then
+                        str_licenseissue = ""
                     Else
-                        exUsedRange = oSheet.Cells(i, colImportItemWeb)
-                        str_namewebonline = Trim(exUsedRange.Text)
+                        exUsedRange = oSheet.Cells(i, colLicenseIssue)
+                        str_licenseissue = Trim(exUsedRange.Text)
                     End If
 
-                    If strChk_Stamp = 0 Then
-                        SHPRemark = ""
+                    If colLicenseNo = 0 Then
+                        str_licenseno = ""
                     Else
-                        exUsedRange = oSheet.Cells(i, strChk_Stamp)
-                        SHPRemark = Trim(exUsedRange.Text)
+                        exUsedRange = oSheet.Cells(i, colLicenseNo)
+                        str_licenseno = Trim(exUsedRange.Text)
                     End If
 
                     ' A 12-character issuer tax ID gets a leading zero so it has 13 characters
                     ' before the lookup, e.g. "123456789012" becomes "0123456789012"; other
                     ' lengths pass unchanged.
-                    If Len(Trim(str_namewebonline)) = 12 Then
-                        str_namewebonline = "0" & str_namewebonline
+                    If Len(Trim(str_licenseissue)) = 12 Then
+                        str_licenseissue = "0" & str_licenseissue
                     End If
 
                     strvalue = ""
-                    Dim strChkTax As String = "select * from tblGOVTax where TaxID = '" & Replace(Trim(str_namewebonline), "'", "''") & "' "
+                    Dim strChkTax As String = "select * from tblGOVTax where TaxID = '" & Replace(Trim(str_licenseissue), "'", "''") & "' "
                     SqlConn = Conn.OpenConnection("")
                     ds = Conn.SelectDataset(strChkTax, "tblGOVTax", SqlConn)
                     dt = ds.Tables("tblGOVTax")
@@ -203,12 +203,12 @@ Public Class Import_Autherity
 
                     ' Rows with no company tax number are not added to the list and so are never
                     ' saved.
-                    If str_prdid = "" Then
+                    If str_taxno = "" Then
                     Else
                         ' The order must match the HeadAllTab columns, because btn_save_Click
                         ' reads SubItems 1 to 4 by position. The agency name from tblGOVTax goes
                         ' into the Gov Code column.
-                        AnyData = New String() {"", strvalue, str_prdid, str_namewebonline, SHPRemark}
+                        AnyData = New String() {"", strvalue, str_taxno, str_licenseissue, str_licenseno}
                         wItem = New ListViewItem(AnyData)
                         lst_Customer.Items.Add(wItem)
                     End If
