@@ -252,25 +252,6 @@ Public Class Import_Autherity
             Reference = Nothing
         End Try
     End Sub
-    Private Function closeExcel() As Short
-
-        closeExcel = 0
-        Dim objProcess As System.Diagnostics.Process
-        Dim arrProcess() As System.Diagnostics.Process
-
-        ' This kills every process named Excel on the machine, including workbooks the user has
-        ' open elsewhere. The return value is the number of processes killed.
-        arrProcess = System.Diagnostics.Process.GetProcessesByName("Excel")
-        For Each objProcess In arrProcess
-            Try
-                objProcess.Kill()
-                closeExcel = closeExcel + 1
-            Catch exp As Exception
-                MsgBox("exception : " & exp.ToString)
-            End Try
-        Next
-
-    End Function
 
     Private Sub Master_Customer_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call Me.HeadAllTab()

@@ -929,26 +929,6 @@ Public Class Import_Detail
         End Try
     End Sub
 
-    Private Function closeExcel() As Short
-
-        'kills all running instances of Excel.exe in process
-        Dim proc As Process
-        Dim returnvalue As Short
-        returnvalue = 0
-        For Each proc In Process.GetProcessesByName("Excel")
-
-            Try
-                proc.Kill()
-                returnvalue = returnvalue + 1
-            Catch ex As Exception
-                MsgBox("exception : " & ex.ToString)
-            End Try
-        Next
-
-        Return returnvalue
-
-    End Function
-
     Private Sub Master_Customer_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         lst_Customer.Items.Clear()
         HeadAllTab()

@@ -574,26 +574,6 @@ Public Class Import_Product
             Reference = Nothing
         End Try
     End Sub
-    Private Function closeExcel() As Int16
-        Dim p As System.Diagnostics.Process
-
-        Dim c As Int16 = 0
-        Dim ExcelProcess As Process() = System.Diagnostics.Process.GetProcessesByName("Excel")
-
-        For Each p In ExcelProcess
-            Try
-
-                p.Kill()
-                c += 1
-
-            Catch ex As Exception
-                MsgBox("exception : " & ex.ToString)
-            End Try
-        Next
-
-        Return c
-
-    End Function
 
     ''' <summary>
     ''' Headers must exist before ReadXLS adds items, otherwise the list has no columns to show.

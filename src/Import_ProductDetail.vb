@@ -419,21 +419,6 @@ Public Class Import_ProductDetail
         End Try
     End Sub
 
-    Private Function closeExcel() As Short
-        closeExcel = 0
-        Dim ProcessObj As Process
-        Dim ProcessList() As Process
-        ProcessList = Process.GetProcessesByName("Excel")
-        For Each ProcessObj In ProcessList
-            Try
-                ProcessObj.Kill()
-                closeExcel = closeExcel + 1
-            Catch ex As Exception
-                MsgBox("exception : " & ex.ToString)
-            End Try
-        Next
-    End Function
-
 #End Region
 
     Private Sub Master_Customer_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
