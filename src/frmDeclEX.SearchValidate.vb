@@ -434,32 +434,32 @@ Partial Public Class frmDeclEX
                                 str_qty = cRow("Qty").ToString
                                 str_unit = cRow("QtyUnit").ToString
 
-                            Try
-                                ' CDec throws on empty or non-numeric text. Both cases get the
-                                ' same "must be greater than 0" message as a value of 0 or less.
-                                ' For example, "", "abc" and "-1" are all reported.
-                                If CDec(str_measurement) <= 0 Then
+                                Try
+                                    ' CDec throws on empty or non-numeric text. Both cases get the
+                                    ' same "must be greater than 0" message as a value of 0 or less.
+                                    ' For example, "", "abc" and "-1" are all reported.
+                                    If CDec(str_measurement) <= 0 Then
+                                        str_err = str_err & "ข้อมูล Measurement ที่ Item : " & iRow("ItemNo").ToString & " Lot ลำดับที่ : " & str_seqsort & " ต้องมีค่ามากกว่า 0" & vbNewLine
+                                    End If
+                                Catch ex As Exception
                                     str_err = str_err & "ข้อมูล Measurement ที่ Item : " & iRow("ItemNo").ToString & " Lot ลำดับที่ : " & str_seqsort & " ต้องมีค่ามากกว่า 0" & vbNewLine
+                                End Try
+
+                                If Trim(str_unitmea) = "" Then
+                                    str_err = str_err & "ข้อมูล Measurement Unit ที่ Item : " & iRow("ItemNo").ToString & " Lot ลำดับที่ : " & str_seqsort & " ต้องไม่เป็นค่าว่าง " & vbNewLine
                                 End If
-                            Catch ex As Exception
-                                str_err = str_err & "ข้อมูล Measurement ที่ Item : " & iRow("ItemNo").ToString & " Lot ลำดับที่ : " & str_seqsort & " ต้องมีค่ามากกว่า 0" & vbNewLine
-                            End Try
 
-                            If Trim(str_unitmea) = "" Then
-                                str_err = str_err & "ข้อมูล Measurement Unit ที่ Item : " & iRow("ItemNo").ToString & " Lot ลำดับที่ : " & str_seqsort & " ต้องไม่เป็นค่าว่าง " & vbNewLine
-                            End If
-
-                            Try
-                                If CDec(str_qty) <= 0 Then
+                                Try
+                                    If CDec(str_qty) <= 0 Then
+                                        str_err = str_err & "ข้อมูล Qty ที่ Item : " & iRow("ItemNo").ToString & " Lot ลำดับที่ : " & str_seqsort & " ต้องมีค่ามากกว่า 0" & vbNewLine
+                                    End If
+                                Catch ex As Exception
                                     str_err = str_err & "ข้อมูล Qty ที่ Item : " & iRow("ItemNo").ToString & " Lot ลำดับที่ : " & str_seqsort & " ต้องมีค่ามากกว่า 0" & vbNewLine
-                                End If
-                            Catch ex As Exception
-                                str_err = str_err & "ข้อมูล Qty ที่ Item : " & iRow("ItemNo").ToString & " Lot ลำดับที่ : " & str_seqsort & " ต้องมีค่ามากกว่า 0" & vbNewLine
-                            End Try
+                                End Try
 
-                            If Trim(str_unit) = "" Then
-                                str_err = str_err & "ข้อมูล Qty Unit ที่ Item : " & iRow("ItemNo").ToString & " Lot ลำดับที่ : " & str_seqsort & " ต้องไม่เป็นค่าว่าง " & vbNewLine
-                            End If
+                                If Trim(str_unit) = "" Then
+                                    str_err = str_err & "ข้อมูล Qty Unit ที่ Item : " & iRow("ItemNo").ToString & " Lot ลำดับที่ : " & str_seqsort & " ต้องไม่เป็นค่าว่าง " & vbNewLine
+                                End If
                             Next
 
                         Else

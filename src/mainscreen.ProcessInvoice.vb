@@ -448,17 +448,17 @@ Partial Public Class mainscreen
                 ' On an exception in the create path, all four tables are cleared for REF, the
                 ' new number, which has not yet been written back to tblConfig.
                 If numrec <= 0 Then
-                strsql = "Delete From tblResGoodsControl Where RefNo = '" & Replace(REF, "'", "''") & "'"
-                Conn.Update_Insert_Delete_Data(strsql, SqlConn)
+                    strsql = "Delete From tblResGoodsControl Where RefNo = '" & Replace(REF, "'", "''") & "'"
+                    Conn.Update_Insert_Delete_Data(strsql, SqlConn)
 
-                strsql = "Delete From tblResGoodsDetail Where RefNo = '" & Replace(REF, "'", "''") & "'"
-                Conn.Update_Insert_Delete_Data(strsql, SqlConn)
+                    strsql = "Delete From tblResGoodsDetail Where RefNo = '" & Replace(REF, "'", "''") & "'"
+                    Conn.Update_Insert_Delete_Data(strsql, SqlConn)
 
-                strsql = "Delete From tblResGoodsAuthority Where RefNo = '" & Replace(REF, "'", "''") & "'"
-                Conn.Update_Insert_Delete_Data(strsql, SqlConn)
+                    strsql = "Delete From tblResGoodsAuthority Where RefNo = '" & Replace(REF, "'", "''") & "'"
+                    Conn.Update_Insert_Delete_Data(strsql, SqlConn)
 
-                strsql = "Delete From tblResGoodsProductDetail Where RefNo = '" & Replace(REF, "'", "''") & "'"
-                Conn.Update_Insert_Delete_Data(strsql, SqlConn)
+                    strsql = "Delete From tblResGoodsProductDetail Where RefNo = '" & Replace(REF, "'", "''") & "'"
+                    Conn.Update_Insert_Delete_Data(strsql, SqlConn)
                 End If
 
                 MsgBox("Process Invoice To RestrictedGoodsPermit is Not Completed !!!!")
