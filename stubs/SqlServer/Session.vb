@@ -15,7 +15,7 @@ Public Class Session
     Private ReadOnly tds As TdsStream
     Private db As Db
     Private conn As SqliteConnection
-    Private fmtOnly, browse As Boolean
+    Private fmtOnly, browse, inTransaction As Boolean
 
     Public Sub New(c As TcpClient)
         client = c
@@ -28,7 +28,10 @@ Public Class Session
                 Dim type As Byte
                 Dim msg As Byte() = tds.Read(type)
                 If msg Is Nothing Then Exit Do
-                If (tds.Status And 8) <> 0 Then fmtOnly = False : browse = False   ' pooled connection reset
+                If (tds.Status And 8) <> 0 Then   ' pooled connection reset: a transaction left open is rolled back
+                    fmtOnly = False : browse = False
+                    If inTransaction Then Transaction(8, New TdsWriter())
+                End If
                 Dim w As New TdsWriter()
                 Select Case type
                     Case &H12 : PreLogin(w)
@@ -36,6 +39,7 @@ Public Class Session
                     Case &H1 : Batch(msg, w)
                     Case &H3 : Rpc(msg, w)
                     Case &H6 : w.Done(&HFD, TdsWriter.DONE_ATTN, 0, 0)
+                    Case &HE : Dim r As New TdsReader(msg) : r.SkipAllHeaders() : Transaction(r.U16(), w)
                     Case Else : w.Done(&HFD, 0, 0, 0)
                 End Select
                 tds.Send(4, w.Buf.ToArray())
@@ -129,6 +133,22 @@ Public Class Session
         Dim failed As Boolean = Execute(CStr(values(0)), ps, w, &HFF)
         w.U8(&H79) : w.I32(0)
         w.Done(&HFE, If(failed, TdsWriter.DONE_ERROR, 0), 0, 0)
+    End Sub
+
+    ' A transaction manager request (5 begin, 7 commit, 8 rollback: SqlConnection.BeginTransaction,
+    ' SqlTransaction.Commit and Rollback) runs on the SQLite connection and answers with the ENVCHANGE
+    ' that names the transaction (8 begin, 9 commit, 10 rollback).
+    Private Sub Transaction(request As Integer, w As TdsWriter)
+        SyncLock db.Lock
+            NonQuery(If(request = 5, "BEGIN", If(request = 7, "COMMIT", "ROLLBACK")), New Dictionary(Of String, Param)())
+        End SyncLock
+        inTransaction = (request = 5)
+        Dim id As Byte() = BitConverter.GetBytes(1L)
+        w.Token(&HE3, Sub(t)
+                          t.U8(If(request = 5, 8, If(request = 7, 9, 10)))
+                          If request = 5 Then t.U8(8) : t.Bytes(id) : t.U8(0) Else t.U8(0) : t.U8(8) : t.Bytes(id)
+                      End Sub)
+        w.Done(&HFD, 0, 0, 0)
     End Sub
 
     ' Runs the statements of a batch and writes their results; True when one failed. A key, NULL or length
