@@ -13,13 +13,12 @@ Public Class FrmUser
     Private Sub Setdata()
         Dim strId As String
         Dim UserName As String
-        Dim Password As String
         Dim Name As String
         Dim Role As String
         Dim Pass As String
         Try
             SqlConn = Conn.OpenConnection("")
-            strId = "" : UserName = "" : Password = "" : Pass = "" : Name = "" : Role = ""
+            strId = "" : UserName = "" : Pass = "" : Name = "" : Role = ""
             sSQLrec = Conn.SelectDataset(StrSql, "tblControl", SqlConn)
             dt = sSQLrec.Tables("tblControl")
             lst_user.Items.Clear()
@@ -30,12 +29,8 @@ Public Class FrmUser
                 Catch ex As Exception
                     UserName = dr.Item("_UserName").ToString
                 End Try
+                ' Only a hash of the password is stored, and it is not read back into the list.
                 Pass = "****"
-                Try
-                    Password = dr.Item("Password").ToString
-                Catch ex As Exception
-                    Password = dr.Item("_Password").ToString
-                End Try
                 Name = dr.Item("name").ToString
                 Role = dr.Item("role").ToString
                 If Role = "A" Then
@@ -45,7 +40,7 @@ Public Class FrmUser
                 ElseIf Role = "N" Then
                     Role = "user Non Authority"
                 End If
-                AnyData = New String() {strId, UserName, Pass, Name, Role, Password}
+                AnyData = New String() {strId, UserName, Pass, Name, Role}
                 wItem = New ListViewItem(AnyData)
                 lst_user.Items.Add(wItem)
             Next
@@ -69,6 +64,20 @@ Public Class FrmUser
         ClearData()
     End Sub
 
+    ''' <summary>
+    ''' A salted PBKDF2 (HMAC-SHA256) hash of the password, stored as Base64 "salt:hash" in the
+    ''' 50 characters of tblUser.Password.
+    ''' </summary>
+    Private Function HashPassword(ByVal password As String) As String
+        Dim salt(15) As Byte
+        Using rng As New Security.Cryptography.RNGCryptoServiceProvider()
+            rng.GetBytes(salt)
+        End Using
+        Using kdf As New Security.Cryptography.Rfc2898DeriveBytes(password, salt, 100000, Security.Cryptography.HashAlgorithmName.SHA256)
+            Return Convert.ToBase64String(salt) & ":" & Convert.ToBase64String(kdf.GetBytes(16))
+        End Using
+    End Function
+
     Private Sub btn_save_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_save.Click
         Dim StrSql As String = ""
         Dim STR_Role As String = ""
@@ -85,11 +94,13 @@ Public Class FrmUser
             SqlConn = Conn.OpenConnection("")
             If Trim(txt_id.Text) = "" Then
                 StrSql = "Insert Into tblUser(UserName,Password,Name,role) "
-                StrSql = StrSql & "Values('" & Replace(txt_user.Text, "'", "''") & "','" & Replace(txt_password.Text, "'", "''") & "',"
+                StrSql = StrSql & "Values('" & Replace(txt_user.Text, "'", "''") & "','" & HashPassword(txt_password.Text) & "',"
                 StrSql = StrSql & "'" & Replace(txt_name.Text, "'", "''") & "','" & STR_Role & "')"
                 Result = Conn.Update_Insert_Delete_Data(StrSql, SqlConn)
             Else
-                StrSql = "Update tblUser set UserName = '" & Replace(txt_user.Text, "'", "''") & "',Password = '" & Replace(txt_password.Text, "'", "''") & "'"
+                ' A blank password box keeps the stored password.
+                StrSql = "Update tblUser set UserName = '" & Replace(txt_user.Text, "'", "''") & "'"
+                If txt_password.Text <> "" Then StrSql = StrSql & ",Password = '" & HashPassword(txt_password.Text) & "'"
                 StrSql = StrSql & ",Name = '" & Replace(txt_name.Text, "'", "''") & "',role = '" & STR_Role & "' "
                 StrSql = StrSql & "Where id = " & CLng(txt_id.Text) & ""
                 Result = Conn.Update_Insert_Delete_Data(StrSql, SqlConn)
@@ -111,7 +122,7 @@ Public Class FrmUser
     Private Sub lst_user_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lst_user.Click
         txt_id.Text = lst_user.SelectedItems.Item(0).SubItems(0).Text
         txt_user.Text = lst_user.SelectedItems.Item(0).SubItems(1).Text
-        txt_password.Text = lst_user.SelectedItems.Item(0).SubItems(5).Text
+        txt_password.Text = ""
         txt_name.Text = lst_user.SelectedItems.Item(0).SubItems(3).Text
         cb_role.Text = lst_user.SelectedItems.Item(0).SubItems(4).Text
     End Sub

@@ -134,6 +134,14 @@ Public Class ConfigTests
         Ui.Run(Sub() frm.Close())
     End Sub
 
+    Private Shared Function PasswordIs(ByVal stored As String, ByVal password As String) As Boolean
+        Dim parts = stored.Split(":"c)
+        If parts.Length <> 2 Then Return False
+        Using kdf As New Security.Cryptography.Rfc2898DeriveBytes(password, Convert.FromBase64String(parts(0)), 100000, Security.Cryptography.HashAlgorithmName.SHA256)
+            Return Convert.ToBase64String(kdf.GetBytes(16)) = parts(1)
+        End Using
+    End Function
+
     <Fact>
     Public Sub FrmUserAddsUpdatesAndDeletesAUser()
         Dim user = "U" & Stamp()
@@ -145,14 +153,19 @@ Public Class ConfigTests
         Ui.Click(frm, "btn_save")
         Assert.Equal({"Update Success"}, Ui.Messages)
         Dim row = Ui.Db("select * from tblUser where UserName = '" & user & "'").Rows.Cast(Of DataRow).Single()
-        Assert.Equal({"pw1", "Name One", "U"}, {row("Password").ToString(), row("Name").ToString(), row("role").ToString()})
+        ' Only a salted hash of the password is stored.
+        Dim stored = row("Password").ToString()
+        Assert.True(PasswordIs(stored, "pw1"))
+        Assert.Equal({"Name One", "U"}, {row("Name").ToString(), row("role").ToString()})
         Assert.Contains(user, Column(list, 1))
 
+        ' Picked, the user shows a blank password box, and saved so the stored password stays.
         Ui.Run(Sub() PickRow(list, 1, user))
+        Assert.Equal("", Ui.Run(Function() Ui.Ctl(Of TextBox)(frm, "txt_password").Text))
         Ui.SetText(frm, New Dictionary(Of String, String) From {{"txt_name", "Name Two"}, {"cb_role", "admin"}})
         Ui.Click(frm, "btn_save")
         row = Ui.Db("select * from tblUser where UserName = '" & user & "'").Rows.Cast(Of DataRow).Single()
-        Assert.Equal({"pw1", "Name Two", "A"}, {row("Password").ToString(), row("Name").ToString(), row("role").ToString()})
+        Assert.Equal({stored, "Name Two", "A"}, {row("Password").ToString(), row("Name").ToString(), row("role").ToString()})
 
         Ui.ClearMessages()
         Ui.Run(Sub() PickRow(list, 1, user))
