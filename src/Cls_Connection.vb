@@ -45,12 +45,13 @@ Public Class Cls_connection
 
     End Sub
 
-    Public Function Update_Insert_Delete_Data(ByVal StrSql As String, ByVal Conn As SqlClient.SqlConnection) As Boolean
+    Public Function Update_Insert_Delete_Data(ByVal StrSql As String, ByVal Conn As SqlClient.SqlConnection, Optional ByVal Trans As SqlTransaction = Nothing) As Boolean
 
         Dim Cmd As SqlClient.SqlCommand
         Dim ErrLast As Integer
         Cmd = New SqlCommand()
         Cmd.Connection = Conn
+        Cmd.Transaction = Trans
         Cmd.CommandText = StrSql
         ErrLast = Cmd.ExecuteNonQuery()
         ' Only at least one affected row gives True. A statement matching no rows gives False, and

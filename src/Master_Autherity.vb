@@ -228,7 +228,7 @@ Public Class Master_Autherity
         changes = sSQLrec.GetChanges()
         If Not changes Is Nothing Then
             Try
-                sSQLda.Update(changes.Tables("tblGOVTax"))
+                sSQLda.Update(sSQLrec.Tables("tblGOVTax"))
                 MessageBox.Show("Update Success", "RestrictedGoodsPermit")
             Catch dbEx As SqlException
                 Dim errStr As String = ""
@@ -245,9 +245,10 @@ Public Class Master_Autherity
                 End If
                 MessageBox.Show(errStr, "RestrictedGoodsPermit")
                 Conn.CloseConnection(SqlConn)
+                Exit Sub
             End Try
         End If
-        ' The reload also runs after a failed save, so rejected edits are dropped from the grid.
+        ' A failed save returns above, so rejected edits stay in the grid to be corrected.
         GridStyle(DG_Transpot)
         Set_DataGrid(cbGov.Text)
     End Sub

@@ -106,9 +106,9 @@ Public Class Master_Broker
         changes = sSQLrec.GetChanges()
         If Not (changes Is Nothing) Then
             Try
-                ' Update runs on the GetChanges copy, so sSQLrec keeps its pending edits; the
-                ' Clear and reload below discard them, after a failed save as well.
-                sSQLda.Update(changes.Tables("tblBroker"))
+                ' Update writes sSQLrec's own rows, so a row saved before a failing one is not sent
+                ' again; a failed save returns before the Clear and reload below, keeping the edits.
+                sSQLda.Update(sSQLrec.Tables("tblBroker"))
                 MessageBox.Show("Update Success", "RestrictedGoodsPermit")
             Catch ex As SqlClient.SqlException
                 Dim msg As String
@@ -127,7 +127,7 @@ Public Class Master_Broker
 
                 MessageBox.Show(msg, "RestrictedGoodsPermit")
                 Call Conn.CloseConnection(SqlConn)
-
+                Exit Sub
             End Try
         End If
         sSQLrec.Clear()

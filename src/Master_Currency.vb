@@ -228,17 +228,24 @@ Public Class Master_Currency
             If flagImport = True Then
                 Try
                     SqlConn = Conn.OpenConnection
-                    Conn.Update_Insert_Delete_Data(strDelete, SqlConn)
+                    ' The delete and the inserts run in one transaction, so a failed insert leaves the old rows.
+                    sSQLda.SelectCommand.Connection = SqlConn
+                    sSQLda.SelectCommand.Transaction = SqlConn.BeginTransaction()
+                    Conn.Update_Insert_Delete_Data(strDelete, SqlConn, sSQLda.SelectCommand.Transaction)
                     sSQLda.Update(changes.Tables("Customer"))
+                    sSQLda.SelectCommand.Transaction.Commit()
                     Conn.CloseConnection(SqlConn)
                     flagImport = False
                     MessageBox.Show("Update Success", "RestrictedGoodsPermit")
                 Catch ex As Exception
+                    If sSQLda.SelectCommand.Transaction IsNot Nothing Then sSQLda.SelectCommand.Transaction.Rollback()
                     Conn.CloseConnection(SqlConn)
+                    MessageBox.Show(ex.Message, "RestrictedGoodsPermit")
+                    Exit Sub
                 End Try
             Else
                 Try
-                    sSQLda.Update(changes.Tables("tblCurrency"))
+                    sSQLda.Update(sSQLrec.Tables("tblCurrency"))
                     MessageBox.Show("Update Success", "RestrictedGoodsPermit")
 
                 Catch ex As SqlClient.SqlException
@@ -260,13 +267,14 @@ Public Class Master_Currency
                     End If
                     MessageBox.Show(strsql, "RestrictedGoodsPermit")
                     Conn.CloseConnection(SqlConn)
+                    Exit Sub
                 End Try
 
             End If
 
         End If
-        ' The grid is reloaded from the database after every save attempt, so unsaved edits are
-        ' discarded.
+        ' The grid is reloaded from the database after a save; a failed save has returned above,
+        ' keeping the unsaved edits.
         sSQLrec.Clear()
         Set_DataGrid()
         txt_filename.Text = ""

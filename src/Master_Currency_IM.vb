@@ -226,19 +226,26 @@ Public Class Master_Currency_IM
             If flagImport = True Then
                 Try
                     SqlConn = Conn.OpenConnection("")
-                    Conn.Update_Insert_Delete_Data(strSQLabc, SqlConn)
+                    ' The delete and the inserts run in one transaction, so a failed insert leaves the old rows.
+                    sSQLda.SelectCommand.Connection = SqlConn
+                    sSQLda.SelectCommand.Transaction = SqlConn.BeginTransaction()
+                    Conn.Update_Insert_Delete_Data(strSQLabc, SqlConn, sSQLda.SelectCommand.Transaction)
                     ' The import table's column names must match tblCurrencyIM, because the built
                     ' insert command binds values by column name.
                     sSQLda.Update(changes.Tables("Customer"))
+                    sSQLda.SelectCommand.Transaction.Commit()
                     Conn.CloseConnection(SqlConn)
                     flagImport = False
                     MessageBox.Show("Update Success", "RestrictedGoodsPermit")
                 Catch ex As Exception
+                    If sSQLda.SelectCommand.Transaction IsNot Nothing Then sSQLda.SelectCommand.Transaction.Rollback()
                     Conn.CloseConnection(SqlConn)
+                    MessageBox.Show(ex.Message, "RestrictedGoodsPermit")
+                    Exit Sub
                 End Try
             Else
                 Try
-                    sSQLda.Update(changes.Tables("tblCurrency"))
+                    sSQLda.Update(sSQLrec.Tables("tblCurrency"))
                     MessageBox.Show("Update Success", "RestrictedGoodsPermit")
                 Catch ex As SqlException
                     Dim strerror As String = ""
@@ -255,6 +262,7 @@ Public Class Master_Currency_IM
                     End If
                     MessageBox.Show(strerror, "RestrictedGoodsPermit")
                     Conn.CloseConnection(SqlConn)
+                    Exit Sub
                 End Try
             End If
 

@@ -78,7 +78,7 @@ Public Class Master_Govtax
         changes = sSQLrec.GetChanges
         If Not changes Is Nothing Then
             Try
-                sSQLda.Update(changes.Tables("tblGOVTax"))
+                sSQLda.Update(sSQLrec.Tables("tblGOVTax"))
                 MessageBox.Show("Update Success", "RestrictedGoodsPermit")
             Catch sqle As SqlException
                 Dim stMsg As String = ""
@@ -95,10 +95,11 @@ Public Class Master_Govtax
                 End If
                 MessageBox.Show(stMsg, "RestrictedGoodsPermit")
                 Conn.CloseConnection(SqlConn)
+                Exit Sub
             End Try
         End If
-        ' Emptying the table before the reload means Fill starts from no rows. Any changes still
-        ' pending after a failed save are dropped.
+        ' Emptying the table before the reload means Fill starts from no rows. A failed save has
+        ' returned above, so its changes stay pending.
         sSQLrec.Clear()
         Set_DataGrid()
     End Sub

@@ -86,7 +86,7 @@ Public Class Master_Manager
         If Not changes Is Nothing Then
             Dim Msg As String
             Try
-                sSQLda.Update(changes.Tables("tblPersonal"))
+                sSQLda.Update(sSQLrec.Tables("tblPersonal"))
                 MessageBox.Show("Update Success", "RestrictedGoodsPermit")
             Catch sqlExc As SqlException
                 Msg = ""
@@ -103,10 +103,11 @@ Public Class Master_Manager
                 End If
                 MessageBox.Show(Msg, "RestrictedGoodsPermit")
                 Conn.CloseConnection(SqlConn)
+                Exit Sub
             End Try
         End If
-        ' Runs whether or not the update succeeded, so any unsaved edits are dropped by the
-        ' reload. Clearing first makes Fill start from an empty table; the grid lets go of it first.
+        ' A failed save has returned above, so its unsaved edits are kept; this reload follows a
+        ' save. Clearing first makes Fill start from an empty table; the grid lets go of it first.
         DG_Transpot.DataSource = Nothing
         sSQLrec.Clear()
         Call Set_DataGrid()

@@ -108,7 +108,7 @@ Public Class Master_Measurement
         If Not (changes Is Nothing) Then
             Dim saveString As String
             Try
-                sSQLda.Update(changes.Tables("tblMeasurement"))
+                sSQLda.Update(sSQLrec.Tables("tblMeasurement"))
                 MessageBox.Show("Update Success", "RestrictedGoodsPermit")
             Catch sqlex As SqlException
                 saveString = ""
@@ -125,10 +125,11 @@ Public Class Master_Measurement
                 End If
                 MessageBox.Show(saveString, "RestrictedGoodsPermit")
                 Conn.CloseConnection(SqlConn)
+                Exit Sub
             End Try
         End If
-        ' This runs after a failed save too, so edits that did not save are dropped and the grid
-        ' shows the database again.
+        ' A failed save has returned above, keeping the edits that did not save; otherwise the
+        ' grid shows the database again.
         sSQLrec.Clear()      'ให้ Set_Dategrid มา load ข้อมูลใหม่ จะได้มองเหรนนะ 
         Set_DataGrid()
     End Sub

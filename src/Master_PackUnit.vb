@@ -161,16 +161,23 @@ Public Class Master_PackUnit
                     SqlConn = Conn.OpenConnection("")
                     ' On import the whole table is emptied first, so after the insert the file is
                     ' the complete unit list rather than an addition to the old rows.
-                    Conn.Update_Insert_Delete_Data(sSQL, SqlConn)
+                    ' The delete and the inserts run in one transaction, so a failed insert leaves the old rows.
+                    sSQLda.SelectCommand.Connection = SqlConn
+                    sSQLda.SelectCommand.Transaction = SqlConn.BeginTransaction()
+                    Conn.Update_Insert_Delete_Data(sSQL, SqlConn, sSQLda.SelectCommand.Transaction)
                     sSQLda.Update(changes.Tables("Customer"))
+                    sSQLda.SelectCommand.Transaction.Commit()
                     Conn.CloseConnection(SqlConn)
                     MessageBox.Show("Update Success", "RestrictedGoodsPermit")
                 Catch ex As Exception
+                    If sSQLda.SelectCommand.Transaction IsNot Nothing Then sSQLda.SelectCommand.Transaction.Rollback()
                     Conn.CloseConnection(SqlConn)
+                    MessageBox.Show(ex.Message, "RestrictedGoodsPermit")
+                    Exit Sub
                 End Try
             Else
                 Try
-                    sSQLda.Update(changes.Tables("tblUnit"))
+                    sSQLda.Update(sSQLrec.Tables("tblUnit"))
                     MessageBox.Show("Update Success", "RestrictedGoodsPermit")
                 Catch ex As SqlClient.SqlException
                     Dim Msg As String = ""
@@ -185,6 +192,7 @@ Public Class Master_PackUnit
                     End If
                     MessageBox.Show(Msg, "RestrictedGoodsPermit")
                     Conn.CloseConnection(SqlConn)
+                    Exit Sub
                 End Try
             End If
 

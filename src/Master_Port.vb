@@ -275,16 +275,23 @@ Public Class Master_Port
                     SqlConn = Conn.OpenConnection("")
                     ' Every existing row is deleted first, so the imported list replaces the whole
                     ' table instead of being added to it.
-                    Call Conn.Update_Insert_Delete_Data(strSQL, SqlConn)
+                    ' The delete and the inserts run in one transaction, so a failed insert leaves the old rows.
+                    sSQLda.SelectCommand.Connection = SqlConn
+                    sSQLda.SelectCommand.Transaction = SqlConn.BeginTransaction()
+                    Call Conn.Update_Insert_Delete_Data(strSQL, SqlConn, sSQLda.SelectCommand.Transaction)
                     sSQLda.Update(changes.Tables("RTC"))
+                    sSQLda.SelectCommand.Transaction.Commit()
                     Call Conn.CloseConnection(SqlConn)
                     MessageBox.Show("Update Success", "RestrictedGoodsPermit")
                 Catch ex As Exception
+                    If sSQLda.SelectCommand.Transaction IsNot Nothing Then sSQLda.SelectCommand.Transaction.Rollback()
                     Call Conn.CloseConnection(SqlConn)
+                    MessageBox.Show(ex.Message, "RestrictedGoodsPermit")
+                    Exit Sub
                 End Try
             Else
                 Try
-                    sSQLda.Update(changes.Tables("tblGOVTax"))
+                    sSQLda.Update(sSQLrec.Tables("tblGOVTax"))
                     MessageBox.Show("Update Success", "RestrictedGoodsPermit")
                 Catch sqlEx As SqlException
                     Dim msg As String = ""
@@ -301,6 +308,7 @@ Public Class Master_Port
                     End If
                     MessageBox.Show(msg, "RestrictedGoodsPermit")
                     Call Conn.CloseConnection(SqlConn)
+                    Exit Sub
                 End Try
             End If
         End If

@@ -71,10 +71,9 @@ Public Class Master_ReqFactName
         Dim errmsg As String
         If Not changes Is Nothing Then
             Try
-                ' Only the changed copy is written, so sSQLrec keeps its pending state. Clearing
-                ' and reloading below resyncs the grid even when the save fails, which drops
-                ' unsaved edits.
-                sSQLda.Update(changes.Tables("tblGOVTax"))
+                ' sSQLrec's own rows are written, so a row saved before a failing one is not sent
+                ' again. A failed save returns before the reload below, keeping unsaved edits.
+                sSQLda.Update(sSQLrec.Tables("tblGOVTax"))
                 MessageBox.Show("Update Success", "RestrictedGoodsPermit")
 
             Catch ex
@@ -91,6 +90,7 @@ Public Class Master_ReqFactName
                 End If
                 MessageBox.Show(errmsg, "RestrictedGoodsPermit")
                 Conn.CloseConnection(SqlConn)
+                Exit Sub
             End Try
         End If
         ' Fill adds to the rows already held, so the table is emptied before the reload.

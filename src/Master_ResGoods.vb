@@ -257,18 +257,25 @@ Public Class Master_ResGoods
             If flagImport Then
                 Try
                     modGParam.SqlConn = Conn.OpenConnection("")
-                    Conn.Update_Insert_Delete_Data(lsql, modGParam.SqlConn)
+                    ' The delete and the inserts run in one transaction, so a failed insert leaves the old rows.
+                    sSQLda.SelectCommand.Connection = modGParam.SqlConn
+                    sSQLda.SelectCommand.Transaction = modGParam.SqlConn.BeginTransaction()
+                    Conn.Update_Insert_Delete_Data(lsql, modGParam.SqlConn, sSQLda.SelectCommand.Transaction)
                     sSQLda.Update(changes.Tables("RTC"))
+                    sSQLda.SelectCommand.Transaction.Commit()
                     Conn.CloseConnection(modGParam.SqlConn)
                     MessageBox.Show("Update Success", "RestrictedGoodsPermit")
 
                 Catch ex As Exception
+                    If sSQLda.SelectCommand.Transaction IsNot Nothing Then sSQLda.SelectCommand.Transaction.Rollback()
                     Conn.CloseConnection(modGParam.SqlConn)
+                    MessageBox.Show(ex.Message, "RestrictedGoodsPermit")
+                    Exit Sub
                 End Try
             Else
 
                 Try
-                    sSQLda.Update(changes.Tables("tblPort"))
+                    sSQLda.Update(sSQLrec.Tables("tblPort"))
                     MessageBox.Show("Update Success", "RestrictedGoodsPermit")
 
                 Catch ex As SqlException
@@ -288,6 +295,7 @@ Public Class Master_ResGoods
                     MessageBox.Show(errmsg, "RestrictedGoodsPermit")
 
                     Conn.CloseConnection(modGParam.SqlConn)
+                    Exit Sub
                 End Try
             End If
         End If

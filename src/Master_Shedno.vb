@@ -125,18 +125,25 @@ Public Class Master_Shedno
                         ' Every stored port is deleted before the imported rows are sent. Rows
                         ' built with NewRow and Rows.Add are in the Added state, so Update inserts
                         ' the whole file as the new list.
-                        Conn.Update_Insert_Delete_Data(strsql, SqlConn)
+                        ' The delete and the inserts run in one transaction, so a failed insert leaves the old rows.
+                        sSQLda.SelectCommand.Connection = SqlConn
+                        sSQLda.SelectCommand.Transaction = SqlConn.BeginTransaction()
+                        Conn.Update_Insert_Delete_Data(strsql, SqlConn, sSQLda.SelectCommand.Transaction)
                         sSQLda.Update(changes.Tables("RTC"))
+                        sSQLda.SelectCommand.Transaction.Commit()
                         Conn.CloseConnection(SqlConn)
                         MessageBox.Show("Update Success", "RestrictedGoodsPermit")
 
                     Catch ex As Exception
+                        If sSQLda.SelectCommand.Transaction IsNot Nothing Then sSQLda.SelectCommand.Transaction.Rollback()
                         Conn.CloseConnection(SqlConn)
+                        MessageBox.Show(ex.Message, "RestrictedGoodsPermit")
+                        Exit Sub
                     End Try
                 Else
 
                     Try
-                        sSQLda.Update(changes.Tables("tblPort"))
+                        sSQLda.Update(sSQLrec.Tables("tblPort"))
                         MessageBox.Show("Update Success", "RestrictedGoodsPermit")
                     Catch ex As SqlClient.SqlException
                     Dim r_text As String = ""
@@ -158,6 +165,7 @@ Public Class Master_Shedno
 
                     MessageBox.Show(r_text, "RestrictedGoodsPermit")
                     Conn.CloseConnection(SqlConn)
+                    Exit Sub
                     End Try
                 End If
 

@@ -457,7 +457,7 @@ Public Class Master_Statistic
 
             Else
                 Try
-                    sSQLda.Update(changes.Tables("REFTRS"))
+                    sSQLda.Update(sSQLrec.Tables("REFTRS"))
                     MessageBox.Show("Update Success", "RestrictedGoodsPermit")
                 Catch ex As SqlClient.SqlException
                     Dim MSG As String = ""
@@ -472,11 +472,12 @@ Public Class Master_Statistic
                     End If
                     MessageBox.Show(MSG, "RestrictedGoodsPermit")
                     Conn.CloseConnection(SqlConn)
+                    Exit Sub
                 End Try
             End If
         End If
-        ' Unsaved edits are discarded here whether or not Update succeeded. The grid is then
-        ' reloaded from the database.
+        ' A failed Update has returned above, keeping the unsaved edits. The grid is reloaded
+        ' from the database.
         sSQLrec.Clear()
         Set_DataGrid()
         txt_filename.Text = ""

@@ -351,7 +351,7 @@ Public Class Master_Tariff
                 End Try
             Else
                 Try
-                    sSQLda.Update(changes.Tables("REFTRC"))
+                    sSQLda.Update(sSQLrec.Tables("REFTRC"))
                     MessageBox.Show("Update Success", "RestrictedGoodsPermit")
                 Catch ex As SqlException
                     Dim strRet As String = ""
@@ -366,6 +366,7 @@ Public Class Master_Tariff
                     End If
                     MessageBox.Show(strRet, "RestrictedGoodsPermit")
                     Conn.CloseConnection(SqlConn)
+                    Exit Sub
                 End Try
             End If
 

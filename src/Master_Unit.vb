@@ -157,18 +157,25 @@ Public Class Master_Unit
                     SqlConn = Conn.OpenConnection("")
                     ' Import save empties tblUnit first. Every imported row is in the Added state,
                     ' so the update only inserts.
-                    Conn.Update_Insert_Delete_Data(sSql, SqlConn)
+                    ' The delete and the inserts run in one transaction, so a failed insert leaves the old rows.
+                    sSQLda.SelectCommand.Connection = SqlConn
+                    sSQLda.SelectCommand.Transaction = SqlConn.BeginTransaction()
+                    Conn.Update_Insert_Delete_Data(sSql, SqlConn, sSQLda.SelectCommand.Transaction)
                     sSQLda.Update(changes.Tables("Customer"))
+                    sSQLda.SelectCommand.Transaction.Commit()
                     Conn.CloseConnection(SqlConn)
                     MessageBox.Show("Update Success", "RestrictedGoodsPermit")
 
                 Catch ex As Exception
+                    If sSQLda.SelectCommand.Transaction IsNot Nothing Then sSQLda.SelectCommand.Transaction.Rollback()
                     Conn.CloseConnection(SqlConn)
+                    MessageBox.Show(ex.Message, "RestrictedGoodsPermit")
+                    Exit Sub
                 End Try
             Else
 
                 Try
-                    sSQLda.Update(changes.Tables("tblUnit"))
+                    sSQLda.Update(sSQLrec.Tables("tblUnit"))
                     MessageBox.Show("Update Success", "RestrictedGoodsPermit")
                 Catch ex As SqlClient.SqlException
                     Dim strError As String = ""
@@ -186,6 +193,7 @@ Public Class Master_Unit
                     End If
                     MessageBox.Show(strError, "RestrictedGoodsPermit")
                     Conn.CloseConnection(SqlConn)
+                    Exit Sub
                 End Try
             End If
         End If

@@ -164,19 +164,26 @@ Public Class Master_country
                     SqlConn = Conn.OpenConnection("")
                     ' The delete-all runs first so that the imported rows replace the whole table
                     ' rather than adding to it.
-                    Conn.Update_Insert_Delete_Data(Strsql, SqlConn)
+                    ' The delete and the inserts run in one transaction, so a failed insert leaves the old rows.
+                    sSQLda.SelectCommand.Connection = SqlConn
+                    sSQLda.SelectCommand.Transaction = SqlConn.BeginTransaction()
+                    Conn.Update_Insert_Delete_Data(Strsql, SqlConn, sSQLda.SelectCommand.Transaction)
                     sSQLda.Update(changes.Tables("Customer"))
+                    sSQLda.SelectCommand.Transaction.Commit()
                     Conn.CloseConnection(SqlConn)
                     MessageBox.Show("Update Success", "RestrictedGoodsPermit")
 
                 Catch ex As Exception
+                    If sSQLda.SelectCommand.Transaction IsNot Nothing Then sSQLda.SelectCommand.Transaction.Rollback()
                     Conn.CloseConnection(SqlConn)
+                    MessageBox.Show(ex.Message, "RestrictedGoodsPermit")
+                    Exit Sub
                 End Try
             Else
                 Try
                     ' Only SqlException is caught here. Its message text is matched to pick a
                     ' message for the user.
-                    sSQLda.Update(changes.Tables("tblCountry"))
+                    sSQLda.Update(sSQLrec.Tables("tblCountry"))
                     MessageBox.Show("Update Success", "RestrictedGoodsPermit")
                 Catch exp As SqlException
                     Dim MyError As String = ""
@@ -191,6 +198,7 @@ Public Class Master_country
                     End If
                     MessageBox.Show(MyError, "RestrictedGoodsPermit")
                     Conn.CloseConnection(SqlConn)
+                    Exit Sub
                 End Try
             End If
             

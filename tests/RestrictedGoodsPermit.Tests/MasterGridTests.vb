@@ -204,7 +204,8 @@ Public Class MasterGridTests
 
     ''' <summary>
     ''' Master_Unit: a row added and saved is there when the screen is opened again; the same code
-    ''' again, a missing code and a name too long each give their message and save nothing.
+    ''' again, a missing code and a name too long each give their message, save nothing and stay in
+    ''' the grid.
     ''' </summary>
     <Fact>
     Public Sub UnitSaveErrorsGiveTheirMessages()
@@ -217,12 +218,27 @@ Public Class MasterGridTests
         Ui.Click(frm, "btn_close")
         frm = Ui.OpenScreen("Master_Unit")
         Ui.Run(Sub() Assert.NotNull(FindRow(Grid(frm), "UnitCode", unit)))
+        ' The rejected row stays in the grid to be corrected; here it is deleted.
         For Each bad In {New Object() {unit, "Again"}, New Object() {DBNull.Value, "No code"}, New Object() {Code(3), New String("X"c, 36)}}
             Ui.Run(Sub() AddRow(Grid(frm), bad))
             Ui.Click(frm, "btn_Csave")
+            Ui.Run(Sub() SelectRow(Grid(frm), FindRow(Grid(frm), "UnitName", CStr(bad(1)))))
+            Ui.Click(frm, "btn_Cdel")
         Next
-        Assert.Equal({"Update Success", "มีข้อมูล Duplicate ไม่สามารถบันทึกได้", "ป้อนข้อมูลไม่ครบ ไม่สามารถบันทึกได้", "Field ข้อมูลที่่ป้อน มีขนาดเกินกว่า ฐานข้อมูลกำหนด ไม่สามารถบันทึกได้"}, Ui.Messages)
+        ' Of two rows saved at once the second is rejected; given a free code, Save again stores it
+        ' without sending the first again.
+        Dim good = "W" & Code(3).Substring(1), fixd = good.Substring(0, 2) & If(good.EndsWith("A"), "B", "A") ' not the Z codes of the other tests
+        Ui.Run(Sub() AddRow(Grid(frm), {good, "Good " & good}))
+        Ui.Run(Sub() AddRow(Grid(frm), {unit, "Again"}))
+        Ui.Click(frm, "btn_Csave")
+        Ui.Run(Sub()
+                   SetCell(Grid(frm), FindRow(Grid(frm), "UnitName", "Again"), "UnitCode", fixd)
+                   Grid(frm).EndEdit()
+               End Sub)
+        Ui.Click(frm, "btn_Csave")
+        Assert.Equal({"Update Success", "มีข้อมูล Duplicate ไม่สามารถบันทึกได้", "ป้อนข้อมูลไม่ครบ ไม่สามารถบันทึกได้", "Field ข้อมูลที่่ป้อน มีขนาดเกินกว่า ฐานข้อมูลกำหนด ไม่สามารถบันทึกได้", "มีข้อมูล Duplicate ไม่สามารถบันทึกได้", "Update Success"}, Ui.Messages)
         Assert.Equal("Unit " & unit, CStr(Ui.Db("select UnitName from tblUnit where UnitCode = '" & unit & "'").Rows(0)(0)))
+        Assert.Equal(2, Ui.Db("select * from tblUnit where UnitCode in ('" & good & "', '" & fixd & "')").Rows.Count)
         Ui.Run(Sub() frm.Close())
         Ui.ClearMessages()
     End Sub

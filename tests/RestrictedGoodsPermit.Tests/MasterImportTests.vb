@@ -43,7 +43,7 @@ Public Class MasterImportTests
 
     ''' <summary>
     ''' Import from a chosen file and then with none chosen (downloaded): each time the grid shows the
-    ''' file's rows and Save leaves them in the table.
+    ''' file's rows and Save leaves them in the table. A file that fails to save leaves the table whole.
     ''' </summary>
     <Theory>
     <MemberData(NameOf(TextImports))>
@@ -68,6 +68,18 @@ Public Class MasterImportTests
                 Assert.Equal(1, Ui.Db("select * from " & table & " where " & key & " = '" & c & "'").Rows.Count)
             Next
         Next
+        ' A file whose rows can't all be inserted (the same code twice) gives the error and leaves the
+        ' table as it was.
+        Dim twice = Enumerable.Range(0, 50).Select(Function(i) Code(width)).First(Function(c) Not codes.Contains(c))
+        File.WriteAllLines(local, {line(twice), line(twice)})
+        Ui.Run(Sub() Ui.Ctl(Of TextBox)(frm, "txt_filename").Text = local)
+        Ui.Click(frm, "btn_Import")
+        Ui.ClearMessages()
+        Ui.Click(frm, "btn_Csave")
+        Assert.NotEqual({"Update Success"}, Ui.Messages)
+        Assert.Single(Ui.Messages)
+        Assert.Equal(2, Ui.Db("select * from " & table & " where " & key & " in ('" & String.Join("','", served) & "')").Rows.Count)
+        Assert.Empty(Ui.Db("select * from " & table & " where " & key & " = '" & twice & "'").Rows)
         Ui.Run(Sub() frm.Close())
         Ui.ClearMessages()
     End Sub
