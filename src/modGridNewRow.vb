@@ -23,6 +23,11 @@ Module modGridNewRow
         ' The row added for the user, until it is left.
         Private added As DataRow
 
+        ' An import binds the grid to its own table; rows added in the new-row line go to that table.
+        Private Sub Grid_DataSourceChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Grid.DataSourceChanged
+            If TypeOf Grid.DataSource Is DataTable Then Table = Grid.DataSource
+        End Sub
+
         Private Sub Grid_CellEnter(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles Grid.CellEnter
             If e.RowIndex <> Grid.NewRowIndex OrElse Not Grid.AllowUserToAddRows Then Return
             Grid.AllowUserToAddRows = False

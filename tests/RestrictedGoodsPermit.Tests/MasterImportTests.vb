@@ -80,6 +80,18 @@ Public Class MasterImportTests
         Assert.Single(Ui.Messages)
         Assert.Equal(2, Ui.Db("select * from " & table & " where " & key & " in ('" & String.Join("','", served) & "')").Rows.Count)
         Assert.Empty(Ui.Db("select * from " & table & " where " & key & " = '" & twice & "'").Rows)
+        ' The rows stay in the grid: with the new-row line entered and left, and one copy deleted, Save
+        ' stores the file.
+        Ui.Run(Sub()
+                   Dim g = frm.Controls.Cast(Of Control)().SelectMany(Function(c) c.Controls.Cast(Of Control)().Concat({c})).OfType(Of DataGridView)().First()
+                   g.CurrentCell = g.Rows(g.NewRowIndex).Cells(0)
+                   g.CurrentCell = g.Rows.Cast(Of DataGridViewRow)().Last(Function(r) Not r.IsNewRow AndAlso Equals(r.Cells(0).Value, twice)).Cells(0)
+               End Sub)
+        Ui.Click(frm, "btn_Cdel")
+        Ui.ClearMessages()
+        Ui.Click(frm, "btn_Csave")
+        Assert.Equal({"Update Success"}, Ui.Messages)
+        Assert.Equal(1, Ui.Db("select * from " & table & " where " & key & " = '" & twice & "'").Rows.Count)
         Ui.Run(Sub() frm.Close())
         Ui.ClearMessages()
     End Sub
