@@ -1,5 +1,6 @@
 ' A stand-in for SQL Server written for this project: one client connection. Answers PRELOGIN and LOGIN7,
-' runs SQL batches and sp_executesql RPCs on the database's SQLite file, and sends results and errors as TDS tokens.
+' runs SQL batches, sp_executesql RPCs and transaction requests on the database's SQLite file, and sends results
+' and errors as TDS tokens.
 Imports System.Data
 Imports System.Net.Sockets
 Imports System.Text
