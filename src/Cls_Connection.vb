@@ -65,6 +65,25 @@ Public Class Cls_connection
     End Function
 
     ''' <summary>
+    ''' Runs StrSql (the delete that empties the table) and the adapter's update of Tbl in one
+    ''' transaction on Conn, so a failure rolls both back and is thrown on. The adapter's command
+    ''' builder takes the connection and transaction of its select command.
+    ''' </summary>
+    Public Sub Replace_Data(ByVal StrSql As String, ByVal Da As SqlDataAdapter, ByVal Tbl As DataTable, ByVal Conn As SqlConnection)
+        Dim Trans As SqlTransaction = Conn.BeginTransaction()
+        Try
+            Da.SelectCommand.Connection = Conn
+            Da.SelectCommand.Transaction = Trans
+            Update_Insert_Delete_Data(StrSql, Conn, Trans)
+            Da.Update(Tbl)
+            Trans.Commit()
+        Catch
+            Trans.Rollback()
+            Throw
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Only the row count of the filled table is returned. Fill opens and closes the connection
     ''' itself if it is closed.
     ''' </summary>

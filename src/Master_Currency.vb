@@ -229,16 +229,11 @@ Public Class Master_Currency
                 Try
                     SqlConn = Conn.OpenConnection
                     ' The delete and the inserts run in one transaction, so a failed insert leaves the old rows.
-                    sSQLda.SelectCommand.Connection = SqlConn
-                    sSQLda.SelectCommand.Transaction = SqlConn.BeginTransaction()
-                    Conn.Update_Insert_Delete_Data(strDelete, SqlConn, sSQLda.SelectCommand.Transaction)
-                    sSQLda.Update(changes.Tables("Customer"))
-                    sSQLda.SelectCommand.Transaction.Commit()
+                    Conn.Replace_Data(strDelete, sSQLda, changes.Tables("Customer"), SqlConn)
                     Conn.CloseConnection(SqlConn)
                     flagImport = False
                     MessageBox.Show("Update Success", "RestrictedGoodsPermit")
                 Catch ex As Exception
-                    If sSQLda.SelectCommand.Transaction IsNot Nothing Then sSQLda.SelectCommand.Transaction.Rollback()
                     Conn.CloseConnection(SqlConn)
                     MessageBox.Show(ex.Message, "RestrictedGoodsPermit")
                     Exit Sub

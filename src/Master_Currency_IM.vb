@@ -227,18 +227,13 @@ Public Class Master_Currency_IM
                 Try
                     SqlConn = Conn.OpenConnection("")
                     ' The delete and the inserts run in one transaction, so a failed insert leaves the old rows.
-                    sSQLda.SelectCommand.Connection = SqlConn
-                    sSQLda.SelectCommand.Transaction = SqlConn.BeginTransaction()
-                    Conn.Update_Insert_Delete_Data(strSQLabc, SqlConn, sSQLda.SelectCommand.Transaction)
                     ' The import table's column names must match tblCurrencyIM, because the built
                     ' insert command binds values by column name.
-                    sSQLda.Update(changes.Tables("Customer"))
-                    sSQLda.SelectCommand.Transaction.Commit()
+                    Conn.Replace_Data(strSQLabc, sSQLda, changes.Tables("Customer"), SqlConn)
                     Conn.CloseConnection(SqlConn)
                     flagImport = False
                     MessageBox.Show("Update Success", "RestrictedGoodsPermit")
                 Catch ex As Exception
-                    If sSQLda.SelectCommand.Transaction IsNot Nothing Then sSQLda.SelectCommand.Transaction.Rollback()
                     Conn.CloseConnection(SqlConn)
                     MessageBox.Show(ex.Message, "RestrictedGoodsPermit")
                     Exit Sub

@@ -162,15 +162,10 @@ Public Class Master_PackUnit
                     ' On import the whole table is emptied first, so after the insert the file is
                     ' the complete unit list rather than an addition to the old rows.
                     ' The delete and the inserts run in one transaction, so a failed insert leaves the old rows.
-                    sSQLda.SelectCommand.Connection = SqlConn
-                    sSQLda.SelectCommand.Transaction = SqlConn.BeginTransaction()
-                    Conn.Update_Insert_Delete_Data(sSQL, SqlConn, sSQLda.SelectCommand.Transaction)
-                    sSQLda.Update(changes.Tables("Customer"))
-                    sSQLda.SelectCommand.Transaction.Commit()
+                    Conn.Replace_Data(sSQL, sSQLda, changes.Tables("Customer"), SqlConn)
                     Conn.CloseConnection(SqlConn)
                     MessageBox.Show("Update Success", "RestrictedGoodsPermit")
                 Catch ex As Exception
-                    If sSQLda.SelectCommand.Transaction IsNot Nothing Then sSQLda.SelectCommand.Transaction.Rollback()
                     Conn.CloseConnection(SqlConn)
                     MessageBox.Show(ex.Message, "RestrictedGoodsPermit")
                     Exit Sub

@@ -276,15 +276,10 @@ Public Class Master_Port
                     ' Every existing row is deleted first, so the imported list replaces the whole
                     ' table instead of being added to it.
                     ' The delete and the inserts run in one transaction, so a failed insert leaves the old rows.
-                    sSQLda.SelectCommand.Connection = SqlConn
-                    sSQLda.SelectCommand.Transaction = SqlConn.BeginTransaction()
-                    Call Conn.Update_Insert_Delete_Data(strSQL, SqlConn, sSQLda.SelectCommand.Transaction)
-                    sSQLda.Update(changes.Tables("RTC"))
-                    sSQLda.SelectCommand.Transaction.Commit()
+                    Call Conn.Replace_Data(strSQL, sSQLda, changes.Tables("RTC"), SqlConn)
                     Call Conn.CloseConnection(SqlConn)
                     MessageBox.Show("Update Success", "RestrictedGoodsPermit")
                 Catch ex As Exception
-                    If sSQLda.SelectCommand.Transaction IsNot Nothing Then sSQLda.SelectCommand.Transaction.Rollback()
                     Call Conn.CloseConnection(SqlConn)
                     MessageBox.Show(ex.Message, "RestrictedGoodsPermit")
                     Exit Sub

@@ -258,16 +258,11 @@ Public Class Master_ResGoods
                 Try
                     modGParam.SqlConn = Conn.OpenConnection("")
                     ' The delete and the inserts run in one transaction, so a failed insert leaves the old rows.
-                    sSQLda.SelectCommand.Connection = modGParam.SqlConn
-                    sSQLda.SelectCommand.Transaction = modGParam.SqlConn.BeginTransaction()
-                    Conn.Update_Insert_Delete_Data(lsql, modGParam.SqlConn, sSQLda.SelectCommand.Transaction)
-                    sSQLda.Update(changes.Tables("RTC"))
-                    sSQLda.SelectCommand.Transaction.Commit()
+                    Conn.Replace_Data(lsql, sSQLda, changes.Tables("RTC"), modGParam.SqlConn)
                     Conn.CloseConnection(modGParam.SqlConn)
                     MessageBox.Show("Update Success", "RestrictedGoodsPermit")
 
                 Catch ex As Exception
-                    If sSQLda.SelectCommand.Transaction IsNot Nothing Then sSQLda.SelectCommand.Transaction.Rollback()
                     Conn.CloseConnection(modGParam.SqlConn)
                     MessageBox.Show(ex.Message, "RestrictedGoodsPermit")
                     Exit Sub

@@ -126,16 +126,11 @@ Public Class Master_Shedno
                         ' built with NewRow and Rows.Add are in the Added state, so Update inserts
                         ' the whole file as the new list.
                         ' The delete and the inserts run in one transaction, so a failed insert leaves the old rows.
-                        sSQLda.SelectCommand.Connection = SqlConn
-                        sSQLda.SelectCommand.Transaction = SqlConn.BeginTransaction()
-                        Conn.Update_Insert_Delete_Data(strsql, SqlConn, sSQLda.SelectCommand.Transaction)
-                        sSQLda.Update(changes.Tables("RTC"))
-                        sSQLda.SelectCommand.Transaction.Commit()
+                        Conn.Replace_Data(strsql, sSQLda, changes.Tables("RTC"), SqlConn)
                         Conn.CloseConnection(SqlConn)
                         MessageBox.Show("Update Success", "RestrictedGoodsPermit")
 
                     Catch ex As Exception
-                        If sSQLda.SelectCommand.Transaction IsNot Nothing Then sSQLda.SelectCommand.Transaction.Rollback()
                         Conn.CloseConnection(SqlConn)
                         MessageBox.Show(ex.Message, "RestrictedGoodsPermit")
                         Exit Sub

@@ -158,16 +158,11 @@ Public Class Master_Unit
                     ' Import save empties tblUnit first. Every imported row is in the Added state,
                     ' so the update only inserts.
                     ' The delete and the inserts run in one transaction, so a failed insert leaves the old rows.
-                    sSQLda.SelectCommand.Connection = SqlConn
-                    sSQLda.SelectCommand.Transaction = SqlConn.BeginTransaction()
-                    Conn.Update_Insert_Delete_Data(sSql, SqlConn, sSQLda.SelectCommand.Transaction)
-                    sSQLda.Update(changes.Tables("Customer"))
-                    sSQLda.SelectCommand.Transaction.Commit()
+                    Conn.Replace_Data(sSql, sSQLda, changes.Tables("Customer"), SqlConn)
                     Conn.CloseConnection(SqlConn)
                     MessageBox.Show("Update Success", "RestrictedGoodsPermit")
 
                 Catch ex As Exception
-                    If sSQLda.SelectCommand.Transaction IsNot Nothing Then sSQLda.SelectCommand.Transaction.Rollback()
                     Conn.CloseConnection(SqlConn)
                     MessageBox.Show(ex.Message, "RestrictedGoodsPermit")
                     Exit Sub

@@ -165,16 +165,11 @@ Public Class Master_country
                     ' The delete-all runs first so that the imported rows replace the whole table
                     ' rather than adding to it.
                     ' The delete and the inserts run in one transaction, so a failed insert leaves the old rows.
-                    sSQLda.SelectCommand.Connection = SqlConn
-                    sSQLda.SelectCommand.Transaction = SqlConn.BeginTransaction()
-                    Conn.Update_Insert_Delete_Data(Strsql, SqlConn, sSQLda.SelectCommand.Transaction)
-                    sSQLda.Update(changes.Tables("Customer"))
-                    sSQLda.SelectCommand.Transaction.Commit()
+                    Conn.Replace_Data(Strsql, sSQLda, changes.Tables("Customer"), SqlConn)
                     Conn.CloseConnection(SqlConn)
                     MessageBox.Show("Update Success", "RestrictedGoodsPermit")
 
                 Catch ex As Exception
-                    If sSQLda.SelectCommand.Transaction IsNot Nothing Then sSQLda.SelectCommand.Transaction.Rollback()
                     Conn.CloseConnection(SqlConn)
                     MessageBox.Show(ex.Message, "RestrictedGoodsPermit")
                     Exit Sub
