@@ -360,9 +360,21 @@ Public Class Config
               & "," & running & "," _
               & "0,'NB','" & gateway & "','" & SqlText(company) & "','" & SqlText(txBranch.Text) & "','" & SqlText(txAttorneyIDCard.Text) & "','" & SqlText(txInformant.Text) & "')"
         End If
-        Dim ins As Boolean = Conn.Update_Insert_Delete_Data(strSql, modGParam.SqlConn)
+        Dim ins As Boolean
+        Try
+            ins = Conn.Update_Insert_Delete_Data(strSql, modGParam.SqlConn)
+        Catch ex As SqlClient.SqlException
+            ' A failed save keeps the typed profile on screen.
+            Conn.CloseConnection(modGParam.SqlConn)
+            MessageBox.Show(ex.Message, "RestrictedGoodsPermit")
+            Exit Sub
+        End Try
         Conn.CloseConnection(modGParam.SqlConn)
-        MessageBox.Show("Update Success", "RestrictedGoodsPermit")
+        If ins = True Then
+            MessageBox.Show("Update Success", "RestrictedGoodsPermit")
+        Else
+            MessageBox.Show("Update Unsuccess", "RestrictedGoodsPermit")
+        End If
         Call Set_DataGrid()
 
     End Sub
@@ -474,6 +486,7 @@ Public Class Config
         Dim strsql As String = " Select * from tblconfig where ID = '" & SqlText(Trim(lst_Customer.SelectedItems(0).SubItems(0).Text)) & "'"
         sSQLrec = Conn.SelectDataset(strsql, "tblconfig", modGParam.SqlConn)
         dt = sSQLrec.Tables("tblconfig")
+        Conn.CloseConnection(modGParam.SqlConn)
 
         If dt.Rows.Count > 0 Then
 

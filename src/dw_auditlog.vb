@@ -41,7 +41,8 @@ Public Class dw_auditlog
                     Str = LineInput(intfile)
                     ' The next opening reads on from the line after this one.
                     c_lineAudilog = line_Aud
-                    If line_Aud > line Then
+                    ' A line with fewer than five fields, such as a blank one, is skipped.
+                    If line_Aud > line And UBound(Split(Str, ":")) >= 4 Then
                         Dim strrunning As String = "Select * from tblConfig where active = '1' "
                         ds = Conn.SelectDataset(strrunning, "tblRunning", SqlConn)
                         dt = ds.Tables("tblRunning")
@@ -50,8 +51,7 @@ Public Class dw_auditlog
                         For Each dr In dt.Rows
                             botCode = dr("CarrierCode").ToString
                             ' The time itself holds colons, so fields 0-2 rebuild it, field 3 is
-                            ' the message and field 4 the status. A line with fewer than five
-                            ' fields throws and ends the whole read in the Catch.
+                            ' the message and field 4 the status.
                             strAull = Split(Str, ":")
                             stdate = strAull(0) & ":" & strAull(1) & ":" & strAull(2)
                             transTime = strAull(4)

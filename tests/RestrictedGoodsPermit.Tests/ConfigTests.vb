@@ -107,6 +107,14 @@ Public Class ConfigTests
         Ui.Click(frm, "btn_save")
         Assert.Equal({"Update Success"}, Ui.Messages)
         Assert.Equal("7", Ui.Db("select PreArrivalRunning from tblConfig where TaxNo = '0109" & s & "'").Rows(0)(0).ToString())
+        ' Picked from the list, the profile without attorney leaves no connection open.
+        Ui.Run(Sub() PickRow(Ui.Ctl(Of ListView)(frm, "lst_Customer"), 1, "0109" & s))
+        Assert.Equal(ConnectionState.Closed, RestrictedGoodsPermit.modGParam.SqlConn.State)
+        ' A tax number too long for its column is not stored, and the save says so.
+        Ui.SetText(frm, New Dictionary(Of String, String) From {{"cbTaxNo", "0109" & s & "00000"}})
+        Ui.ClearMessages()
+        Ui.Click(frm, "btn_save")
+        Assert.NotEqual("Update Success", Ui.Messages.Single())
         Ui.Run(Sub() frm.Close())
     End Sub
 
@@ -232,6 +240,7 @@ Public Class ConfigTests
         Directory.CreateDirectory(Path.GetDirectoryName(logFile))
         File.WriteAllLines(logFile, {
             "09:00:01:Sign file " & failed & ".xml:Success",
+            "",
             "09:00:02:SendFile " & failed & ".xml:Failed",
             "09:00:03:SendFile " & sent & ".xml:Success"})
 
