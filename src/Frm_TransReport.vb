@@ -193,10 +193,10 @@ Public Class Frm_TransReport
             ' send together with how often it occurs.
             sSQL = "Select RefNo, CAST(SendDate as date) as SendDate, SendTime, INVNO, CompanyTaxNo, RATE, USERNAME, GOVCODE, Mailbox ,count(RefNo) as cnt from tblTrans_Cnt "
 
-            ' The bounds are built with the current culture, so the year text follows that
+            ' The bounds are built with the invariant culture, so the year is Gregorian under any
             ' culture's calendar.
-            ss_Fromtime = dtpFrom.Value.ToString("yyyy-MM-dd 00:00:00")
-            ss_Totime = dtpTo.Value.ToString("yyyy-MM-dd 23:59:00")
+            ss_Fromtime = dtpFrom.Value.ToString("yyyy-MM-dd 00:00:00", CultureInfo.InvariantCulture)
+            ss_Totime = dtpTo.Value.ToString("yyyy-MM-dd 23:59:00", CultureInfo.InvariantCulture)
             '===========================================
             sWhere &= " Where SendDate Between '" & ss_Fromtime & "' and '" & ss_Totime & "'"
 
@@ -338,8 +338,8 @@ Public Class Frm_TransReport
 
             sSQL = "Select RefNo, CAST(SendDate as date) as SendDate, SendTime, INVNO, CompanyTaxNo, RATE, USERNAME, GOVCODE, Mailbox ,count(RefNo) as cnt from tblTrans_Cnt "
 
-            ss_Fromtime = dtpFrom.Value.ToString("yyyy-MM-dd 00:00:00")
-            ss_Totime = dtpTo.Value.ToString("yyyy-MM-dd 23:59:00")
+            ss_Fromtime = dtpFrom.Value.ToString("yyyy-MM-dd 00:00:00", CultureInfo.InvariantCulture)
+            ss_Totime = dtpTo.Value.ToString("yyyy-MM-dd 23:59:00", CultureInfo.InvariantCulture)
             '===========================================
             sWhere &= " Where SendDate Between '" & ss_Fromtime & "' and '" & ss_Totime & "'"
 

@@ -225,6 +225,29 @@ Public Class ReportTests
         Assert.Equal(3, rows.Count)
         Assert.Equal({refNo, "'15/01/2031", "10:20:30", "INV-" & refNo, "'0105555000123", "12.5", "2", "25", "'P-" & refNo, "tester", "MBX1", "FDA"}, rows(1))
         Assert.Equal("7.25", rows(2)(7))
+        ' Under the Thai culture, whose calendar counts Buddhist-era years, the list and the export hold the same sends.
+        ' The test thread's culture flows into the steps it runs on the forms' thread.
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Dim thai As New Globalization.CultureInfo("th-TH")
+        thai.DateTimeFormat.Calendar = New Globalization.ThaiBuddhistCalendar()
+        folder = NewFolder()
+        frm = Ui.OpenScreen("Frm_TransReport")
+        Threading.Thread.CurrentThread.CurrentCulture = thai
+        Try
+            Ui.Run(Sub()
+                       Ui.Ctl(Of ComboBox)(frm, "cbMailbox").SelectedItem = mailbox
+                       Ui.Ctl(Of DateTimePicker)(frm, "dtpFrom").Value = New Date(2031, 1, 15)
+                       Ui.Ctl(Of DateTimePicker)(frm, "dtpTo").Value = New Date(2031, 1, 15)
+                       Ui.Ctl(Of TextBox)(frm, "txPath").Text = folder
+                   End Sub)
+            Ui.Click(frm, "btPreview")
+            Assert.Equal(2, Ui.Run(Function() Ui.Ctl(Of ListView)(frm, "ListView1").Items.Count))
+            Ui.Click(frm, "Button1")
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+        Ui.Run(Sub() frm.Close())
+        Assert.Equal(3, XlsRows(folder).Count)
     End Sub
 
     <Fact>
