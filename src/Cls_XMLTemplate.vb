@@ -258,15 +258,14 @@ Public Class Cls_XMLTemplate
             ' CompanyBranch is trimmed before padding so spaces do not count toward the 6 digits.
             ' For example, " 1" becomes "000001".
             vXML.AppendLine(String.Format("<CompanyBranch>{0}</CompanyBranch>", FullZero(Trim(dr("CompanyBranch").ToString), 6)))
-            ' Only the FDA gov code gets full escaping of the company name. Other codes send the
-            ' stored text unchanged.
+            ' The company name is escaped for every gov code.
             If Trim(GovCode) = "FDA" Then
                 Dim comp_name As String
                 comp_name = dr("CompanyName").ToString
                 comp_name = ReplaceSPChar(comp_name)
                 vXML.AppendLine(String.Format("<CompanyName>{0}</CompanyName>", comp_name))
             Else
-                vXML.AppendLine(String.Format("<CompanyName>{0}</CompanyName>", dr("CompanyName").ToString))
+                vXML.AppendLine(String.Format("<CompanyName>{0}</CompanyName>", ReplaceSPChar(dr("CompanyName").ToString)))
             End If
             vXML.AppendLine("</CompanyInfo>")
             If Trim(dr("AttorIDCard").ToString) <> "" Then
