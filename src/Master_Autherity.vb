@@ -173,6 +173,7 @@ Public Class Master_Autherity
                 .Columns(3).ReadOnly = False
                 .Columns(4).ReadOnly = False
             End With
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
         End Try
@@ -245,6 +246,10 @@ Public Class Master_Autherity
                 End If
                 MessageBox.Show(errStr, "RestrictedGoodsPermit")
                 Conn.CloseConnection(SqlConn)
+                Exit Sub
+            Catch dbcEx As DBConcurrencyException
+                ' Another user changed or deleted the row meanwhile.
+                MessageBox.Show(dbcEx.Message, "RestrictedGoodsPermit")
                 Exit Sub
             End Try
         End If

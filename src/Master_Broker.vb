@@ -128,6 +128,10 @@ Public Class Master_Broker
                 MessageBox.Show(msg, "RestrictedGoodsPermit")
                 Call Conn.CloseConnection(SqlConn)
                 Exit Sub
+            Catch dbcEx As DBConcurrencyException
+                ' Another user changed or deleted the row meanwhile.
+                MessageBox.Show(dbcEx.Message, "RestrictedGoodsPermit")
+                Exit Sub
             End Try
         End If
         sSQLrec.Clear()

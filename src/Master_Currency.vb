@@ -91,11 +91,15 @@ Public Class Master_Currency
 
         Dim rowDelete As Int32 = 0
 
+        ' A chosen file that is not there ends the import before anything is cleared, so the
+        ' grid's edits still reach Save.
+        If Trim(txt_filename.Text) <> "" And Not System.IO.File.Exists(txt_filename.Text) Then Exit Sub
         ' The loaded tblCurrency table is dropped so that, after import, the DataSet holds only
         ' the "Customer" table that Save looks up by name.
         sSQLrec.Tables.Clear()
         sSQLrec.Clear()
-        dt.Clear()
+        ' The table of an import not yet saved is the grid's; its rows are copied below.
+        If DG_Currency.DataSource IsNot dt Then dt.Clear()
         dt = New DataTable("Customer")
         Dim column1 As DataColumn = New DataColumn("CurrencyCountryCode")
         column1.DataType = System.Type.GetType("System.String")
@@ -121,11 +125,11 @@ Public Class Master_Currency
         ' the new table so the import appends to them.
         For i As Integer = (DG_Currency.Rows.Count - 2) To 0 Step -1
             dr = dt.NewRow()
-            dr("CurrencyCountryCode") = DG_Currency.Item(0, i).Value
-            dr("StartDate") = DG_Currency.Item(3, i).Value
-            dr("EndDate") = DG_Currency.Item(4, i).Value
-            dr("BaseCurrency") = CDec(DG_Currency.Item(1, i).Value)
-            dr("BathCurrency") = CDec(DG_Currency.Item(2, i).Value)
+            dr("CurrencyCountryCode") = DG_Currency.Item("CurrencyCountryCode", i).Value
+            dr("StartDate") = DG_Currency.Item("StartDate", i).Value
+            dr("EndDate") = DG_Currency.Item("EndDate", i).Value
+            dr("BaseCurrency") = CDec(DG_Currency.Item("BaseCurrency", i).Value)
+            dr("BathCurrency") = CDec(DG_Currency.Item("BathCurrency", i).Value)
 
             dt.Rows.Add(dr)
         Next
@@ -146,36 +150,45 @@ Public Class Master_Currency
         If System.IO.File.Exists(txt_filename.Text) = True Then
             ifileNo = FreeFile()
             FileOpen(ifileNo, txt_filename.Text, OpenMode.Input, OpenAccess.Read)
-            While Not EOF(ifileNo)
-                dr = dt.NewRow()
-                sLine = LineInput(ifileNo)
-                ' The file is fixed-width, and Mid is 1-based. Columns 1-3 hold the currency code,
-                ' 4-11 the start date, 12-19 the end date, and 20-30 the baht rate.
-                curCode = Trim(Mid(sLine, 1, 3))
-                strStartDate = Trim(Mid(sLine, 4, 8))
-                strEndDate = Trim(Mid(sLine, 12, 8))
-                ' JPY rates are quoted per 100 units, and every other currency per 1 unit.
-                If Trim(curCode) = "JPY" Then
-                    BaseCurrency = 100
-                Else
-                    BaseCurrency = 1
-                End If
-                ' The file's years are Thai Buddhist-era years, so subtracting 543 gives the
-                ' Gregorian year. A DDMMYYYY field with year 2600 becomes "2057-MM-DD". CInt
-                ' throws on a blank or non-numeric year.
-                Dim strD As String = CInt(Mid(strStartDate, 5, 4)) - 543 & "-" & Mid(strStartDate, 3, 2) & "-" & Mid(strStartDate, 1, 2)
-                Dim strDe As String = CInt(Mid(strEndDate, 5, 4)) - 543 & "-" & Mid(strEndDate, 3, 2) & "-" & Mid(strEndDate, 1, 2)
-                ' A non-numeric rate field throws here, and nothing in this handler catches it.
-                BathCurrency = CDec(Trim(Mid(sLine, 20, 11)))
+            Try
+                While Not EOF(ifileNo)
+                    dr = dt.NewRow()
+                    sLine = LineInput(ifileNo)
+                    ' The file is fixed-width, and Mid is 1-based. Columns 1-3 hold the currency code,
+                    ' 4-11 the start date, 12-19 the end date, and 20-30 the baht rate.
+                    curCode = Trim(Mid(sLine, 1, 3))
+                    strStartDate = Trim(Mid(sLine, 4, 8))
+                    strEndDate = Trim(Mid(sLine, 12, 8))
+                    ' JPY rates are quoted per 100 units, and every other currency per 1 unit.
+                    If Trim(curCode) = "JPY" Then
+                        BaseCurrency = 100
+                    Else
+                        BaseCurrency = 1
+                    End If
+                    ' The file's years are Thai Buddhist-era years, so subtracting 543 gives the
+                    ' Gregorian year. A DDMMYYYY field with year 2600 becomes "2057-MM-DD". CInt
+                    ' throws on a blank or non-numeric year.
+                    Dim strD As String = CInt(Mid(strStartDate, 5, 4)) - 543 & "-" & Mid(strStartDate, 3, 2) & "-" & Mid(strStartDate, 1, 2)
+                    Dim strDe As String = CInt(Mid(strEndDate, 5, 4)) - 543 & "-" & Mid(strEndDate, 3, 2) & "-" & Mid(strEndDate, 1, 2)
+                    ' A non-numeric rate field throws here, and the Catch below ends the import.
+                    BathCurrency = CDec(Trim(Mid(sLine, 20, 11)))
 
-                dr.Item("CurrencyCountryCode") = curCode
-                dr.Item("StartDate") = strD
-                dr.Item("EndDate") = strDe
-                dr.Item("BaseCurrency") = BaseCurrency.ToString("#,##0.00")
-                dr.Item("BathCurrency") = BathCurrency
+                    dr.Item("CurrencyCountryCode") = curCode
+                    dr.Item("StartDate") = strD
+                    dr.Item("EndDate") = strDe
+                    dr.Item("BaseCurrency") = BaseCurrency.ToString("#,##0.00")
+                    dr.Item("BathCurrency") = BathCurrency
 
-                dt.Rows.Add(dr)
-            End While
+                    dt.Rows.Add(dr)
+                End While
+            Catch ex As Exception
+                ' A date or rate that is no number ends the import. The file is closed and the
+                ' grid's table goes back into the DataSet, so the grid and Save are as before.
+                FileClose(ifileNo)
+                sSQLrec.Tables.Add(CType(DG_Currency.DataSource, DataTable))
+                MessageBox.Show(ex.Message, "RestrictedGoodsPermit")
+                Exit Sub
+            End Try
             FileClose(ifileNo)
 
             sSQLrec.Tables.Add(dt)
@@ -262,6 +275,10 @@ Public Class Master_Currency
                     End If
                     MessageBox.Show(strsql, "RestrictedGoodsPermit")
                     Conn.CloseConnection(SqlConn)
+                    Exit Sub
+                Catch dbcEx As DBConcurrencyException
+                    ' Another user changed or deleted the row meanwhile.
+                    MessageBox.Show(dbcEx.Message, "RestrictedGoodsPermit")
                     Exit Sub
                 End Try
 

@@ -94,11 +94,15 @@ Public Class Master_Currency_IM
 
         Dim BaseCurrentVale, BathCurrentVale As Decimal
 
+        ' A chosen file that is not there ends the import before anything is cleared, so the
+        ' grid's edits still reach Save.
+        If Trim(txt_filename.Text) <> "" And Not System.IO.File.Exists(txt_filename.Text) Then Exit Sub
         ' The dataset is emptied so the "Customer" table can be added below without a name clash.
         ' This also drops the loaded tblCurrency table.
         sSQLrec.Tables.Clear()
         sSQLrec.Clear()
-        dt.Clear()
+        ' The table of an import not yet saved is the grid's; its rows are copied below.
+        If DG_Currency.DataSource IsNot dt Then dt.Clear()
         dt = New DataTable("Customer")
         Dim column1 As New DataColumn("CurrencyCountryCode")
         column1.DataType = Type.GetType("System.String")
@@ -124,13 +128,12 @@ Public Class Master_Currency_IM
         ' copied into the import table ahead of the file rows, in reverse order.
         For k = DG_Currency.Rows.Count - 2 To 0 Step -1
             dr = dt.NewRow()
-            ' Cells are read by position, in the tblCurrencyIM column order that Set_DataGrid
-            ' labels.
-            dr("CurrencyCountryCode") = DG_Currency.Item(0, k).Value
-            dr("StartDate") = DG_Currency.Item(3, k).Value
-            dr("EndDate") = DG_Currency.Item(4, k).Value
-            dr("BaseCurrency") = CDec(DG_Currency.Item(1, k).Value)
-            dr("BathCurrency") = CDec(DG_Currency.Item(2, k).Value)
+            ' Cells are read by column name, which tblCurrencyIM and an import's table share.
+            dr("CurrencyCountryCode") = DG_Currency.Item("CurrencyCountryCode", k).Value
+            dr("StartDate") = DG_Currency.Item("StartDate", k).Value
+            dr("EndDate") = DG_Currency.Item("EndDate", k).Value
+            dr("BaseCurrency") = CDec(DG_Currency.Item("BaseCurrency", k).Value)
+            dr("BathCurrency") = CDec(DG_Currency.Item("BathCurrency", k).Value)
             dt.Rows.Add(dr)
         Next
 
@@ -153,37 +156,46 @@ Public Class Master_Currency_IM
             ' Continue reading while not at end of file
             Dim CurrencyCountryCodeTxt, StartDateTxt, EndDateTxt, modStartDateTxt, modEndDateTxt, txtLine As String
 
-            While Not EOF(iReader)
-                dr = dt.NewRow()
-                txtLine = LineInput(iReader)
+            Try
+                While Not EOF(iReader)
+                    dr = dt.NewRow()
+                    txtLine = LineInput(iReader)
 
-                ' Each line is fixed width: code in columns 1-3, start date in 4-11, end date in
-                ' 12-19 and the baht rate in 20-30.
-                CurrencyCountryCodeTxt = Trim(Mid(txtLine, 1, 3))
-                StartDateTxt = Trim(Mid(txtLine, 4, 8))
-                EndDateTxt = Trim(Mid(txtLine, 12, 8))
-                ' JPY rows get a base amount of 100 and every other code gets 1, so the rate is
-                ' read against that many units.
-                If Trim(CurrencyCountryCodeTxt) = "JPY" Then
-                    BaseCurrentVale = 100
-                Else
-                    BaseCurrentVale = 1
-                End If
+                    ' Each line is fixed width: code in columns 1-3, start date in 4-11, end date in
+                    ' 12-19 and the baht rate in 20-30.
+                    CurrencyCountryCodeTxt = Trim(Mid(txtLine, 1, 3))
+                    StartDateTxt = Trim(Mid(txtLine, 4, 8))
+                    EndDateTxt = Trim(Mid(txtLine, 12, 8))
+                    ' JPY rows get a base amount of 100 and every other code gets 1, so the rate is
+                    ' read against that many units.
+                    If Trim(CurrencyCountryCodeTxt) = "JPY" Then
+                        BaseCurrentVale = 100
+                    Else
+                        BaseCurrentVale = 1
+                    End If
 
-                ' Dates in the file are DDMMYYYY in the Buddhist era, so 543 is taken off the year
-                ' and the result is rebuilt as YYYY-MM-DD. For example, "01012567" becomes
-                ' "2024-01-01". A non-numeric year makes CInt throw.
-                modStartDateTxt = CStr(CInt(Mid(StartDateTxt, 5, 4)) - 543) & "-" & Mid(StartDateTxt, 3, 2) & "-" & Mid(StartDateTxt, 1, 2)
-                modEndDateTxt = CStr(CInt(Mid(EndDateTxt, 5, 4)) - 543) & "-" & Mid(EndDateTxt, 3, 2) & "-" & Mid(EndDateTxt, 1, 2)
-                BathCurrentVale = CDec(Trim(Mid(txtLine, 20, 11)))
+                    ' Dates in the file are DDMMYYYY in the Buddhist era, so 543 is taken off the year
+                    ' and the result is rebuilt as YYYY-MM-DD. For example, "01012567" becomes
+                    ' "2024-01-01". A non-numeric year makes CInt throw.
+                    modStartDateTxt = CStr(CInt(Mid(StartDateTxt, 5, 4)) - 543) & "-" & Mid(StartDateTxt, 3, 2) & "-" & Mid(StartDateTxt, 1, 2)
+                    modEndDateTxt = CStr(CInt(Mid(EndDateTxt, 5, 4)) - 543) & "-" & Mid(EndDateTxt, 3, 2) & "-" & Mid(EndDateTxt, 1, 2)
+                    BathCurrentVale = CDec(Trim(Mid(txtLine, 20, 11)))
 
-                dr("CurrencyCountryCode") = CurrencyCountryCodeTxt
-                dr("StartDate") = modStartDateTxt
-                dr("EndDate") = modEndDateTxt
-                dr("BaseCurrency") = BaseCurrentVale.ToString("#,##0.00")
-                dr("BathCurrency") = BathCurrentVale
-                dt.Rows.Add(dr)
-            End While
+                    dr("CurrencyCountryCode") = CurrencyCountryCodeTxt
+                    dr("StartDate") = modStartDateTxt
+                    dr("EndDate") = modEndDateTxt
+                    dr("BaseCurrency") = BaseCurrentVale.ToString("#,##0.00")
+                    dr("BathCurrency") = BathCurrentVale
+                    dt.Rows.Add(dr)
+                End While
+            Catch ex As Exception
+                ' A date or rate that is no number ends the import. The file is closed and the
+                ' grid's table goes back into the DataSet, so the grid and Save are as before.
+                FileClose(iReader)
+                sSQLrec.Tables.Add(CType(DG_Currency.DataSource, DataTable))
+                MessageBox.Show(ex.Message, "RestrictedGoodsPermit")
+                Exit Sub
+            End Try
             'Close the file
             FileClose(iReader)
             sSQLrec.Tables.Add(dt)
@@ -257,6 +269,10 @@ Public Class Master_Currency_IM
                     End If
                     MessageBox.Show(strerror, "RestrictedGoodsPermit")
                     Conn.CloseConnection(SqlConn)
+                    Exit Sub
+                Catch dbcEx As DBConcurrencyException
+                    ' Another user changed or deleted the row meanwhile.
+                    MessageBox.Show(dbcEx.Message, "RestrictedGoodsPermit")
                     Exit Sub
                 End Try
             End If

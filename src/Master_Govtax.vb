@@ -96,6 +96,10 @@ Public Class Master_Govtax
                 MessageBox.Show(stMsg, "RestrictedGoodsPermit")
                 Conn.CloseConnection(SqlConn)
                 Exit Sub
+            Catch dbcEx As DBConcurrencyException
+                ' Another user changed or deleted the row meanwhile.
+                MessageBox.Show(dbcEx.Message, "RestrictedGoodsPermit")
+                Exit Sub
             End Try
         End If
         ' Emptying the table before the reload means Fill starts from no rows. A failed save has

@@ -104,6 +104,10 @@ Public Class Master_Manager
                 MessageBox.Show(Msg, "RestrictedGoodsPermit")
                 Conn.CloseConnection(SqlConn)
                 Exit Sub
+            Catch dbcEx As DBConcurrencyException
+                ' Another user changed or deleted the row meanwhile.
+                MessageBox.Show(dbcEx.Message, "RestrictedGoodsPermit")
+                Exit Sub
             End Try
         End If
         ' A failed save has returned above, so its unsaved edits are kept; this reload follows a

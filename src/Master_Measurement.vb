@@ -126,6 +126,10 @@ Public Class Master_Measurement
                 MessageBox.Show(saveString, "RestrictedGoodsPermit")
                 Conn.CloseConnection(SqlConn)
                 Exit Sub
+            Catch dbcEx As DBConcurrencyException
+                ' Another user changed or deleted the row meanwhile.
+                MessageBox.Show(dbcEx.Message, "RestrictedGoodsPermit")
+                Exit Sub
             End Try
         End If
         ' A failed save has returned above, keeping the edits that did not save; otherwise the

@@ -65,6 +65,9 @@ Public Class Master_PackUnit
         Dim Clmn1 As String
         Dim Clmn2 As String
         Dim dt As New DataTable
+        ' A chosen file that is not there ends the import before anything is cleared, so the
+        ' grid's edits still reach Save.
+        If Trim(txt_filename.Text) <> "" And Not System.IO.File.Exists(txt_filename.Text) Then Exit Sub
         ' This drops the loaded "tblUnit" table, so afterwards sSQLrec holds only the imported
         ' table.
         sSQLrec.Tables.Clear()
@@ -187,6 +190,10 @@ Public Class Master_PackUnit
                     End If
                     MessageBox.Show(Msg, "RestrictedGoodsPermit")
                     Conn.CloseConnection(SqlConn)
+                    Exit Sub
+                Catch dbcEx As DBConcurrencyException
+                    ' Another user changed or deleted the row meanwhile.
+                    MessageBox.Show(dbcEx.Message, "RestrictedGoodsPermit")
                     Exit Sub
                 End Try
             End If

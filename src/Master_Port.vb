@@ -149,6 +149,7 @@ Public Class Master_Port
                 .Columns(1).ReadOnly = False
                 .Columns(2).ReadOnly = False
             End With
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
         End Try
@@ -184,6 +185,9 @@ Public Class Master_Port
         Dim file As String = txt_filename.Text
         Dim FileNum As Short
         Dim rowno As Integer = 0
+        ' A chosen file that is not there ends the import before anything is cleared, so the
+        ' grid's edits still reach Save.
+        If Trim(txt_filename.Text) <> "" And Not System.IO.File.Exists(txt_filename.Text) Then Exit Sub
         sSQLrec.Tables.Clear()
         sSQLrec.Clear()
         dt.Clear()
@@ -303,6 +307,10 @@ Public Class Master_Port
                     End If
                     MessageBox.Show(msg, "RestrictedGoodsPermit")
                     Call Conn.CloseConnection(SqlConn)
+                    Exit Sub
+                Catch dbcEx As DBConcurrencyException
+                    ' Another user changed or deleted the row meanwhile.
+                    MessageBox.Show(dbcEx.Message, "RestrictedGoodsPermit")
                     Exit Sub
                 End Try
             End If

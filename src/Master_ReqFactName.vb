@@ -91,6 +91,10 @@ Public Class Master_ReqFactName
                 MessageBox.Show(errmsg, "RestrictedGoodsPermit")
                 Conn.CloseConnection(SqlConn)
                 Exit Sub
+            Catch dbcEx As DBConcurrencyException
+                ' Another user changed or deleted the row meanwhile.
+                MessageBox.Show(dbcEx.Message, "RestrictedGoodsPermit")
+                Exit Sub
             End Try
         End If
         ' Fill adds to the rows already held, so the table is emptied before the reload.

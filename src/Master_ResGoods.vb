@@ -147,6 +147,7 @@ Public Class Master_ResGoods
                 .Columns(1).ReadOnly = False
                 .Columns(2).ReadOnly = False
             End With
+            Conn.CloseConnection(modGParam.SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(modGParam.SqlConn)
         End Try
@@ -217,6 +218,8 @@ Public Class Master_ResGoods
             Loop
 
             FileClose(fn)
+            ' A second import replaces the table of the first.
+            If sSQLrec.Tables.Contains("RTC") Then sSQLrec.Tables.Remove("RTC")
             sSQLrec.Tables.Add(dt)
             DG_RTCPort.DataSource = sSQLrec.Tables("RTC")
             ' Makes the next Save take the replace-all path.
@@ -290,6 +293,10 @@ Public Class Master_ResGoods
                     MessageBox.Show(errmsg, "RestrictedGoodsPermit")
 
                     Conn.CloseConnection(modGParam.SqlConn)
+                    Exit Sub
+                Catch dbcEx As DBConcurrencyException
+                    ' Another user changed or deleted the row meanwhile.
+                    MessageBox.Show(dbcEx.Message, "RestrictedGoodsPermit")
                     Exit Sub
                 End Try
             End If

@@ -59,6 +59,8 @@ Public Class Master_Shedno
         Dim Line As String
         Dim lodgement_Code, lodgement_Name As String
         Dim i As Integer, j As Integer = 0
+        ' Without the file nothing is cleared, so the grid's edits still reach Save.
+        If Not System.IO.File.Exists(strFileName) Then Exit Sub
         sSQLrec.Tables.Clear()
         sSQLrec.Clear()
         dt.Clear()
@@ -161,6 +163,10 @@ Public Class Master_Shedno
                     MessageBox.Show(r_text, "RestrictedGoodsPermit")
                     Conn.CloseConnection(SqlConn)
                     Exit Sub
+                    Catch dbcEx As DBConcurrencyException
+                        ' Another user changed or deleted the row meanwhile.
+                        MessageBox.Show(dbcEx.Message, "RestrictedGoodsPermit")
+                        Exit Sub
                     End Try
                 End If
 

@@ -473,6 +473,10 @@ Public Class Master_Statistic
                     MessageBox.Show(MSG, "RestrictedGoodsPermit")
                     Conn.CloseConnection(SqlConn)
                     Exit Sub
+                Catch dbcEx As DBConcurrencyException
+                    ' Another user changed or deleted the row meanwhile.
+                    MessageBox.Show(dbcEx.Message, "RestrictedGoodsPermit")
+                    Exit Sub
                 End Try
             End If
         End If

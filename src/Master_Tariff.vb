@@ -232,12 +232,15 @@ Public Class Master_Tariff
                     Dim mainsql As String = ""
                     Dim precnt As Integer = 0
                     precnt = Conn.SelectData(strsql, "cnt", SqlConn)
+                    ' The delete and the insert run in one transaction, so a failed insert keeps the
+                    ' old row.
+                    Dim trans As SqlTransaction = SqlConn.BeginTransaction()
                     ' When the code is already present, its row is deleted and inserted again, so
                     ' an import replaces existing codes instead of adding duplicates. CRE_AME is
                     ' not written by the import.
                     If precnt > 0 Then
                         Dim delstr As String = "delete from REFTRC Where TAR_CL = '" & GetTarCode.Replace("'", "''") & "'"
-                        Conn.Update_Insert_Delete_Data(delstr, SqlConn)
+                        Conn.Update_Insert_Delete_Data(delstr, SqlConn, trans)
 
                         mainsql = "Insert Into REFTRC(TAR_CL,THAIDESCR,ENGDESCR,STR_DATE,FIN_DATE)"
                         mainsql &= "values('" & GetTarCode.Replace("'", "''") & "','" & GetthaiDesc.Replace("'", "''") & "','" & GetEngDesc.Replace("'", "''") & "','" & dateTo.Replace("'", "''") & "','" & dateFin.Replace("'", "''") & "')"
@@ -249,7 +252,8 @@ Public Class Master_Tariff
                         mainsql &= "values('" & GetTarCode.Replace("'", "''") & "','" & GetthaiDesc.Replace("'", "''") & "','" & GetEngDesc.Replace("'", "''") & "','" & dateTo.Replace("'", "''") & "','" & dateFin.Replace("'", "''") & "')"
                  
                     End If
-                    Conn.Update_Insert_Delete_Data(mainsql, SqlConn)
+                    Conn.Update_Insert_Delete_Data(mainsql, SqlConn, trans)
+                    trans.Commit()
                     Conn.CloseConnection(SqlConn)
                 End While
                 FileClose(infile)
@@ -265,8 +269,9 @@ Public Class Master_Tariff
             End If
         Catch ex As Exception
             ' Any failure during the import stops at that line. Rows written before it stay in the
-            ' database.
+            ' database; closing the connection rolls back the failed line's delete.
             FileClose(infile)
+            Conn.CloseConnection(SqlConn)
             PopupWait.Close()
             MsgBox("Import Data Not Completed!!!")
             sSQLrec.Clear()
@@ -366,6 +371,10 @@ Public Class Master_Tariff
                     End If
                     MessageBox.Show(strRet, "RestrictedGoodsPermit")
                     Conn.CloseConnection(SqlConn)
+                    Exit Sub
+                Catch dbcEx As DBConcurrencyException
+                    ' Another user changed or deleted the row meanwhile.
+                    MessageBox.Show(dbcEx.Message, "RestrictedGoodsPermit")
                     Exit Sub
                 End Try
             End If

@@ -67,6 +67,9 @@ Public Class Master_Unit
         Dim rtotal As Integer
         Dim intIndex As Integer
         Dim dtTempDatabase As New DataTable
+        ' A chosen file that is not there ends the import before anything is cleared, so the
+        ' grid's edits still reach Save.
+        If Trim(txt_filename.Text) <> "" And Not System.IO.File.Exists(txt_filename.Text) Then Exit Sub
         ' Clearing the tables lets "Customer" be added again below, because a DataSet rejects two
         ' tables with the same name.
         sSQLrec.Tables.Clear()
@@ -188,6 +191,10 @@ Public Class Master_Unit
                     End If
                     MessageBox.Show(strError, "RestrictedGoodsPermit")
                     Conn.CloseConnection(SqlConn)
+                    Exit Sub
+                Catch dbcEx As DBConcurrencyException
+                    ' Another user changed or deleted the row meanwhile.
+                    MessageBox.Show(dbcEx.Message, "RestrictedGoodsPermit")
                     Exit Sub
                 End Try
             End If

@@ -60,6 +60,9 @@ Public Class Master_country
 
 
        
+        ' A chosen file that is not there ends the import before anything is cleared, so the
+        ' grid's edits still reach Save.
+        If Trim(txt_filename.Text) <> "" And Not System.IO.File.Exists(txt_filename.Text) Then Exit Sub
         ' Drops the bound table so that only imported rows are in the DataSet. They are all Added
         ' rows, which GetChanges picks up when saving.
         sSQLrec.Tables.Clear()
@@ -193,6 +196,10 @@ Public Class Master_country
                     End If
                     MessageBox.Show(MyError, "RestrictedGoodsPermit")
                     Conn.CloseConnection(SqlConn)
+                    Exit Sub
+                Catch dbcEx As DBConcurrencyException
+                    ' Another user changed or deleted the row meanwhile.
+                    MessageBox.Show(dbcEx.Message, "RestrictedGoodsPermit")
                     Exit Sub
                 End Try
             End If

@@ -145,6 +145,12 @@ Public Class MasterGridTests
         ' The key column that tells the rows apart.
         Dim k = Enumerable.Range(0, colList.Length).First(Function(i) Not Equals(a(i), b(i)))
         Dim frm = Ui.OpenScreen(screen)
+        Assert.Equal(ConnectionState.Closed, modGParam.SqlConn.State)
+        ' An import of a file that is not there changes nothing: the edits below are saved.
+        If Ui.Run(Function() frm.Controls.Find("btn_Import", True).Any(Function(c) c.Visible)) Then
+            Ui.Run(Sub() Ui.Ctl(Of TextBox)(frm, "txt_filename").Text = IO.Path.Combine(Environment.GetEnvironmentVariable("RGP_DATA"), "none.txt"))
+            Ui.Click(frm, "btn_Import")
+        End If
         Ui.ClearMessages()
         Ui.Run(Sub()
                    Dim g = Grid(frm)
@@ -191,6 +197,15 @@ Public Class MasterGridTests
                 Assert.Equal({"Update Success"}, Ui.Messages)
                 Assert.Equal(v, Convert.ChangeType(cell(), v.GetType()))
             Next
+            ' A row another user deleted meanwhile, changed and saved, gives a message.
+            Ui.Db("delete from " & table & where(a), cs)
+            Ui.Run(Sub()
+                       SetCell(Grid(frm), FindRow(Grid(frm), colList(k), CStr(a(k))), changeCol, a(Array.IndexOf(colList, changeCol)))
+                       Ui.Ctl(Of Button)(frm, "btn_Csave").Focus()
+                   End Sub)
+            Ui.ClearMessages()
+            Ui.Click(frm, "btn_Csave")
+            Assert.NotEqual("Update Success", Ui.Messages.Single())
         End If
         Ui.Run(Sub() frm.Close())
         Ui.ClearMessages()

@@ -115,20 +115,27 @@ Public Class MasterImportTests
         Ui.ClearMessages()
     End Sub
 
-    ''' <summary>An import keeps every rate the table held, the grid's first too, beside the file's.</summary>
+    ''' <summary>
+    ''' An import keeps every rate the table held, the grid's first too, beside the file's; a second
+    ''' import before Save keeps the first's. A file with a rate that is no number gives a message.
+    ''' </summary>
     <Theory>
     <InlineData("Master_Currency", "tblCurrency")>
     <InlineData("Master_Currency_IM", "tblCurrencyIM")>
     Public Sub CurrencyImportKeepsEveryRateThatWasThere(ByVal screen As String, ByVal table As String)
-        Dim latest = Code(3), cur = Code(3)
+        Dim latest = Code(3), cur = Code(3), cur2 = Code(3)
         Ui.Db("insert into " & table & "(CurrencyCountryCode, BaseCurrency, BathCurrency, StartDate, EndDate) values('" & latest & "', 1, 30, '2090-01-01', '2090-12-31')")
         Dim rates = Function() Ui.Db("select CurrencyCountryCode from " & table).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).OrderBy(Function(c) c).ToList()
-        Dim expected = rates().Concat({cur}).OrderBy(Function(c) c).ToList()
+        Dim expected = rates().Concat({cur, cur2}).OrderBy(Function(c) c).ToList()
         Dim local = Path.Combine(Environment.GetEnvironmentVariable("RGP_DATA"), "rates-" & cur & ".txt")
-        File.WriteAllLines(local, {cur & "01012567" & "30062567" & "35.1234".PadLeft(11)})
         Dim frm = Ui.OpenScreen(screen)
-        Ui.Run(Sub() Ui.Ctl(Of TextBox)(frm, "txt_filename").Text = local)
-        Ui.Click(frm, "btn_Import")
+        For Each line In {cur & "01012567" & "30062567" & "abc".PadLeft(11), cur & "01012567" & "30062567" & "35.1234".PadLeft(11), cur2 & "01012567" & "30062567" & "36.5".PadLeft(11)}
+            File.WriteAllLines(local, {line})
+            Ui.ClearMessages()
+            Ui.Run(Sub() Ui.Ctl(Of TextBox)(frm, "txt_filename").Text = local)
+            Ui.Click(frm, "btn_Import")
+            Assert.Equal(If(line.EndsWith("abc"), 1, 0), Ui.Messages.Count)
+        Next
         Ui.Click(frm, "btn_Csave")
         Ui.Run(Sub() frm.Close())
         Ui.ClearMessages()
