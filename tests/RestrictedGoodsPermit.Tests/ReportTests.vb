@@ -206,13 +206,18 @@ Public Class ReportTests
             Ui.Db("insert into tblTrans_Cnt(RefNo, SendDate, SendTime, INVNO, CompanyTaxNo, RATE, USERNAME, GOVCODE, Mailbox, SendFlg) values('" & refNo & "', '2031-01-15 10:20:30', '10:20:30', 'INV-" & refNo & "', '0105555000123', 12.5, 'tester', 'FDA', 'MBX1', '1')")
         Next
         Ui.Db("insert into tblTrans_Cnt(RefNo, SendDate, SendTime, INVNO, CompanyTaxNo, RATE, USERNAME, GOVCODE, Mailbox, SendFlg) values('" & refNo & "2', '2031-01-15 11:00:00', '11:00:00', 'INV-" & refNo & "', '0105555000123', 7.25, 'tester', 'FDA', 'MBX1', '1')")
-        Dim frm = Ui.OpenScreen("Frm_TransReport")
-        Ui.Run(Sub()
-                   Ui.Ctl(Of ComboBox)(frm, "cbMailbox").SelectedItem = mailbox
-                   Ui.Ctl(Of DateTimePicker)(frm, "dtpFrom").Value = New Date(2031, 1, 15)
-                   Ui.Ctl(Of DateTimePicker)(frm, "dtpTo").Value = New Date(2031, 1, 15)
-                   Ui.Ctl(Of TextBox)(frm, "txPath").Text = folder
-               End Sub)
+        ' The screen opened on the mailbox and day of the sends, exporting into the folder.
+        Dim openOnTheDay = Function(dir As String) As Form
+                               Dim f = Ui.OpenScreen("Frm_TransReport")
+                               Ui.Run(Sub()
+                                          Ui.Ctl(Of ComboBox)(f, "cbMailbox").SelectedItem = mailbox
+                                          Ui.Ctl(Of DateTimePicker)(f, "dtpFrom").Value = New Date(2031, 1, 15)
+                                          Ui.Ctl(Of DateTimePicker)(f, "dtpTo").Value = New Date(2031, 1, 15)
+                                          Ui.Ctl(Of TextBox)(f, "txPath").Text = dir
+                                      End Sub)
+                               Return f
+                           End Function
+        Dim frm = openOnTheDay(folder)
         Ui.Click(frm, "btPreview")
         Assert.Equal({"25", "7.25"}, Ui.Run(Function() Ui.Ctl(Of ListView)(frm, "ListView1").Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(8).Text).ToArray()))
         Ui.ClearMessages()
@@ -231,15 +236,9 @@ Public Class ReportTests
         Dim thai As New Globalization.CultureInfo("th-TH")
         thai.DateTimeFormat.Calendar = New Globalization.ThaiBuddhistCalendar()
         folder = NewFolder()
-        frm = Ui.OpenScreen("Frm_TransReport")
+        frm = openOnTheDay(folder)
         Threading.Thread.CurrentThread.CurrentCulture = thai
         Try
-            Ui.Run(Sub()
-                       Ui.Ctl(Of ComboBox)(frm, "cbMailbox").SelectedItem = mailbox
-                       Ui.Ctl(Of DateTimePicker)(frm, "dtpFrom").Value = New Date(2031, 1, 15)
-                       Ui.Ctl(Of DateTimePicker)(frm, "dtpTo").Value = New Date(2031, 1, 15)
-                       Ui.Ctl(Of TextBox)(frm, "txPath").Text = folder
-                   End Sub)
             Ui.Click(frm, "btPreview")
             Assert.Equal(2, Ui.Run(Function() Ui.Ctl(Of ListView)(frm, "ListView1").Items.Count))
             Ui.Click(frm, "Button1")
